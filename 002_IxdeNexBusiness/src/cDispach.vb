@@ -1,0 +1,3 @@
+Public Class cDispach
+
+End Class

@@ -1,0 +1,3 @@
+Public Class cFilaDistancia
+
+End Class
