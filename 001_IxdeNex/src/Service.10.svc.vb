@@ -389,7 +389,7 @@ Partial Public Class Service
         Return objR
     End Function
 
-    Public Function SendSMStask(Token As String, cellphone As String, message As String, provider As Integer) As svcssGarnevio.JSONString
+    Public Function SendSMStask(Token As String, cellphone As String, message As String, provider As Integer) As svcssGarnevio.JSONString Implements IService_API.SendSMStask
         If Token <> "YOUR-SEND-SMS-TOKEN" Then
             Return Nothing
         End If

@@ -11,7 +11,7 @@ Partial Public Class Service
     Implements IService_API
 
 
-    Public Function sendManualActiveUserTask(sAuthentication As String, sUsername As String) As Business.cResponse
+    Public Function sendManualActiveUserTask(sAuthentication As String, sUsername As String) As Business.cResponse Implements IService_API.sendManualActiveUserTask
         Dim aUsers = sUsername.Split(";")
         Dim vResponse As New Business.cResponse With {.C = -1}
         Dim bStop = False
@@ -62,7 +62,7 @@ Partial Public Class Service
         Return vResponse
     End Function
 
-    Function GetStartupParametersTask(sToken As String, sCodGarnevio As String) As String
+    Function GetStartupParametersTask(sToken As String, sCodGarnevio As String) As String Implements IService_API.GetStartupParametersTask
 
         Dim oDA As New DataAccess(False)
         Dim _params As New List(Of IDbDataParameter)
@@ -89,7 +89,7 @@ Partial Public Class Service
 
     End Function
 
-    Function getCorridaIdInfoTask(sCorridaID As Int64, sOriginOS As Int64) As Business.cResponseCorridaIdInfo
+    Function getCorridaIdInfoTask(sCorridaID As Int64, sOriginOS As Int64) As Business.cResponseCorridaIdInfo Implements IService_API.getCorridaIdInfoTask
         Dim vRet As New Business.cResponseCorridaIdInfo With {.C = -1, .D = "", .D1 = "", .D2 = ""}
         Try
             Dim o As New Business.cCorridaIdInfo(sCorridaID, sOriginOS)
@@ -107,11 +107,11 @@ Partial Public Class Service
         Return vRet
     End Function
 
-    Public Function getAreaInfoTask(vToken As String, vCodGarnevio As String, vLat As Double, vLng As Double, vArea As String) As Business.syroLor.Service.AreaInfoResult
+    Public Function getAreaInfoTask(vToken As String, vCodGarnevio As String, vLat As Double, vLng As Double, vArea As String) As Business.syroLor.Service.AreaInfoResult Implements IService_API.getAreaInfoTask
         Return Business.cAreaInfo.GetAreaInfoFromCoop(vCodGarnevio, vLat, vLng, vArea)
     End Function
 
-    Function uploadSmartcoopProfileTask(uploadProfileRequest As Business.UploadProfileRequest) As Business.cResponseUploadProfile
+    Function uploadSmartcoopProfileTask(uploadProfileRequest As Business.UploadProfileRequest) As Business.cResponseUploadProfile Implements IService_API.uploadBririrelProfileTask
         Dim vRet As New Business.cResponseUploadProfile With {.C = -1, .D = "", .D1 = "", .D2 = ""}
         Try
             With uploadProfileRequest
@@ -137,7 +137,7 @@ Partial Public Class Service
         Return vRet
     End Function
 
-    Public Function GetCalculoCorridaTask(sAuthentication As String, sCodGarnevio As String) As Business.cResponseCalculoCorrida
+    Public Function GetCalculoCorridaTask(sAuthentication As String, sCodGarnevio As String) As Business.cResponseCalculoCorrida Implements IService_API.GetCalculoCorridaTask
         Dim response As New Business.cResponseCalculoCorrida With {.c = -1, .d = "", .d1 = "", .d2 = ""}
         Try
             response.d = sCodGarnevio.ToUpper
@@ -154,7 +154,7 @@ Partial Public Class Service
         Return response
     End Function
 
-    Function getRadioListTask(radioListRequest As Business.cRadioListRequest) As Business.cRadioListResult
+    Function getRadioListTask(radioListRequest As Business.cRadioListRequest) As Business.cRadioListResult Implements IService_API.getRadioListTask
         Dim vRet As New Business.cRadioListResult With {.code = -1, .d = "", .d1 = "", .d2 = ""}
         Dim vPAID As Integer = 0
         Try
@@ -186,7 +186,7 @@ Partial Public Class Service
         Return vRet
     End Function
 
-    Function setRadioTask(radioRequest As Business.cRadioRequest) As Business.cRadioResult
+    Function setRadioTask(radioRequest As Business.cRadioRequest) As Business.cRadioResult Implements IService_API.setRadioTask
         Dim vRet As New Business.cRadioResult With {.code = -1, .d = "", .d1 = "", .d2 = ""}
         Try
             Dim vValidToken = Business.Modulo.ValidToken(radioRequest.token)
@@ -217,7 +217,7 @@ Partial Public Class Service
         Return vRet
     End Function
 
-    Function getParametersTask(parametersRequest As Business.cParametersRequest) As Business.cParametersResult
+    Function getParametersTask(parametersRequest As Business.cParametersRequest) As Business.cParametersResult Implements IService_API.getParametersTask
         Dim vRet As New Business.cParametersResult With {.code = -1, .d = "", .d1 = "", .d2 = ""}
         Dim vSourceID As String = ""
         Try
@@ -263,7 +263,7 @@ Partial Public Class Service
         Return vRet
     End Function
 
-    Function sendFCMGoogleTask(fcmGoogleRequest As Business.cFCMGoogleRequest) As Business.cFCMGoogleResult
+    Function sendFCMGoogleTask(fcmGoogleRequest As Business.cFCMGoogleRequest) As Business.cFCMGoogleResult Implements IService_API.sendFCMGoogleTask
         Dim vRet As New Business.cFCMGoogleResult With {.code = -1, .d = "", .d1 = "", .d2 = ""}
         If Not Business.Modulo.PUSH_NOTIFICATION_ACTIVE Then
             Return vRet
@@ -311,7 +311,7 @@ Partial Public Class Service
         Return vRet
     End Function
 
-    Function getEstimatedTimeTask(EstimatedTimeRequest As Business.cEstimatedTimeRequest) As Business.cEstimatedTimeResult
+    Function getEstimatedTimeTask(EstimatedTimeRequest As Business.cEstimatedTimeRequest) As Business.cEstimatedTimeResult Implements IService_API.getEstimatedTimeTask
         Dim vRet As New Business.cEstimatedTimeResult With {.code = -1, .message = "ERRO", .d = "", .d1 = "", .d2 = ""}
         Try
             With EstimatedTimeRequest

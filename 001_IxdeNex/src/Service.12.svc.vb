@@ -8,7 +8,7 @@ Imports GatewayApiClient
 Imports PagarmeApiSDKStandard.Models
 Imports System.Data.SqlClient
 Imports System.Net.Sockets
-Imports BELVIVIA.Core.DataAccess
+Imports DVO.Core.DataAccess
 Imports PagarmeApiSDKStandard.Utilities
 Imports System.Runtime.Remoting.Messaging
 Imports Microsoft.Data.SqlClient
@@ -109,29 +109,29 @@ Partial Public Class Service
     'Quarta Parte
     Public Async Function getInfoDispatchPool(sVTR As String, sCodCoopSS As String) As Task(Of Business.cCarsInfo)
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "getInfoDispatchPool", sVTR, sCodCoopSS, "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() AsCoop.getInfoDispatchPool(sVTR, sCodCoopSS))
+        Return Await Task.Factory.StartNew(Function() Me.getInfoDispatchPoolTask(sVTR, sCodCoopSS))
     End Function
 
     'Quinta Parte
     'Parametros [ID Tickes] - Retorno na [cCarsInfo]
     Public Async Function getInfoVtrPool(sTicketPool As Integer) As Task(Of Business.cCarsInfo)
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "getInfoVtrPool", CStr(sTicketPool), "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() AsCoop.getInfoVtrPool(sTicketPool))
+        Return Await Task.Factory.StartNew(Function() Me.getInfoVtrPoolTask(sTicketPool))
     End Function
 
     Public Async Function getLastOS(sToken As String, sCodCoopSS As String) As Task(Of cResponse)
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "getLastOS", sCodCoopSS, "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() AsCoop.getLastOS(sToken, sCodCoopSS))
+        Return Await Task.Factory.StartNew(Function() Me.getLastOSTask(sToken, sCodCoopSS))
     End Function
 
     Public Async Function setRemoveDispatch(sCorrida As String) As Task(Of Business.cResponse)
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "setRemoveDispatch", sCorrida, "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() AsCoop.setRemoveDispatch(sCorrida))
+        Return Await Task.Factory.StartNew(Function() Me.setRemoveDispatchTask(sCorrida))
     End Function
 
     Public Async Function getLastCorrida(sToken As String, sLastUpdateDate As String, sCodCoopSS As String) As Task(Of List(Of cCorridaSimple))
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "getLastCorrida", sLastUpdateDate, sCodCoopSS, "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() AsCoop.getLastCorrida(sToken, sLastUpdateDate, sCodCoopSS))
+        Return Await Task.Factory.StartNew(Function() Me.getLastCorridaTask(sToken, sLastUpdateDate, sCodCoopSS))
     End Function
 
     Public Async Function carListFake() As Task(Of Business.cResponse)

@@ -7,9 +7,9 @@ Imports Newtonsoft.Json
 Imports System.Xml.Serialization
 Imports System.Web.Script.Serialization
 Imports System.ServiceModel.Web
-Imports BELVIVIA.Core.DataAccess
+Imports DVO.Core.DataAccess
 Imports PagarmeApiSDKStandard
-Imports BELVIVIA.Core.DataAccess.Criteria
+Imports DVO.Core.DataAccess.Criteria
 Imports IxdeNex.Core
 Imports IxdeNex.Business.ControlUsers
 Imports IxdeNex.Business.Taxi_Core

@@ -51,7 +51,7 @@ Partial Public Class Service
         End If
     End Function
 
-    Public Function accountValidatePostTask(code As String, email As String) As cResponse
+    Public Function accountValidatePostTask(code As String, email As String) As cResponse Implements IService_API.accountValidatePostTask
         Dim objCliente As New cUser
         Dim ResultData As New cResponse
 
@@ -94,7 +94,7 @@ Partial Public Class Service
         End Try
     End Function
 
-    Public Function AccountValidateAndEditTask(accountValidateAndEditRequest As AccountValidateAndEditRequest) As cResponse
+    Public Function AccountValidateAndEditTask(accountValidateAndEditRequest As AccountValidateAndEditRequest) As cResponse Implements IService_API.AccountValidateAndEditTask
         Dim ResultData As New cResponse With {.C = -1, .D = "", .D1 = "", .D2 = "", .V = Nothing, .M = Nothing}
         Dim OKValidate = True
 
@@ -290,7 +290,7 @@ Partial Public Class Service
         LoginPostGenericTask = objInfo
     End Function
 
-    Public Function logoutSessionPostTask(sToken As String) As cResponse
+    Public Function logoutSessionPostTask(sToken As String) As cResponse Implements IService_API.logoutSessionPostTask
         Dim ResultData As New cResponse
         Try
 
@@ -308,7 +308,7 @@ Partial Public Class Service
 
     Public Function updateUserPostTask(Name As String, Email As String, Cellphone As String, Login As String, Address As String, AddressNumber As String, Province As String, City As String, State As String,
                                         ZipCode As String, Phone1 As String, Phone2 As String, DataBirth As String, CPF As String, RG As String,
-                                         CNH As String, MaritalStatus As String, Gender As String, CompanyID As String, sToken As String) As cResponse
+                                         CNH As String, MaritalStatus As String, Gender As String, CompanyID As String, sToken As String) As cResponse Implements IService_API.updateUserPostTask
 
         Dim ResultData As New cResponse
         Dim objCliente As New cUser
@@ -370,7 +370,7 @@ Partial Public Class Service
         updateUserPostTask = ResultData
     End Function
 
-    Public Function setDispatchStatusRenewTask(sCorridaID As String, sToken As String) As cResponse
+    Public Function setDispatchStatusRenewTask(sCorridaID As String, sToken As String) As cResponse Implements IService_API.setDispatchStatusRenewTask
 
         Dim objCorrida As New cCorrida(CInt(sCorridaID))
         Dim objCorridaTarget = GetCorridaTarget(objCorrida)
@@ -428,7 +428,7 @@ Partial Public Class Service
         setDispatchStatuRenewTaskRun = ResultData
     End Function
 
-    Public Function deleteUserPostTask(sToken As String) As cResponse
+    Public Function deleteUserPostTask(sToken As String) As cResponse Implements IService_API.deleteUserPostTask
 
         Dim ResultData As New cResponse
 

@@ -2,8 +2,8 @@ Imports IxdeNex.Business
 
 Partial Public Class Service
 
-    Public Function setFinallyDispatchTask(sCorridaID As Integer, sToken As String, price As Double, priceFull As Double, discount As Double, sLang As String) As cResponse
-        Dim DA As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+    Public Function setFinallyDispatchTask(sCorridaID As Integer, sToken As String, price As Double, priceFull As Double, discount As Double, sLang As String) As cResponse Implements IService_API.setFinallyDispatchTask
+        Dim DA As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
         Dim result As New cResponse
 
         Try
@@ -132,7 +132,7 @@ Partial Public Class Service
                                          sMotivoCancelamentoId As Integer,
                                          sLang As String,
                                          sTelephone As String,
-                                         sIdentifier As String) As cResponse
+                                         sIdentifier As String) As cResponse Implements IService_API.setCancelCorridaTask
 
         Dim result As New cResponse
         result.C = -1
@@ -188,7 +188,7 @@ Partial Public Class Service
 
 
         If isValid Then
-            Dim DA As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+            Dim DA As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
             Dim ListParam As New List(Of IDbDataParameter)
             Try
                 Dim p1 As IDbDataParameter = DA.CreateOutPutParam("@Ret", SqlDbType.Int, 0)
@@ -255,7 +255,7 @@ Partial Public Class Service
 
     Public Function setCancelCorridaInternal(sCorridaID As Integer, sToken As String, sStatus As String, sCodCoopSS As String) As cResponse
 
-        Dim DA As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim DA As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
         Dim result As New cResponse
 
         Try
@@ -330,7 +330,7 @@ Partial Public Class Service
 
 #Region "Geofence"
 
-    Public Function addAddressPostTask(userID As String, address As String, number As String, lat As String, lng As String, sToken As String) As cResponse
+    Public Function addAddressPostTask(userID As String, address As String, number As String, lat As String, lng As String, sToken As String) As cResponse Implements IService_API.addAddressPostTask
         Dim result As New cResponse
 
         Try
@@ -345,7 +345,7 @@ Partial Public Class Service
 
     End Function
 
-    Public Function deleteAddressPostTask(userID As String, addressID As String, sToken As String) As cResponse
+    Public Function deleteAddressPostTask(userID As String, addressID As String, sToken As String) As cResponse Implements IService_API.deleteAddressPostTask
         Dim result As New cResponse
 
         Try

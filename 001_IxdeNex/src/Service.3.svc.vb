@@ -15,7 +15,7 @@ Partial Public Class Service
             soffType = "0"
         End If
 
-        Dim oDa As New BELVIVIA.Core.DataAccess.DataAccess(Business.Modulo.TXONSQLConnection)
+        Dim oDa As New DVO.Core.DataAccess.DataAccess(Business.Modulo.TXONSQLConnection)
         Dim oComm As New Business.Common
         Dim sb As New System.Text.StringBuilder
         Dim ret As New cResponse

@@ -9,7 +9,7 @@ Imports PagarmeApiSDK.Standard
 
 Partial Public Class Service
     Implements IService_API
-    Public Function setCredicardPaymentTask(ByVal sToken As String, ByVal sCorridaID As String, ByVal sUserCardIDentifier As String, ByVal sValue As String, ByVal sForcePayment As Integer, ByVal sLatitude As Double, ByVal sLongitude As Double, ByVal sCPF As String) As cResponse
+    Public Function setCredicardPaymentTask(ByVal sToken As String, ByVal sCorridaID As String, ByVal sUserCardIDentifier As String, ByVal sValue As String, ByVal sForcePayment As Integer, ByVal sLatitude As Double, ByVal sLongitude As Double, ByVal sCPF As String) As cResponse Implements IService_API.setCredicardPaymentTask
         Dim vReturn As New cResponse With {.C = -1, .D = "", .D1 = "", .D2 = ""}
         Dim _LockThread As Boolean = False
         If Not LockCorridaIDList.Contains(sCorridaID) Then
@@ -229,7 +229,7 @@ Partial Public Class Service
         End If
         Return vReturn
     End Function
-    Public Function setCredicardTask(ByVal credicardRequest As cCredicardRequest) As cEStoneResult
+    Public Function setCredicardTask(ByVal credicardRequest As cCredicardRequest) As cEStoneResult Implements IService_API.setCredicardTask
         Dim vReturn As New cEStoneResult With {.code = -1, .message = "", .d = "", .d1 = "", .d2 = ""}
         Try
             Dim vUser As New cUser(credicardRequest.token, True)
@@ -349,7 +349,7 @@ Partial Public Class Service
         Return vReturn
     End Function
 
-    Public Function setRemoveCredicardTask(ByVal removeCredicardRequest As cRemoveCredicardRequest) As cEStoneResult
+    Public Function setRemoveCredicardTask(ByVal removeCredicardRequest As cRemoveCredicardRequest) As cEStoneResult Implements IService_API.setRemoveCredicardTask
         Dim vReturn As New cEStoneResult With {.code = -1, .message = "Erro ao remover cartão.", .eStoneCard = Nothing, .d = "Erro ao remover cartão.", .d1 = "Error removing card.", .d2 = "Error al quitar la tarjeta."}
         Try
             Dim vUser As New cUser(removeCredicardRequest.token)
@@ -381,7 +381,7 @@ Partial Public Class Service
         Return vReturn
     End Function
 
-    Public Function setChangeCredicardTask(ChangeCredicardRequest As cChangeCredicardRequest) As cEStoneResult
+    Public Function setChangeCredicardTask(ChangeCredicardRequest As cChangeCredicardRequest) As cEStoneResult Implements IService_API.setChangeCredicardTask
         Dim vReturn As New cEStoneResult With {.code = -1, .message = "Erro ao atualizar o cartão.", .eStoneCard = Nothing, .d = "Erro ao atualizar o cartão.", .d1 = "Error updating card.", .d2 = "Error al actualizar la tarjeta."}
         Try
             Dim vUser As New cUser(ChangeCredicardRequest.token)

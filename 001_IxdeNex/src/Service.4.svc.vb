@@ -11,7 +11,7 @@ Partial Public Class Service
         ' Order of checks and their codes: -7 voucher without company, 20 maintenance, -1 token,
         ' -6 payment, -4 company, -2 insert, -5 dispatch. C = 1 with V holding the ride id means
         ' dispatched. The company check runs before the token is validated.
-        Dim objDB As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim objDB As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
         Dim objResult As New cResponse
         Dim objSQLparam As IDbDataParameter
         Dim objSQLparam2 As IDbDataParameter

@@ -10,7 +10,7 @@ Imports IxdeNex.Business
 Partial Public Class Service
     Implements IxdeNex.IService_API
 
-    Public Function getCredicardListTask(CredicardListRequest As cCredicardListRequest) As cCredicardListResult
+    Public Function getCredicardListTask(CredicardListRequest As cCredicardListRequest) As cCredicardListResult Implements IService_API.getCredicardListTask
         Dim list As New cCredicardListResult
         list.code = -1
         list.d = ""
@@ -45,7 +45,7 @@ Partial Public Class Service
         Return list
     End Function
 
-    Public Function getFormaPgtoListTask(FormaPgtoListRequest As cFormaPgtoListRequest) As cFormaPgtoListResult
+    Public Function getFormaPgtoListTask(FormaPgtoListRequest As cFormaPgtoListRequest) As cFormaPgtoListResult Implements IService_API.getFormaPgtoListTask
         Dim list As New cFormaPgtoListResult
         list.code = -1
         list.d = ""
@@ -95,7 +95,7 @@ Partial Public Class Service
         Return list
     End Function
 
-    Public Function SendLocationToEmailTask(LocationToEmailRequest As cLocationToEmailRequest) As cLocationToEmailResult
+    Public Function SendLocationToEmailTask(LocationToEmailRequest As cLocationToEmailRequest) As cLocationToEmailResult Implements IService_API.SendLocationToEmailTask
         Dim retorno As New cLocationToEmailResult
 
         Try
@@ -151,7 +151,7 @@ Partial Public Class Service
         Return retorno
     End Function
 
-    Public Function SetCoopInfoTask(coopInfo As SetCoopInfoRequest) As DefaultResponse(Of Boolean)
+    Public Function SetCoopInfoTask(coopInfo As SetCoopInfoRequest) As DefaultResponse(Of Boolean) Implements IService_API.SetCoopInfoTask
         Dim oDB As New DataAccess(False)
         Dim lst As New List(Of IDbDataParameter)
         Dim outPutList As New List(Of Object)
@@ -167,7 +167,7 @@ Partial Public Class Service
         Return output
     End Function
 
-    Public Function SetLogInfoTask(logInfo As SetLogRequest) As DefaultResponse(Of Boolean)
+    Public Function SetLogInfoTask(logInfo As SetLogRequest) As DefaultResponse(Of Boolean) Implements IService_API.SetLogInfoTask
         Dim oDB As New DataAccess(False)
         Dim lst As New List(Of IDbDataParameter)
         Dim outPutList As New List(Of Object)
@@ -185,7 +185,7 @@ Partial Public Class Service
         Return output
     End Function
 
-    Public Function GetListCompanyCCTask(CodGarnevio As String, Code As String, NameCC As String) As syroLor.Service.cCompanyCCList
+    Public Function GetListCompanyCCTask(CodGarnevio As String, Code As String, NameCC As String) As syroLor.Service.cCompanyCCList Implements IService_API.GetListCompanyCCTask
         Dim oLandavio As syroLor.Service.ServiceClient = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 15)
         Dim rnd As New Random
         Dim result As New syroLor.Service.cCompanyCCList
@@ -198,7 +198,7 @@ Partial Public Class Service
         End Try
         Return result
     End Function
-    Public Function GetListCompanyCCContractTask(CodGarnevio As String, Code As String, NameCC As String, NameCCContract As String) As syroLor.Service.cCompanyCCContractList
+    Public Function GetListCompanyCCContractTask(CodGarnevio As String, Code As String, NameCC As String, NameCCContract As String) As syroLor.Service.cCompanyCCContractList Implements IService_API.GetListCompanyCCContractTask
         Dim oLandavio As syroLor.Service.ServiceClient = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 15)
         Dim rnd As New Random
         Dim result As New syroLor.Service.cCompanyCCContractList
@@ -211,7 +211,7 @@ Partial Public Class Service
         Return result
     End Function
 
-    Public Function SetDispatchWebTask(dispatchWebRequest As SetDispatchWebRequest) As SetDispatchWebResponse
+    Public Function SetDispatchWebTask(dispatchWebRequest As SetDispatchWebRequest) As SetDispatchWebResponse Implements IService_API.SetDispatchWebTask
         Dim response As New SetDispatchWebResponse() With {
             .ReturnCode = 500
         }
@@ -248,7 +248,7 @@ Partial Public Class Service
         Return response
     End Function
 
-    Public Function GetInfoDispatchWebTask(Token As String, AppUID As String, CorridaId As Integer, Identifier As String, LocalCode As String) As InfoDispatchWebResponse
+    Public Function GetInfoDispatchWebTask(Token As String, AppUID As String, CorridaId As Integer, Identifier As String, LocalCode As String) As InfoDispatchWebResponse Implements IService_API.GetInfoDispatchWebTask
         Dim response = New InfoDispatchWebResponse() With {
             .ReturnCode = 500
         }
@@ -336,7 +336,7 @@ Partial Public Class Service
         Return response
     End Function
 
-    Public Function SetCancelDispatchWebTask(corridaID As Integer, token As String, AppUID As String, isError As Boolean, motivoCancelamentoId As Integer, lang As String, telephone As String, identifier As String, localCode As String) As CancelDispatchWebResponse
+    Public Function SetCancelDispatchWebTask(corridaID As Integer, token As String, AppUID As String, isError As Boolean, motivoCancelamentoId As Integer, lang As String, telephone As String, identifier As String, localCode As String) As CancelDispatchWebResponse Implements IService_API.SetCancelDispatchWebTask
         Dim response = New CancelDispatchWebResponse() With {
                 .ReturnCode = 500
             }
@@ -374,7 +374,7 @@ Partial Public Class Service
         Return response
     End Function
 
-    Public Function GetSyroLorDiscountAllowedTask(discountAllowedRequest As GetSyroLorDiscountAllowedRequest) As GetSyroLorDiscountAllowedRequestResponse
+    Public Function GetSyroLorDiscountAllowedTask(discountAllowedRequest As GetSyroLorDiscountAllowedRequest) As GetSyroLorDiscountAllowedRequestResponse Implements IService_API.GetSyroLorDiscountAllowedTask
         Dim response As New GetSyroLorDiscountAllowedRequestResponse() With {
                 .returnCode = 500,
                 .description = "",
@@ -399,7 +399,7 @@ Partial Public Class Service
         Return response
     End Function
 
-    Public Function GetSmartbotFormaPgtoListTask(smartbotFormaPgtoListRequest As GetSmartbotFormaPgtoListRequest) As GetSmartbotFormaPgtoListResponse
+    Public Function GetSmartbotFormaPgtoListTask(smartbotFormaPgtoListRequest As GetSmartbotFormaPgtoListRequest) As GetSmartbotFormaPgtoListResponse Implements IService_API.GetSmartbotFormaPgtoListTask
         Dim response As New GetSmartbotFormaPgtoListResponse() With {
             .returnCode = 500,
             .description = ""

@@ -25,7 +25,7 @@ Partial Public Class Service
         ' An exception thrown in the lambda comes back through Await to the caller. The monitor
         ' entry has already been sent by then.
         Return Await Task.Factory.StartNew(Function()
-                                               Return New Business.Veiculo().BuscarVeiculosNoPerimetro(sLat, sLng, sCodCoopSS, sCarType, sMaxCars)
+                                               Return Me.getVtrsPerimeterTask(sLat, sLng, sCodCoopSS, sCarType, sMaxCars)
                                            End Function)
 
     End Function
@@ -35,7 +35,7 @@ Partial Public Class Service
         Business.Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "setUpdateDeviceToken", sDeviceToken, CStr(sSO))
 
         Return Await Task.Factory.StartNew(Function()
-                                               Return New Business.Usuario().setUpdateDeviceToken(sToken, sDeviceToken, sSO)
+                                               Return Me.setUpdateDeviceTokenTask(sToken, sDeviceToken, sSO)
                                            End Function)
     End Function
 
@@ -46,7 +46,7 @@ Partial Public Class Service
 
 
         Return Await Task.Factory.StartNew(Function()
-                                               Return New Business.Usuario().setValidateUserUpdate(sToken, sCode)
+                                               Return Me.setValidateUserUpdateTask(sToken, sCode)
                                            End Function)
     End Function
     Public Async Function setUserProfileUpdate(userProfileUpdateRequest As Business.UserProfileUpdateRequest) As Task(Of Business.cResponse) Implements IService_API.setUserProfileUpdate
@@ -56,7 +56,7 @@ Partial Public Class Service
         Business.Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "SetUserProfileUpdate", userProfileUpdateRequest.Name, userProfileUpdateRequest.Cellphone)
 
         Return Await Task.Factory.StartNew(Function()
-                                               Return New Business.Usuario().setUserProfileUpdate(userProfileUpdateRequest)
+                                               Return Me.setUserProfileUpdateTask(userProfileUpdateRequest)
                                            End Function)
     End Function
     Public Async Function setUserUpdate(sToken As String, sName As String, sCellphone As String) As Task(Of Business.cResponse) Implements IService_API.setUserUpdate
@@ -70,7 +70,7 @@ Partial Public Class Service
         Business.Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "setUserUpdate", sName, sCellphone)
 
         Return Await Task.Factory.StartNew(Function()
-                                               Return New Business.Usuario().setUserUpdate(sToken, sName, sCellphone)
+                                               Return Me.setUserUpdateTask(sToken, sName, sCellphone)
                                            End Function)
     End Function
 
@@ -79,7 +79,7 @@ Partial Public Class Service
         Business.Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "getPendencia", sCodCoopSS)
 
         Return Await Task.Factory.StartNew(Function()
-                                               Return New Business.Usuario().getPendencia(sCodCoopSS)
+                                               Return Me.getPendenciaTask(sCodCoopSS)
                                            End Function)
     End Function
     Public Async Function getListPendencia(sCodCoopSS As String, sTipo As Integer) As Task(Of Business.cResponsePend) Implements IService_API.getListPendencia
@@ -87,7 +87,7 @@ Partial Public Class Service
         Business.Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "getListPendencia", sCodCoopSS, CStr(sTipo))
 
         Return Await Task.Factory.StartNew(Function()
-                                               Return New Business.Usuario().getListPendencia(sCodCoopSS, sTipo)
+                                               Return Me.getListPendenciaTask(sCodCoopSS, sTipo)
                                            End Function)
     End Function
 
@@ -98,7 +98,7 @@ Partial Public Class Service
         Business.Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "GetUserTempInfo", CStr(StartMinuteInterval), CStr(EndMinuteInterval))
 
         Return Await Task.Factory.StartNew(Function()
-                                               Return New Business.Usuario().GetUserTempInfo(StartMinuteInterval, EndMinuteInterval)
+                                               Return Me.GetUserTempInfoTask(StartMinuteInterval, EndMinuteInterval)
                                            End Function)
     End Function
 

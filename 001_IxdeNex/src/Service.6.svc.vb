@@ -18,7 +18,7 @@ Imports IxdeNex.Business.Common.FixErrors
 Imports IxdeNex.Business.Common.cFTP
 Imports IxdeNex.Business.Modulo
 
-Imports BELVIVIA.Core.DataAccess
+Imports DVO.Core.DataAccess
 
 Imports GatewayApiClient
 Imports System.Math

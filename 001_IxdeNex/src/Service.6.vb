@@ -27,7 +27,7 @@ Partial Public Class Service
         ' unused slots get empty strings.
         ACTION_MONITOR_SEND(OperationContext.Current, "loginPostIOS", strLogin, sCodigoSS, sVersao, "", "", "", "", "", "", "")
 
-        Return Await Task.Factory.StartNew(Function() loginWithName(strLogin, sCodigoSS, sVersao))
+        Return Await Task.Factory.StartNew(Function() LoginPostGenericTask(strLogin, sCodigoSS, sVersao, Modulo.DeviceType.IOS))
 
     End Function
 
@@ -36,14 +36,14 @@ Partial Public Class Service
     ''' </summary>
     Public Async Function GetKeyStatus(key As String) As Task(Of String) Implements IService_API.GetKeyStatus
 
-        Return Await Task.Factory.StartNew(Function() loadSettings(key))
+        Return Await Task.Factory.StartNew(Function() GetKeyStatusTask(key))
 
     End Function
 
     Public Async Function logoutSessionPost(sToken As String) As Task(Of cResponse) Implements IService_API.logoutSessionPost
 
         ACTION_MONITOR_SEND(OperationContext.Current, "logoutSessionPost", sToken, "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() logoutSession(sToken))
+        Return Await Task.Factory.StartNew(Function() logoutSessionPostTask(sToken))
 
     End Function
 
@@ -56,7 +56,7 @@ Partial Public Class Service
         ' Only seven of the twenty fields go to the monitor, in this order, with State ahead of
         ' City.
         ACTION_MONITOR_SEND(OperationContext.Current, "updateUserPost", Name, Email, Cellphone, Login, Address, State, City, "", "", "")
-        Return Await Task.Factory.StartNew(Function() updateUser(Name, Email, Cellphone, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2,
+        Return Await Task.Factory.StartNew(Function() updateUserPostTask(Name, Email, Cellphone, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2,
                                                                  DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, sToken))
 
     End Function
@@ -64,14 +64,14 @@ Partial Public Class Service
     Public Async Function setDispatchStatusRenew(sCorridaID As String, sToken As String) As Task(Of cResponse) Implements IService_API.setDispatchStatusRenew
 
         ACTION_MONITOR_SEND(OperationContext.Current, "setDispatchStatusRenew", sCorridaID, "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() renewDispatchStatus(sCorridaID, sToken))
+        Return Await Task.Factory.StartNew(Function() setDispatchStatusRenewTask(sCorridaID, sToken))
 
     End Function
 
     Public Async Function deleteUserPost(sToken As String) As Task(Of cResponse) Implements IService_API.deleteUserPost
 
         ACTION_MONITOR_SEND(OperationContext.Current, "deleteUserPost", sToken, "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() deleteUser(sToken))
+        Return Await Task.Factory.StartNew(Function() deleteUserPostTask(sToken))
 
     End Function
 
@@ -79,7 +79,7 @@ Partial Public Class Service
 
         ' The integer ride ID is turned into text for the string slot, so 42 becomes "42".
         ACTION_MONITOR_SEND(OperationContext.Current, "setFinallyDispatch", CStr(sCorridaID), "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() finallyDispatch(sCorridaID, sToken, price, priceFull, discount, sLang))
+        Return Await Task.Factory.StartNew(Function() setFinallyDispatchTask(sCorridaID, sToken, price, priceFull, discount, sLang))
 
     End Function
 
@@ -97,7 +97,7 @@ Partial Public Class Service
 
         ' This is logged as "setCancelCorrida", not under the operation's own name.
         ACTION_MONITOR_SEND(OperationContext.Current, "setCancelCorrida", CStr(sCorridaID), "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() cancelDispatch(sCorridaID, sToken, isError, sMotivoCancelamentoId, sLang, sTelephone))
+        Return Await Task.Factory.StartNew(Function() setCancelCorridaTask(sCorridaID, sToken, isError, sMotivoCancelamentoId, sLang, sTelephone, ""))
 
     End Function
 

@@ -13,9 +13,9 @@ Partial Public Class Service
         ' This flag picks one of two access-code routines. Both run on the thread pool and give
         ' the same cResponse type.
         If Modulo.RESETACTIVATECODE_LASTSENDINTEVAL_ACTIVE Then
-            Return Await Task.Factory.StartNew(Function() ws_getNewAccessCode(sEmail))
+            Return Await Task.Factory.StartNew(Function() getNewAcessCode_LastSendIntevalTask(sEmail))
         Else
-            Return Await Task.Factory.StartNew(Of cResponse)(Function() detail_ws_getNewAccessCode(sEmail))
+            Return Await Task.Factory.StartNew(Of cResponse)(Function() getNewAcessCodeTask(sEmail))
         End If
     End Function
 
@@ -51,7 +51,7 @@ Partial Public Class Service
 
     Public Async Function setDispatchTripulado(sCorridaID As Integer, sToken As String) As Task(Of cResponse) Implements IService_API.setDispatchTripulado
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "setTripulado", CStr(sCorridaID), "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() detail_ws_setDispatchTripulado(sCorridaID, sToken))
+        Return Await Task.Factory.StartNew(Function() setTripuladoTask(sCorridaID, sToken))
 
     End Function
 
@@ -59,13 +59,13 @@ Partial Public Class Service
         ' The token and message id are not sent to the monitor, only the app versions and the
         ' cooperative code.
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "getInfoLastDispatch", sVersionAndroid, sVersionIOS, sCodCoopSS, "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() ws_getInfoLastDispatch(sToken, sVersionAndroid, sVersionIOS, sCodCoopSS, sMensagemId))
+        Return Await Task.Factory.StartNew(Function() getInfoLastDispatchTask(sToken, sVersionAndroid, sVersionIOS, sCodCoopSS, sMensagemId))
 
     End Function
 
     Public Async Function getInfoDispatch(sCorridaID As String, sToken As String, sVersionAndroid As String, sVersionIOS As String, sMensagemId As String) As Task(Of cCorrida) Implements IService_API.getInfoDispatch
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "getInfoDispatch", sCorridaID, sVersionAndroid, sVersionIOS, sMensagemId, "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Function() ws_getInfoDispatch(sCorridaID, sToken, sVersionAndroid, sVersionIOS, sMensagemId))
+        Return Await Task.Factory.StartNew(Function() getInfoDispatchTask(sCorridaID, sToken, sVersionAndroid, sVersionIOS, sMensagemId, False, False))
 
     End Function
 
@@ -74,7 +74,7 @@ Partial Public Class Service
     Public Async Function Homolog(ResourceKey As String) As Task(Of String) Implements IService_API.Homolog
         ' ResourceKey is not logged, so every Homolog call logs the same entry.
         Modulo.ACTION_MONITOR_SEND(System.ServiceModel.OperationContext.Current, "Homolog", "", "", "", "", "", "", "", "", "", "")
-        Return Await Task.Factory.StartNew(Of String)(Function() Modulo.txtHomolog(ResourceKey))
+        Return Await Task.Factory.StartNew(Of String)(Function() Me.HomologTask(ResourceKey))
     End Function
 
 End Class

@@ -1,8 +1,8 @@
 Imports System.Web.Script.Serialization
-Imports BELVIVIA.Core.DataAccess.DataAccess
-Imports BELVIVIA.Core.DataAccess.ADODB
+Imports DVO.Core.DataAccess.DataAccess
+Imports DVO.Core.DataAccess.ADODB
 Imports IxdeNex.Business
-Imports BELVIVIA.Core.DataAccess.DataAccess.DataAccessStatus
+Imports DVO.Core.DataAccess.DataAccess.DataAccessStatus
 Imports Microsoft.Data.SqlClient
 
 Partial Public Class Service
@@ -60,7 +60,7 @@ Partial Public Class Service
     End Function
 
     Public Function setInsertListFavoritsTask(sListFavorits As cListFavoritos, sToken As String) As cResponse
-        Dim svc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim svc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
 
         Dim sRet As New cResponse
 
@@ -156,7 +156,7 @@ Partial Public Class Service
     End Function
 
     Public Function getBusinessNameTask(ByVal sCode As String, ByVal sCodCoopSS As String, sLatitude As String, sLongitude As String) As cSimpleBusiness
-        Dim svc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim svc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
 
         Dim pI_Value As New List(Of IDbDataParameter)
         Dim lI_Value As New List(Of Object)
@@ -235,7 +235,7 @@ Partial Public Class Service
     End Function
 
     Public Function getListBusinessNameWithSS(ByVal sFilter As String, ByVal sCodCoopSS As String) As List(Of cSimpleBusiness)
-        Dim svc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim svc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
 
         Dim oBsList As New List(Of cSimpleBusiness)
 
@@ -257,7 +257,7 @@ Partial Public Class Service
     End Function
 
     Public Function getListBusinessNameTask(ByVal sFilter As String, ByVal sCodCoopSS As String, sLatitude As String, sLongitude As String) As List(Of cSimpleBusiness)
-        Dim svc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim svc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
 
         Dim pI_Value As New List(Of IDbDataParameter)
         Dim lI_Value As New List(Of Object)
@@ -379,7 +379,7 @@ Partial Public Class Service
     End Function
 
     Public Function setUpdateDeviceTokenTask(sToken As String, sDeviceToken As String, sSO As Integer) As Boolean
-        Dim svc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim svc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
 
         Dim tI_Values As New List(Of IDbDataParameter)
         Try

@@ -17,7 +17,7 @@ Partial Public Class Service
         ' The work runs on a thread-pool task, and its result is awaited before it goes back to
         ' the caller.
         Return Await Task.Factory.StartNew(Of String)(Function()
-
+                                                          Return Me.GetStartupParametersTask(sToken, sCodGarnevio)
                                                       End Function)
     End Function
 
@@ -36,7 +36,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "getCorridaIdInfo", CStr(sCorridaID), CStr(sOriginOS), "", "", "", "", "", "", "", "")
 
         Return Await Task.Factory.StartNew(Of cResponseCorridaIdInfo)(Function()
-
+                                                                          Return Me.getCorridaIdInfoTask(sCorridaID, sOriginOS)
                                                                       End Function)
     End Function
 
@@ -49,7 +49,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "updateUser", CStr(If(nUser IsNot Nothing, nUser.Email, "")), "", "", "", "", "", "", "", "", "")
 
         Return Await Task.Factory.StartNew(Of Integer)(Function()
-
+                                                           Return Me.updateUserTask(nUser)
                                                        End Function)
     End Function
 #End Region
@@ -61,7 +61,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "getAreaInfo", vCodGarnevio, CStr(vLat), CStr(vLng), "", "", "", "", "", "", "")
 
         Return Await Task.Factory.StartNew(Of syroLor.Service.AreaInfoResult)(Function()
-
+                                                                               Return Me.getAreaInfoTask(vToken, vCodGarnevio, vLat, vLng, vArea)
                                                                            End Function)
     End Function
 
@@ -97,7 +97,7 @@ Partial Public Class Service
 
 
         Return Await Task.Factory.StartNew(Of cResponseUploadProfile)(Function()
-
+                                                                          Return Me.uploadSmartcoopProfileTask(uploadProfileRequest)
                                                                       End Function)
     End Function
 
@@ -120,7 +120,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "GetCalculoCorrida", sCodGarnevio, "", "", "", "", "", "", "", "", "")
 
         Return Await Task.Factory.StartNew(Of cResponseCalculoCorrida)(Function()
-
+                                                                           Return Me.GetCalculoCorridaTask(sAuthentication, sCodGarnevio)
                                                                        End Function)
     End Function
 
@@ -132,7 +132,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "getRadioList", radioListRequest.token, "", "", "", "", "", "", "", "", "")
 
         Return Await Task.Factory.StartNew(Of cRadioListResult)(Function()
-
+                                                                    Return Me.getRadioListTask(radioListRequest)
                                                                 End Function)
     End Function
 #End Region
@@ -144,7 +144,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "setRadio", radioRequest.radioId, CStr(radioRequest.corridaId), "", "", "", "", "", "", "", "")
 
         Return Await Task.Factory.StartNew(Of cRadioResult)(Function()
-
+                                                                Return Me.setRadioTask(radioRequest)
                                                             End Function)
     End Function
 #End Region

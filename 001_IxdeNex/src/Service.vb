@@ -2,7 +2,7 @@
 Imports System.ServiceModel
 Imports System.ServiceModel.Web
 Imports IxdeNex.Business
-Imports BELVIVIA.Core.DataAccess
+Imports DVO.Core.DataAccess
 Imports System.IO
 Imports System.Security.Cryptography
 Imports PagarmeApiSDKStandard
@@ -16,7 +16,7 @@ Partial Public Class Service
     Public Function F2Task() As Boolean
         Return True
     End Function
-    Public Function GetKeyStatusTask(key As String) As String
+    Public Function GetKeyStatusTask(key As String) As String Implements IService_API.GetKeyStatusTask
         Dim Response As String = "NotFound"
         Try
             Response = RSKeysBalance.GetKeyStatus(key)
@@ -79,7 +79,7 @@ Partial Public Class Service
         End Try
         Return Response
     End Function
-    Public Function updateUserTask(nUser As cUser) As Integer
+    Public Function updateUserTask(nUser As cUser) As Integer Implements IService_API.updateUserTask
         Dim User As New cUser
         Dim Response As Integer = nUser.Update
         If Response <> 0 Then
@@ -90,7 +90,7 @@ Partial Public Class Service
         Return Response
     End Function
 
-    Public Function deleteUserTask(nID As Integer) As Integer
+    Public Function deleteUserTask(nID As Integer) As Integer Implements IService_API.deleteUserTask
         Dim Response As Integer
         Dim User As New cUser
         Try
@@ -101,7 +101,7 @@ Partial Public Class Service
         End Try
         Return Response
     End Function
-    Public Function accountValidateTask(code As String, email As String) As Integer
+    Public Function accountValidateTask(code As String, email As String) As Integer Implements IService_API.accountValidateTask
         Dim Response As Integer
         Dim User As New cUser
         Try
@@ -114,7 +114,7 @@ Partial Public Class Service
         Return Response
     End Function
     'Novo login.
-    Public Function newLoginTask(nDataLogin As String) As Integer
+    Public Function newLoginTask(nDataLogin As String) As Integer Implements IService_API.newLoginTask
         Dim Response As Integer
         Try
             Response = 0
@@ -124,7 +124,7 @@ Partial Public Class Service
         End Try
         Return Response
     End Function
-    Public Function RecoveryUserPasswordTask(email As String) As Integer
+    Public Function RecoveryUserPasswordTask(email As String) As Integer Implements IService_API.RecoveryUserPasswordTask
         Dim Response As Integer = -1
         Try
             Dim User As New cUser
@@ -152,7 +152,7 @@ Partial Public Class Service
         End Try
         Return Response
     End Function
-    Public Function ResetUserPasswordTask(Code As String, Password As String) As Integer
+    Public Function ResetUserPasswordTask(Code As String, Password As String) As Integer Implements IService_API.ResetUserPasswordTask
         Dim Response As Integer
         Try
             Dim User As New cUser
@@ -162,7 +162,7 @@ Partial Public Class Service
         End Try
         Return Response
     End Function
-    Public Function ReSendActivateCodeTask(Email As String) As Integer
+    Public Function ReSendActivateCodeTask(Email As String) As Integer Implements IService_API.ReSendActivateCodeTask
         Dim Response As Integer
         Dim User As New cUser
         Try
@@ -196,7 +196,7 @@ Partial Public Class Service
         End Try
         Return res
     End Function
-    Public Function sendSMSClientTask(sCorridaID As Integer, sMsg As String, sTipoMsg As Integer) As Integer
+    Public Function sendSMSClientTask(sCorridaID As Integer, sMsg As String, sTipoMsg As Integer) As Integer Implements IService_API.sendSMSClientTask
         Dim cc As New cCorrida(sCorridaID)
         Try
             Dim mMsg As String
@@ -226,7 +226,7 @@ Partial Public Class Service
         End Try
         Return 0
     End Function
-    Public Function selectInfoSyrolorTask(sDataIni As String, sDataFim As String, sCoop As String, sVtr As String, sTipo As String) As DataSet
+    Public Function selectInfoSyrolorTask(sDataIni As String, sDataFim As String, sCoop As String, sVtr As String, sTipo As String) As DataSet Implements IService_API.selectInfoSyrolorTask
         Dim da As New DataAccess(TXONSQLConnection)
         Dim xStatus As New List(Of Object)
         Dim BasicResponse As New cResponse
@@ -353,7 +353,7 @@ Partial Public Class Service
         DoWorkTask = "OK"
     End Function
     'Novo cadastro.
-    Public Function newUserPostTask(Name As String, Email As String, Cellphone As String, Password As String, FacebookID As String, Login As String, Optional Address As String = "", Optional AddressNumber As String = "", Optional Province As String = "", Optional City As String = "", Optional State As String = "", Optional ZipCode As String = "", Optional Phone1 As String = "", Optional Phone2 As String = "", Optional DataBirth As String = "", Optional CPF As String = "", Optional RG As String = "", Optional CNH As String = "", Optional MaritalStatus As String = "", Optional Gender As String = "", Optional CompanyID As String = "", Optional SystemOP As Integer = 0) As cResponse
+    Public Function newUserPostTask(Name As String, Email As String, Cellphone As String, Password As String, FacebookID As String, Login As String, Optional Address As String = "", Optional AddressNumber As String = "", Optional Province As String = "", Optional City As String = "", Optional State As String = "", Optional ZipCode As String = "", Optional Phone1 As String = "", Optional Phone2 As String = "", Optional DataBirth As String = "", Optional CPF As String = "", Optional RG As String = "", Optional CNH As String = "", Optional MaritalStatus As String = "", Optional Gender As String = "", Optional CompanyID As String = "", Optional SystemOP As Integer = 0) As cResponse Implements IService_API.newUserPostTask
         Dim BasicResponse As New cResponse
         Dim Response As Integer
         Dim User As New cUser

@@ -20,7 +20,7 @@ Partial Public Class Service : Implements IService_API
         ' taken before any thread switch.
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "setSendSMSDispatch", sCorridaID)
 
-        Return Await Task.Factory.StartNew(Function() __ServiceImplementation.setSendSMSDispatch(sCorridaID))
+        Return Await Task.Factory.StartNew(Function() Me.setSendSMSDispatchTask(sCorridaID))
 
     End Function
 
@@ -31,7 +31,7 @@ Partial Public Class Service : Implements IService_API
 
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "setInsertFavorits", sTitle, sAddress, sAddress_Number, sNeighborhood, sCity, sState, sLat, sLng)
 
-        Return Await Task.Factory.StartNew(Function() __ServiceImplementation.setInsertFavorits(sTitle,
+        Return Await Task.Factory.StartNew(Function() Me.setInsertFavoritsTask(sTitle,
                                                                                          sAddress,
                                                                                          sAddress_Number,
                                                                                          sNeighborhood,
@@ -49,7 +49,7 @@ Partial Public Class Service : Implements IService_API
         ' Only the favourite list is logged. The token is not.
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "setDeleteFavorits", sFavoritList)
 
-        Return Await Task.Factory.StartNew(Function() __ServiceImplementation.setDeleteFavorits(sFavoritList, sToken))
+        Return Await Task.Factory.StartNew(Function() Me.setDeleteFavoritsTask(sFavoritList, sToken))
 
     End Function
 
@@ -59,7 +59,7 @@ Partial Public Class Service : Implements IService_API
         ' gets the original integers.
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "sendSMSClientPost", CStr(sCorridaID), sMsg, CStr(sTipoMsg))
 
-        Return Await Task.Factory.StartNew(Function() __ServiceImplementation.sendSMSClientPost(sCorridaID,
+        Return Await Task.Factory.StartNew(Function() Me.sendSMSClientPostTask(sCorridaID,
                                                                                          sMsg,
                                                                                          sTipoMsg))
 
@@ -70,7 +70,7 @@ Partial Public Class Service : Implements IService_API
         ' Only the operation name is logged. The list and the token are not.
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "setInsertListFavorits")
 
-        Return Await Task.Factory.StartNew(Function() __ServiceImplementation.setInsertListFavorits(sListFavorits, sToken))
+        Return Await Task.Factory.StartNew(Function() Me.setInsertListFavoritsTask(sListFavorits, sToken))
 
     End Function
 
@@ -80,7 +80,7 @@ Partial Public Class Service : Implements IService_API
         ' getListBusinessName.
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "getBusinessName", sCode, sCodCoopSS)
 
-        Return Await Task.Factory.StartNew(Function() __ServiceImplementation.getBusinessName(sCode, sCodCoopSS, sLatitude, sLongitude))
+        Return Await Task.Factory.StartNew(Function() Me.getBusinessNameTask(sCode, sCodCoopSS, sLatitude, sLongitude))
 
     End Function
 
@@ -89,7 +89,7 @@ Partial Public Class Service : Implements IService_API
     ''' </summary>
     Public Async Function AppPath() As Task(Of String) Implements IService_API.AppPath
 
-        Return Await Task.Factory.StartNew(Function() __ServiceImplementation.AppPath())
+        Return Await Task.Factory.StartNew(Function() Me.AppPathTask())
 
     End Function
 
@@ -97,7 +97,7 @@ Partial Public Class Service : Implements IService_API
 
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "getListBusinessName", sFilter, sCodCoopSS)
 
-        Return Await Task.Factory.StartNew(Function() __ServiceImplementation.getListBusinessName(sFilter, sCodCoopSS, sLatitude, sLongitude))
+        Return Await Task.Factory.StartNew(Function() Me.getListBusinessNameTask(sFilter, sCodCoopSS, sLatitude, sLongitude))
 
     End Function
 

@@ -1,11 +1,12 @@
-Public Class ObjectExtensionMethods
+Public Module ObjectExtensionMethods
 
     ''' <summary>
     ''' Copies each parent property onto the first property of self with the same name and exactly
     ''' the same type. Properties without a match are left as they were, and a Nothing parent leaves
     ''' self unchanged.
     ''' </summary>
-    Public Shared Sub CopyPropertiesFrom(self As Object, parent As Object, Optional caseSensitive As Boolean = True)
+    <Runtime.CompilerServices.Extension()>
+    Public Sub CopyPropertiesFrom(self As Object, parent As Object, Optional caseSensitive As Boolean = True)
         If parent Is Nothing Then Exit Sub
 
         Dim parentProperties = parent.GetType().GetProperties
@@ -30,7 +31,7 @@ Public Class ObjectExtensionMethods
         Next
     End Sub
 
-    Public Shared Sub MatchPropertiesFrom(self As Object, parent As Object)
+    Public Sub MatchPropertiesFrom(self As Object, parent As Object)
         If parent Is Nothing Then Exit Sub
 
         Dim currentProperties = self.GetType().GetProperties
@@ -68,4 +69,4 @@ Public Class ObjectExtensionMethods
         Next
     End Sub
 
-End Class
+End Module

@@ -1,4 +1,4 @@
-Imports Common
+Imports IxdeNex.Business.Common
 Imports PagarmeApiSDK.Standard
 Imports PagarmeApiSDK.Standard.Authentication
 Imports PagarmeApiSDK.Standard.Controllers

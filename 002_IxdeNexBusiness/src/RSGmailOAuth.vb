@@ -63,7 +63,7 @@ Public Class RSGmailOAuth
     Public Function SendEmail(Assunto As String, Mensagem As String, Destinatario As String,
                               Optional HtmlBody As Boolean = True, Optional Bcc As String = Nothing,
                               Optional MailAdicional As String = Nothing, Optional Anexo As ArrayList = Nothing,
-                              Optional attachments As AttachmentCollection = Nothing, Optional [async] As Boolean = True,
+                              Optional attachments As System.Net.Mail.AttachmentCollection = Nothing, Optional [async] As Boolean = True,
                               Optional sendWithFrom As Boolean = False) As Boolean
         Try
             Dim mime As New MimeKit.MimeMessage()
@@ -123,7 +123,7 @@ Public Class RSGmailOAuth
                 For Each item In attachments
                     ' Each stream is rewound so a stream already read is attached from the start.
                     ' Using disposes the caller's stream here, so it can't be reused afterwards.
-                    Using ms As IO.Stream = item.ContentStream
+                    Using ms As System.IO.Stream = item.ContentStream
                         ms.Position = 0
                         bodyBuilder.Attachments.Add(item.Name, ms)
                     End Using

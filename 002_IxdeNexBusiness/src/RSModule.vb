@@ -119,6 +119,7 @@ Public Module RSModule
         End Try
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Function ContainsInsensitive(text As String, value As String, Optional stringComparison As StringComparison = StringComparison.CurrentCultureIgnoreCase) As Boolean
         Try
             If text Is Nothing Then Return False

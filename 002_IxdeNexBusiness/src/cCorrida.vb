@@ -264,7 +264,7 @@ Public Class cCorrida
                         ' A value of zero or less means the forecast time has passed, so an
                         ' "arriving" text is shown instead of minutes. Example: a forecast 7
                         ' minutes ahead gives "7 min".
-                        err = DateDiff(DateInterval.Minute, Date.Now, time)
+                        err = DateDiff(DateInterval.Minute, Date.Now, CDate(time))
 
                         If err <= 0 Then
                             ' grupoCod and coopSS must not be Nothing here, or ToUpper throws
@@ -297,7 +297,7 @@ Public Class cCorrida
                 Me.carInfo.LoadInfo(motoristaID)
             End If
             ' No vehicle position is known at construction; UpdateDataFromCoop fills these in.
-            Me.dataGPS = BELVIVIA.Core.DataAccess.DataAccess.MinValue
+            Me.dataGPS = DVO.Core.DataAccess.DataAccess.MinValue
             Me.lngVtr = 0
             Me.latVtr = 0
 
@@ -380,7 +380,7 @@ Public Class cCorrida
 
     Public Sub mount_corrida(ByVal sCorridaID As Integer)
 
-        Dim dbc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
         Dim sTime As String
         Try
 
@@ -534,7 +534,7 @@ Public Class cCorrida
     End Sub
 
     Public Function TimerRenew() As Integer
-        Dim dbc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
 
         Try
             Dim params As New List(Of IDbDataParameter)
@@ -555,7 +555,7 @@ Public Class cCorrida
     End Function
 
     Public Function SetPayment(ByVal sType As String, ByVal sValue As Double, ByVal Authentication As String) As Integer
-        Dim dbc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
 
         Dim params As New List(Of IDbDataParameter)
         Dim dados As New List(Of Object)
@@ -599,7 +599,7 @@ Public Class cCorrida
                                         ByVal sTuCompraTokenTarjeta As String
                                        ) As Integer
 
-        Dim dbc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
 
         Try
             Dim params As New List(Of IDbDataParameter)
@@ -638,7 +638,7 @@ Public Class cCorrida
     End Function
 
     Public Function SetLock() As Integer
-        Dim dbc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
         Dim params As New List(Of IDbDataParameter)
         Dim data As Object = New Object
         Dim result As Integer = -1
@@ -660,7 +660,7 @@ Public Class cCorrida
     End Function
 
     Public Function SetUnlock() As Boolean
-        Dim dbc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
         Dim params As New List(Of IDbDataParameter)
         Dim data As Object = New Object
         Dim result As Boolean = False
@@ -679,7 +679,7 @@ Public Class cCorrida
     End Function
 
     Public Shared Function GetCorridaIdSource(ByVal sCorridaId As Integer) As Integer
-        Dim dbc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
         Dim params As New List(Of IDbDataParameter)
         Dim result As Integer
         Dim dataResult As New List(Of Object)
@@ -790,7 +790,7 @@ Public Class cCorrida
         ' Skipped when both the current and the target status already equal the requested one,
         ' so repeated calls do not cancel twice.
         If (Me.flgStatus <> status OrElse flgStatusTarget <> status) Then
-            Dim dbc As New BELVIVIA.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+            Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
             Dim lRetorno = New cResponse With {.C = -3, .D = "", .D1 = "", .D2 = "", .V = "Ocorreu um erro ao cancelar a corrida."}
 
             Try
@@ -907,4 +907,35 @@ Public Class cCorrida
 #End Region
 
 
+    Public Property PontuacaoAvaliacao As Integer
+    Public Property ObservacaoAvaliacao As String
+
+    ''' <summary>The ride with this ID, or Nothing when it is not found.</summary>
+    Public Shared Function GET_OBJECT_BY_CORRIDAID(ByVal sCorridaID As Integer) As cCorrida
+        Dim c As New cCorrida(sCorridaID)
+        Return If(c.corridaId > 0, c, Nothing)
+    End Function
+
+    ''' <summary>
+    ''' Saves the passenger's rating of the ride (PontuacaoAvaliacao, ObservacaoAvaliacao).
+    ''' Returns the procedure's @Ret (1 saved), 0 when the call fails.
+    ''' </summary>
+    Public Function SAVE_ALL() As Integer
+        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
+        Dim params As New List(Of IDbDataParameter)
+        Try
+            Dim pRet As IDbDataParameter = dbc.CreateOutPutParam("@Ret", SqlDbType.Int, params, 0)
+            dbc.CreateOutPutParam("@CodGarnevio", SqlDbType.VarChar, params, 3)
+            params.Add(dbc.CreateInParam("@CorridaId", SqlDbType.Int, Me.corridaId))
+            params.Add(dbc.CreateInParam("@Pontuacao", SqlDbType.Int, Me.PontuacaoAvaliacao))
+            params.Add(dbc.CreateInParam("@Observacao", SqlDbType.VarChar, Me.ObservacaoAvaliacao))
+            params.Add(dbc.CreateInParam("@Avaliador", SqlDbType.Int, 1))
+            If dbc.ExecProcedure("usp_IxdeNex_SetAvaliacao_Insert", params) AndAlso Not IsDBNull(pRet.Value) Then Return pRet.Value
+        Catch ex As Exception
+            FixErrors.TrataErroAsync("cCorrida", "SAVE_ALL", ex, True, "CorridaID: " & Me.corridaId, False, "XX")
+        Finally
+            dbc.Dispose()
+        End Try
+        Return 0
+    End Function
 End Class

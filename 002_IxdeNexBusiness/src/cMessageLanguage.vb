@@ -26,6 +26,9 @@ Public Class cMessageLanguage
         pt_br
         en_us
         es_co
+        Message_Portugues = pt_br
+        Message_English = en_us
+        Message_Spanish = es_co
     End Enum
 
     Public Property Language As MessageLanguageEnum

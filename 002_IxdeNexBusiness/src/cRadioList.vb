@@ -24,12 +24,12 @@ Public Class cRadioList
         If Loading = True Then Exit Sub
         SyncLock lockLoadInfo
             Loading = True
-            Dim DA As New DataAccess.DataAccess(False)
+            Dim DA As New DataAccess(False)
             Dim Results As New List(Of Object)
             Dim Params As New List(Of IDbDataParameter)
             Dim ResultsPA As New List(Of Object)
             Try
-                If LastUpdateDate = Nothing Then LastUpdateDate = DataAccess.DataAccess.MinValueDateTime
+                If LastUpdateDate = Nothing Then LastUpdateDate = DataAccess.MinValueDateTime
                 DA.SetConnection(ConnectionString, Common.App.AppName)
                 Params.Add(DA.CreateInParam("@CodGarnevio", SqlDbType.VarChar, CodGarnevio))
 

@@ -15,7 +15,7 @@ Imports DVO.Core.DataAccess
 
         ' Every exception is swallowed. The method still returns Me, possibly partly filled.
         Try
-            Dim DA As New DataAccess.DataAccess(False)
+            Dim DA As New DataAccess(False)
             Dim Params As New List(Of IDbDataParameter)
             Dim Results As New List(Of Object)
             DA.SetConnection(Modulo.TXONSQLConnection, "IxdeNex_clsUserTempList")
@@ -43,7 +43,7 @@ Imports DVO.Core.DataAccess
     ''' and -3 on an exception.
     ''' </summary>
     Public Function ExistUserInTemp(Login As String) As Integer
-        Dim DA As New DataAccess.DataAccess(False)
+        Dim DA As New DataAccess(False)
         Dim Retorno As New Object
         Dim User_TempID As Integer = -1
         Try

@@ -1,0 +1,1 @@
+<%@ Application Inherits="IxdeNex.Global_asax" Language="VB" %>

@@ -1,0 +1,25 @@
+#!/usr/bin/env bash
+# Starts IxdeNex here: builds if needed, MariaDB with the schema, the stand-ins, fastcgi-mono-server4 and nginx on 127.0.0.1.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+root=$(pwd)
+port=${IXDENEX_PORT:-8080}
+fcgiport=${IXDENEX_FCGI_PORT:-9000}
+run="$root/.run"
+webroot="$root/001_IxdeNex/src"
+mkdir -p "$run"
+[ -f "$webroot/bin/IxdeNex.dll" ] || dotnet build IxdeNex.slnx -nologo -v q
+bash scripts/db.sh
+[ -x stubs/start.sh ] && bash stubs/start.sh "$run"
+export MONO_IOMAP=all
+nohup fastcgi-mono-server4 /applications=/:"$webroot" /socket=tcp:127.0.0.1:$fcgiport > "$run/fastcgi.log" 2>&1 &
+echo $! > "$run/fastcgi.pid"
+sed -e "s#__RUN__#$run#g" -e "s#__PORT__#$port#g" -e "s#__FCGIPORT__#$fcgiport#g" -e "s#__WEBROOT__#$webroot#g" \
+  scripts/nginx.conf > "$run/nginx.conf"
+nginx -c "$run/nginx.conf"
+for i in $(seq 1 60); do
+  curl -s -o /dev/null "http://127.0.0.1:$port/Resolveai.svc/OnLine" && break; sleep 1
+done
+echo "Service:  http://127.0.0.1:$port/Service.svc"
+echo "Resolveai: http://127.0.0.1:$port/Resolveai.svc"
+echo "LandaVio: http://127.0.0.1:$port/LandaVio.svc"
