@@ -8,9 +8,10 @@ fcgiport=${IXDENEX_FCGI_PORT:-9000}
 run="$root/.run"
 webroot="$root/001_IxdeNex/src"
 mkdir -p "$run"
+bash scripts/stop.sh
 [ -f "$webroot/bin/IxdeNex.dll" ] || dotnet build IxdeNex.slnx -nologo -v q
 bash scripts/db.sh
-[ -x stubs/start.sh ] && bash stubs/start.sh "$run"
+if [ -f stubs/start.sh ]; then bash stubs/start.sh "$run"; fi
 export MONO_IOMAP=all
 nohup fastcgi-mono-server4 /applications=/:"$webroot" /socket=tcp:127.0.0.1:$fcgiport > "$run/fastcgi.log" 2>&1 &
 echo $! > "$run/fastcgi.pid"
@@ -18,7 +19,7 @@ sed -e "s#__RUN__#$run#g" -e "s#__PORT__#$port#g" -e "s#__FCGIPORT__#$fcgiport#g
   scripts/nginx.conf > "$run/nginx.conf"
 nginx -c "$run/nginx.conf"
 for i in $(seq 1 60); do
-  curl -s -o /dev/null "http://127.0.0.1:$port/Resolveai.svc/OnLine" && break; sleep 1
+  curl -sf -o /dev/null "http://127.0.0.1:$port/Resolveai.svc/OnLine" && break; sleep 1
 done
 echo "Service:  http://127.0.0.1:$port/Service.svc"
 echo "Resolveai: http://127.0.0.1:$port/Resolveai.svc"

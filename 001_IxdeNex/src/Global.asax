@@ -1,1 +1,1 @@
-<%@ Application Inherits="IxdeNex.Global_asax" Language="VB" %>
+<%@ Application Inherits="IxdeNex.Global_asax" %>

@@ -4,9 +4,11 @@ Imports System.ServiceModel
 Public Interface IResolveai
 
     <OperationContract()>
+    <WebGet(ResponseFormat:=WebMessageFormat.Json)>
     Sub DoWork()
 
     <OperationContract()>
+    <WebGet(ResponseFormat:=WebMessageFormat.Json)>
     Function OnLine() As Boolean
 
 End Interface

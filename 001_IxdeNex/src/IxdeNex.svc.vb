@@ -241,7 +241,7 @@ Partial Public Class Service
                         If current.flgStatus.ToUpper() = "T" OrElse cView.flgStatus.ToUpper() = "T" OrElse current.flgStatus.ToUpper() = "P" OrElse cView.flgStatus.ToUpper() = "P" Then
                             Dim lastpos As Object = Nothing
                             Try
-                                Dim ServicePoint As CallLandavioService.IService_Landavio = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 12)
+                                Dim ServicePoint As syroLor.Service.IService = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 12)
                                 lastpos = ServicePoint.GetDriverPosition(cView.MotoristaID)
                             Catch ex As Exception
                             End Try

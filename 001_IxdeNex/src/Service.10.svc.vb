@@ -357,7 +357,7 @@ Partial Public Class Service
 
             If conn.ExecReaderProcedure("usp_IxdeNex_GetStatisticApp", mList, eList, False) Then
                 If Not eList Is Nothing Then
-                    For Each e In eList
+                    For Each e As Object In eList
 
                         objR.v.Add(New cStatisticApp(e(0), e(1), e(2), e(3), e(4), e(5), e(6), e(7)))
 

@@ -15,7 +15,7 @@ Partial Public Class Service
         Return Await Task.Factory.StartNew(
             Function()
 
-                If nUser Is Nothing OrElse IsEmpty(nUser.Email) Then
+                If nUser Is Nothing OrElse String.IsNullOrEmpty(nUser.Email) Then
                     Return -1
                 Else
                     If nUser.Email.Length < 6 Then
@@ -23,7 +23,7 @@ Partial Public Class Service
                     End If
                 End If
 
-                Return Modulo.newUser(nUser, type, sCodigoSS, sSO)
+                Return Me.newUserTask(nUser, type, sCodigoSS, sSO)
             End Function)
 
     End Function
@@ -33,7 +33,7 @@ Partial Public Class Service
 
         Return Await Task.Factory.StartNew(
             Function()
-                Return 1
+                Return Me.GetExistUserInTempTask(Login)
             End Function)
     End Function
 
@@ -43,18 +43,7 @@ Partial Public Class Service
         Return Await Task.Factory.StartNew(
             Function()
 
-                Dim nObject As cCorrida = cCorrida.GET_OBJECT_BY_CORRIDAID(CorridaID)
-                If nObject IsNot Nothing Then
-                    nObject.PontuacaoAvaliacao = Pontuacao
-                    nObject.ObservacaoAvaliacao = Observacao
-                    If nObject.SAVE_ALL <= 0 Then
-                        Return Modulo.getOperableComponent(101002)
-                    Else
-                        Return Modulo.getOperableComponent(100)
-                    End If
-                End If
-
-                Return Modulo.getOperableComponent()
+                Return Me.SetAvaliacaoTask(CorridaID, Pontuacao, Observacao, sToken)
 
             End Function)
     End Function
@@ -65,7 +54,7 @@ Partial Public Class Service
         Return Await Task.Factory.StartNew(
             Function()
 
-                Return Modulo.getOperableComponentStatisticApp()
+                Return Me.GetStatisticAppTask(sToken, sCodGarnevio)
 
             End Function)
     End Function
@@ -75,7 +64,7 @@ Partial Public Class Service
         Return Await Task.Factory.StartNew(
             Function()
 
-                Return Modulo.SendSMS(cellphone, message, provider)
+                Return Me.SendSMStask(Token, cellphone, message, provider)
 
             End Function)
     End Function
@@ -86,7 +75,7 @@ Partial Public Class Service
         Return Await Task.Factory.StartNew(
             Function()
 
-                Return Modulo.setDispatchMessage(sCorridaID, sMessage, sToken, sMensagemId)
+                Return Me.setDispatchMessageTask(sCorridaID, sMessage, sToken, sMensagemId)
 
             End Function)
     End Function
@@ -98,7 +87,7 @@ Partial Public Class Service
         Return Await Task.Factory.StartNew(
             Function()
 
-                Return Modulo.setPayment(sCorridaID, sType, sValue, sAuthentication, sToken, sCPF)
+                Return Me.setPaymentTask(sCorridaID, sType, sValue, sAuthentication, sToken, sCPF)
 
             End Function)
     End Function
@@ -113,7 +102,7 @@ Partial Public Class Service
         Return Await Task.Factory.StartNew(
             Function()
 
-                Return Modulo.sendManualActiveUser(sUsername)
+                Return Me.sendManualActiveUserTask(sAuthentication, sUsername)
 
             End Function)
     End Function

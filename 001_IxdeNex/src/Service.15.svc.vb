@@ -16,7 +16,7 @@ Implements IService_API
             Function()
                 Dim response As New cParametersResult
 
-                response = Business.Modulo.fParameters(parametersRequest.token)
+                response = Me.getParametersTask(parametersRequest)
 
                 Return response
             End Function
@@ -32,7 +32,7 @@ Implements IService_API
             Function()
                 Dim response As New cFCMGoogleResult
 
-                response = Business.Modulo.fDEBUG_SendFCMGoogle(fcmGoogleRequest.sendTo, fcmGoogleRequest.dataValues)
+                response = Me.sendFCMGoogleTask(fcmGoogleRequest)
 
                 Return response
             End Function
@@ -48,7 +48,7 @@ Implements IService_API
             Function()
                 Dim response As New cEstimatedTimeResult
 
-                response = Business.Modulo.fsetEstimateTimes(EstimatedTimeRequest.token)
+                response = Me.getEstimatedTimeTask(EstimatedTimeRequest)
 
                 Return response
             End Function
@@ -64,7 +64,7 @@ Implements IService_API
             Function()
                 Dim response As New cResponse
 
-                response = Business.Modulo.fSetCorridaPayment(credicardPaymentRequest.corridaID, credicardPaymentRequest.userCardIDentifier, credicardPaymentRequest.value)
+                response = Me.setCredicardPaymentTask(credicardPaymentRequest.token, credicardPaymentRequest.corridaID, credicardPaymentRequest.userCardIDentifier, credicardPaymentRequest.value, credicardPaymentRequest.forcePayment, credicardPaymentRequest.latitude, credicardPaymentRequest.longitude, credicardPaymentRequest.cpf)
 
                 Return response
             End Function
@@ -80,7 +80,7 @@ Implements IService_API
             Function()
                 Dim response As New cEStoneResult
 
-                response = Business.Modulo.fsetCredicard(credicardRequest.creditCardNumber, credicardRequest.creditCardBrand, credicardRequest.expMonth, credicardRequest.expYear, credicardRequest.holderName, credicardRequest.token)
+                response = Me.setCredicardTask(credicardRequest)
 
                 Return response
             End Function
@@ -102,13 +102,7 @@ Implements IService_API
                  Dim ipAddress As String = HttpContext.Current.Request.UserHostAddress
              End If
 
-             Dim clsDb As New cDataBaseSQL
-             Dim parameters As New List(Of SqlParameter)
-
-             parameters.Add(New SqlParameter("@nID", SqlDbType.Int) With {.Value = nID})
-             clsDb.Execute(My.Resources.usp_access_delete_userPhysicLogic, parameters)
-
-             Return CInt(nID)
+             Return Me.deleteUserTask(nID)
          End Function
      )
         Return result
@@ -132,7 +126,7 @@ Implements IService_API
             Function()
                 Dim response As New cEStoneResult
 
-                response = Business.Modulo.fsetRemoveCredicard(removeCredicardRequest.userCardIDentifier, removeCredicardRequest.token)
+                response = Me.setRemoveCredicardTask(removeCredicardRequest)
 
                 Return response
             End Function
@@ -148,7 +142,7 @@ Implements IService_API
             Function()
                 Dim response As New cEStoneResult
 
-                response = Business.Modulo.fsetChangeCredicard(ChangeCredicardRequest)
+                response = Me.setChangeCredicardTask(ChangeCredicardRequest)
 
                 Return response
             End Function

@@ -20,7 +20,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "getCredicardList", CredicardListRequest.token, "", "", "", "", "", "", "", "", "")
 
         Dim returnValue As cCredicardListResult = Await Task.Factory.StartNew(Function()
-                                                                                  Return _rest.getCredicardList(CredicardListRequest)
+                                                                                  Return Me.getCredicardListTask(CredicardListRequest)
                                                                               End Function)
 
         Return returnValue
@@ -30,7 +30,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "getFormaPgtoList", FormaPgtoListRequest.token, "", "", "", "", "", "", "", "", "")
 
         Dim returnValue As cFormaPgtoListResult = Await Task.Factory.StartNew(Function()
-                                                                                  Return _rest.getFormaPgtoList(FormaPgtoListRequest)
+                                                                                  Return Me.getFormaPgtoListTask(FormaPgtoListRequest)
                                                                               End Function)
 
         Return returnValue
@@ -42,7 +42,7 @@ Partial Public Class Service
     ''' </summary>
     Public Async Function SendLocationToEmail(LocationToEmailRequest As cLocationToEmailRequest) As Task(Of cLocationToEmailResult) Implements IService_API.SendLocationToEmail
         Dim returnValue As cLocationToEmailResult = Await Task.Factory.StartNew(Function()
-                                                                                    Return _rest.SendLocationToEmail(LocationToEmailRequest)
+                                                                                    Return Me.SendLocationToEmailTask(LocationToEmailRequest)
                                                                                 End Function)
 
         Return returnValue
@@ -50,14 +50,14 @@ Partial Public Class Service
 
     Public Async Function SetCoopInfo(coopInfo As SetCoopInfoRequest) As Task(Of DefaultResponse(Of Boolean)) Implements IService_API.SetCoopInfo
         Dim result = Await Task.Factory.StartNew(Function()
-                                                     Return _rest.SetCoopInfo(coopInfo)
+                                                     Return Me.SetCoopInfoTask(coopInfo)
                                                  End Function)
         Return result
     End Function
 
     Public Async Function SetLogInfo(logInfo As SetLogRequest) As Task(Of DefaultResponse(Of Boolean)) Implements IService_API.SetLogInfo
         Dim result = Await Task.Factory.StartNew(Function()
-                                                     Return _rest.SetLogInfo(logInfo)
+                                                     Return Me.SetLogInfoTask(logInfo)
                                                  End Function)
         Return result
     End Function
@@ -69,7 +69,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "GetListCompanyCC", getListCompanyCCContractRequest.CodGarnevio, getListCompanyCCContractRequest.Code, getListCompanyCCContractRequest.NameCC, "", "", "", "", "", "", "")
 
         Dim returnValue As cCompanyCCList = Await Task.Factory.StartNew(Function()
-                                                                            Return _rest.GetListCompanyCC(getListCompanyCCContractRequest)
+                                                                            Return Me.GetListCompanyCCTask(getListCompanyCCContractRequest.CodGarnevio, getListCompanyCCContractRequest.Code, getListCompanyCCContractRequest.NameCC)
                                                                         End Function)
 
         Return returnValue
@@ -81,19 +81,19 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "getListCompanyCCContract", getListCompanyCCContractRequest.CodGarnevio, getListCompanyCCContractRequest.Code, getListCompanyCCContractRequest.NameCC, getListCompanyCCContractRequest.NameCCContract, "", "", "", "", "", "")
 
         Dim returnValue As cCompanyCCContractList = Await Task.Factory.StartNew(Function()
-                                                                                    Return _rest.GetListCompanyCCContract(getListCompanyCCContractRequest)
+                                                                                    Return Me.GetListCompanyCCContractTask(getListCompanyCCContractRequest.CodGarnevio, getListCompanyCCContractRequest.Code, getListCompanyCCContractRequest.NameCC, getListCompanyCCContractRequest.NameCCContract)
                                                                                 End Function)
 
         Return returnValue
     End Function
 
-    Public Async Function SetDispatchWeb(dispatchWebRequest As SetDispatchWebRequest) As Task(Of SetDispatchWebResponse) _
+    Public Async Function SetDispatchWeb(dispatchWebRequest As Business.SetDispatchWebRequest) As Task(Of Business.SetDispatchWebResponse) _
            Implements IService_API.SetDispatchWeb
         ' The cellphone is the only request value sent to the monitor for a web dispatch.
         ACTION_MONITOR_SEND(OperationContext.Current, "SetDispatchWeb", dispatchWebRequest.Cellphone, "", "", "", "", "", "", "", "", "")
 
-        Dim returnValue As SetDispatchWebResponse = Await Task.Factory.StartNew(Function()
-                                                                                    Return _rest.SetDispatchWeb(dispatchWebRequest)
+        Dim returnValue As Business.SetDispatchWebResponse = Await Task.Factory.StartNew(Function()
+                                                                                    Return Me.SetDispatchWebTask(dispatchWebRequest)
                                                                                 End Function)
 
         Return returnValue

@@ -20,13 +20,13 @@ Partial Public Class Service
 
     ''' <summary>
     ''' Each operation reports to the activity monitor on the calling thread, where
-    ''' OperationContext.Current is still set. It then runs the Modulo call through
+    ''' OperationContext.Current is still set. It then runs the work method through
     ''' Task.Factory.StartNew and returns that result unchanged.
     ''' </summary>
     Public Async Function accountValidate(ByVal code As String, ByVal email As String) As Task(Of Integer) Implements IService_API.accountValidate
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "accountValidate", code, email)
         Dim response = Await Task.Factory.StartNew(Function()
-                                                       Return Modulo.accountValidate(code, email)
+                                                       Return Me.accountValidateTask(code, email)
                                                    End Function)
         Return response
     End Function
@@ -37,7 +37,7 @@ Partial Public Class Service
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "getInfoDispatchWeb", CStr(infoDispatchWebRequest.CorridaId))
         Dim response As InfoDispatchWebResponse = Await Task.Factory.StartNew(
                 Function()
-                    Return Modulo.GetInfoDispatchWeb(infoDispatchWebRequest)
+                    Return Me.GetInfoDispatchWebTask(infoDispatchWebRequest.Token, infoDispatchWebRequest.AppUID, infoDispatchWebRequest.CorridaId, infoDispatchWebRequest.Identifier, infoDispatchWebRequest.LocalCode)
                 End Function)
         Return response
     End Function
@@ -46,7 +46,7 @@ Partial Public Class Service
         ' A Nothing request throws on CorridaId here, so no cancellation is attempted.
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "SetCancelDispatchWeb", CStr(cancelDispatchWebRequest.CorridaId))
         Dim response As CancelDispatchWebResponse = Await Task.Factory.StartNew(Function()
-                                                                                    Return Modulo.CancelDispatchWeb(cancelDispatchWebRequest)
+                                                                                    Return Me.SetCancelDispatchWebTask(cancelDispatchWebRequest.CorridaId, cancelDispatchWebRequest.Token, cancelDispatchWebRequest.AppUID, cancelDispatchWebRequest.IsError, cancelDispatchWebRequest.MotivoCancelamentoId, cancelDispatchWebRequest.Lang, cancelDispatchWebRequest.Telephone, cancelDispatchWebRequest.Identifier, cancelDispatchWebRequest.LocalCode)
                                                                                 End Function)
         Return response
     End Function
@@ -55,14 +55,14 @@ Partial Public Class Service
         ' Nothing is sent to the activity monitor for this call; the request goes straight to the
         ' background task.
         Dim response As GetSyroLorDiscountAllowedRequestResponse = Await Task.Factory.StartNew(Function()
-                                                                                                Return Modulo.GetSyroLorDiscountAllowed(syroLorDiscountAllowedRequest)
+                                                                                                Return Me.GetSyroLorDiscountAllowedTask(syroLorDiscountAllowedRequest)
                                                                                             End Function)
         Return response
     End Function
 
     Public Async Function GetSmartbotFormaPgtoList(smartbotFormaPgtoListRequest As GetSmartbotFormaPgtoListRequest) As Task(Of GetSmartbotFormaPgtoListResponse) Implements IService_API.GetSmartbotFormaPgtoList
         Dim response As GetSmartbotFormaPgtoListResponse = Await Task.Factory.StartNew(Function()
-                                                                                            Return Modulo.GetSmartbotFormaPgtoList(smartbotFormaPgtoListRequest)
+                                                                                            Return Me.GetSmartbotFormaPgtoListTask(smartbotFormaPgtoListRequest)
                                                                                         End Function)
         Return response
     End Function
@@ -71,7 +71,7 @@ Partial Public Class Service
         ' A Nothing request throws here, before any user data is touched.
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "RemoveUserData", removeUserDataRequest.Token, removeUserDataRequest.DeleteToken)
         Dim response As RemoveUserDataResult = Await Task.Factory.StartNew(Function()
-                                                                               Return Modulo.RemoveUserData(removeUserDataRequest)
+                                                                               Return Me.RemoveUserDataTask(removeUserDataRequest)
                                                                            End Function)
         Return response
     End Function
@@ -79,7 +79,7 @@ Partial Public Class Service
     Public Async Function newLogin(nDataLogin As String) As Task(Of Integer) Implements IService_API.newLogin
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "newLogin", nDataLogin)
         Dim response = Await Task.Factory.StartNew(Function()
-                                                       Return Modulo.newLogin(nDataLogin)
+                                                       Return Me.newLoginTask(nDataLogin)
                                                    End Function)
         Return response
     End Function
@@ -87,7 +87,7 @@ Partial Public Class Service
     Public Async Function RecoveryUserPassword(email As String) As Task(Of Integer) Implements IService_API.RecoveryUserPassword
         Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "RecoveryUserPassword", email)
         Dim response As Integer = Await Task.Factory.StartNew(Function()
-                                                                  Return Modulo.RecoveryUserPassword(email)
+                                                                  Return Me.RecoveryUserPasswordTask(email)
                                                               End Function)
         Return response
     End Function
@@ -99,7 +99,7 @@ Partial Public Class Service
         ' The lambda captures Password and passes it on unmasked; only the monitor entry carries
         ' the mask.
         Dim response As Integer = Await Task.Factory.StartNew(Function()
-                                                                  Return Modulo.ResetUserPassword(Code, Password)
+                                                                  Return Me.ResetUserPasswordTask(Code, Password)
                                                               End Function)
         Return response
     End Function

@@ -20,14 +20,14 @@ Partial Public Class Service
         ' moves to a task.
         ACTION_MONITOR_SEND(OperationContext.Current, "ReSendActivateCode", Email,,,,,,,,,)
         ' With the interval flag on, only the interval check runs and its result is returned, so
-        ' Action_RESETACTIVATECODE below is never reached on that path.
+        ' ReSendActivateCodeTask below is never reached on that path.
         If RESETACTIVATECODE_LASTSENDINTEVAL_ACTIVE Then
             'Validacao de tempo percorrido para PERMITIR memso envio!
-            Dim iVal As Integer = Await Threading.Tasks.Task.Factory.StartNew(Function() IxdeNex.Business.Modulo.CApp.config.Action_CheckUser_RESETACTIVATECODE_LASTSENDINTEVAL(Email))
+            Dim iVal As Integer = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.ReSendActivateCode_LastSendIntevalTask(Email))
             Return iVal
         End If
         ' Any exception thrown inside the job is rethrown at this Await and reaches the caller.
-        Dim iVal2 As Integer = Await Threading.Tasks.Task.Factory.StartNew(Function() IxdeNex.Business.Modulo.CApp.config.Action_RESETACTIVATECODE(Email))
+        Dim iVal2 As Integer = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.ReSendActivateCodeTask(Email))
         Return iVal2
 
     End Function
@@ -42,9 +42,9 @@ Partial Public Class Service
     Public Async Function sendSMSClient(sCorridaID As Integer, sMsg As String, sTipoMsg As Integer) As Threading.Tasks.Task(Of Integer) Implements IService_API.sendSMSClient
 
         ACTION_MONITOR_SEND(OperationContext.Current, "sendSMSClient", sCorridaID, sMsg, sTipoMsg,,,,,,,)
-        ' The argument order differs from this method's own: message type first, then the ride ID,
-        ' then the text. WhoClient fixes the recipient as the ride's customer.
-        Dim iVal As Integer = Await Threading.Tasks.Task.Factory.StartNew(Function() CApp.cSendOutSMS.Send(sTipoMsg, sCorridaID, sMsg, enumWho.WhoClient))
+        ' The work method takes the ride ID, the text and the message type in this method's order,
+        ' and sends to the ride's customer.
+        Dim iVal As Integer = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.sendSMSClientTask(sCorridaID, sMsg, sTipoMsg))
         Return iVal
 
     End Function
@@ -63,7 +63,7 @@ Partial Public Class Service
         ACTION_MONITOR_SEND(OperationContext.Current, "selectInfoSyrolor", sDataIni, sDataFim, sCoop, sVtr, sTipo,,,,,)
         ' Dates, cooperative, vehicle and type are passed on as the same strings received,
         ' unparsed.
-        Dim oVal As DataSet = Await Threading.Tasks.Task.Factory.StartNew(Function() CApp.config.RelSelectInfoWithFilterTOTXON(sDataIni, sDataFim, sCoop, sVtr, sTipo))
+        Dim oVal As DataSet = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.selectInfoSyrolorTask(sDataIni, sDataFim, sCoop, sVtr, sTipo))
         Return oVal
 
     End Function
@@ -78,7 +78,7 @@ Partial Public Class Service
         ' The request object is dereferenced here, so a Nothing request throws before anything is
         ' logged or dispatched.
         ACTION_MONITOR_SEND(OperationContext.Current, "RecoveryUserPasswordWithParams", recoveryUserPasswordWithParamsRequest.Login, recoveryUserPasswordWithParamsRequest.CodGarnevio,,,,,,,,)
-        Dim oVal As cResponse = Await Threading.Tasks.Task.Factory.StartNew(Function() CApp.usuario.RecoveryUserPasswordWithParams(recoveryUserPasswordWithParamsRequest))
+        Dim oVal As cResponse = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.RecoveryUserPasswordPostTask(recoveryUserPasswordWithParamsRequest.Login, recoveryUserPasswordWithParamsRequest.CodGarnevio))
         Return oVal
 
     End Function
@@ -92,7 +92,7 @@ Partial Public Class Service
         ' The monitor name starts with a capital R, unlike the method name, so lookups in the
         ' monitor must use this exact string.
         ACTION_MONITOR_SEND(OperationContext.Current, "RecoveryUserPasswordPost", email,,,,,,,,,)
-        Dim oVal As cResponse = Await Threading.Tasks.Task.Factory.StartNew(Function() CApp.usuario.RecoveryUserPasswordPost(email))
+        Dim oVal As cResponse = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.RecoveryUserPasswordPostTask(email))
         Return oVal
 
     End Function
@@ -104,7 +104,7 @@ Partial Public Class Service
     ''' <returns></returns>
     Public Async Function DoWork(value As Integer) As Threading.Tasks.Task(Of String) Implements IService_API.DoWork
         ACTION_MONITOR_SEND(OperationContext.Current, "DoWork", value,,,,,,,,,)
-        Dim sRet As String = Await Threading.Tasks.Task.Factory.StartNew(Function() WorkJob(value))
+        Dim sRet As String = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.DoWorkTask(value))
         Return sRet
     End Function
 
@@ -113,7 +113,7 @@ Partial Public Class Service
     ''' </summary>
     Public Async Function F2() As Threading.Tasks.Task(Of Boolean)
         ACTION_MONITOR_SEND(OperationContext.Current, "F2",,,,,,,,,,)
-        Dim bRet As Boolean = Await Threading.Tasks.Task.Factory.StartNew(Function() F2Job())
+        Dim bRet As Boolean = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.F2Task())
         Return bRet
     End Function
 
@@ -154,7 +154,7 @@ Partial Public Class Service
         ' All arguments are positional and every one but SystemOP is a String, so a swapped pair
         ' still compiles. The order must match the newUserPost signature exactly. When a caller
         ' omits SystemOP, 0 is passed on.
-        Dim oVal As cResponse = Await Threading.Tasks.Task.Factory.StartNew(Function() CApp.usuario.newUserPost(Name, Email, Cellphone, Password, FacebookID, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2, DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, SystemOP))
+        Dim oVal As cResponse = Await Threading.Tasks.Task.Factory.StartNew(Function() Me.newUserPostTask(Name, Email, Cellphone, Password, FacebookID, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2, DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, SystemOP))
         Return oVal
     End Function
 

@@ -10,7 +10,7 @@ Public Async Function newUserPost2(ByVal Name As String, ByVal Email As String, 
     Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "newUserPost2", Name, Email, Cellphone, Login, Address, State, City, "", "", "")
     Return Await Task.Factory.StartNew(Of cResponse)(
     Function()
-    Return BusinessContext.newUserPost2(Name, Email, Cellphone, Password, FacebookID, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2, DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, CodigoSS, SystemOP, SMSLogin)
+    Return Me.newUserPost2Task(Name, Email, Cellphone, Password, FacebookID, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2, DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, CodigoSS, SystemOP, SMSLogin)
     End Function)
 End Function
 
@@ -18,7 +18,7 @@ Public Async Function newUserPost3(ByVal Name As String, ByVal Email As String, 
     Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "newUserPost3", Name, Email, Cellphone, Login, Address, State, City, "", "", "")
     Return Await Task.Factory.StartNew(Of cResponse)(
     Function()
-    Return BusinessContext.newUserPost3(Name, Email, Cellphone, Password, FacebookID, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2, DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, CodigoSS, SystemOP, SMSLogin)
+    Return Me.newUserPost3Task(Name, Email, Cellphone, Password, FacebookID, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2, DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, CodigoSS, SystemOP, SMSLogin)
     End Function)
 End Function
 
@@ -26,28 +26,28 @@ Public Async Function newUserPost4(ByVal Name As String, ByVal Email As String, 
     Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "newUserPost4", Name, Email, Cellphone, Login, Address, State, City, "", "", "")
     Return Await Task.Factory.StartNew(Of cResponse)(
     Function()
-    Return BusinessContext.newUserPost4(Name, Email, Cellphone, Password, FacebookID, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2, DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, CodigoSS, SystemOP, SMSLogin)
+    Return Me.newUserPost4Task(Name, Email, Cellphone, Password, FacebookID, Login, Address, AddressNumber, Province, City, State, ZipCode, Phone1, Phone2, DataBirth, CPF, RG, CNH, MaritalStatus, Gender, CompanyID, CodigoSS, SystemOP, SMSLogin)
     End Function)
 End Function
 
 Public Async Function accountValidatePost(code As String, email As String) As Task(Of cResponse) Implements IService_API.accountValidatePost
     Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "accountValidatePost", code, email, "", "", "", "", "", "", "", "")
-    Return Await Task.Factory.StartNew(Of cResponse)(Function() BusinessContext.accountValidatePost(code, email))
+    Return Await Task.Factory.StartNew(Of cResponse)(Function() Me.accountValidatePostTask(code, email))
 End Function
 
 Public Async Function AccountValidateAndEdit(ByVal accountValidateAndEditRequest As AccountValidateAndEditRequest) As Task(Of cResponse) Implements IService_API.AccountValidateAndEdit
     Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "AccountValidateAndEdit", accountValidateAndEditRequest.Name, accountValidateAndEditRequest.Cellphone, accountValidateAndEditRequest.Email, accountValidateAndEditRequest.CodigoSS, "", "", "", "", "", "")
-    Return Await Task.Factory.StartNew(Of cResponse)(Function() BusinessContext.AccountValidateAndEdit(accountValidateAndEditRequest))
+    Return Await Task.Factory.StartNew(Of cResponse)(Function() Me.AccountValidateAndEditTask(accountValidateAndEditRequest))
 End Function
 
 Public Async Function getToken() As Task(Of cResponse) Implements IService_API.getToken
     Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "getToken", "", "", "", "", "", "", "", "", "", "")
-    Return Await Task.Factory.StartNew(Of cResponse)(Function() BusinessContext.getToken)
+    Return Await Task.Factory.StartNew(Of cResponse)(Function() Me.getTokenTask)
 End Function
 
 Public Async Function loginWithName(ByVal strLogin As String, ByVal sCodigoSS As String, ByVal sVersao As String, ByVal sDeviceToken As String) As Task(Of JsonUserInfo) Implements IService_API.loginWithName
     Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "loginPost", strLogin, sCodigoSS, sVersao, sDeviceToken, "", "", "", "", "", "")
-    Return Await Task.Factory.StartNew(Of JsonUserInfo)(Function() BusinessContext.loginPost(strLogin, sCodigoSS, sVersao, sDeviceToken))
+    Return Await Task.Factory.StartNew(Of JsonUserInfo)(Function() Me.LoginPostGenericTask(strLogin, sCodigoSS, sVersao, Modulo.DeviceType.Android, sDeviceToken))
 End Function
 
 End Class

@@ -27,9 +27,9 @@ Partial Public Class Service
         ' the work later fails. The token is not passed.
         Call ACTION_MONITOR_SEND(OperationContext.Current, "addAddressPost", userID, address, number, lat, lng, "", "", "", "", "")
 
-        ' The synchronous addAddress runs on a separate task. Any exception it throws surfaces at
+        ' The synchronous addAddressPostTask runs on a separate task. Any exception it throws surfaces at
         ' this Await and faults the returned task.
-        Return Await Task.Factory.StartNew(Function() addAddress(userID, address, number, lat, lng, sToken))
+        Return Await Task.Factory.StartNew(Function() Me.addAddressPostTask(userID, address, number, lat, lng, sToken))
 
     End Function
 
@@ -40,9 +40,9 @@ Partial Public Class Service
 
         Call ACTION_MONITOR_SEND(OperationContext.Current, "deleteAddressPost", userID, addressID, "", "", "", "", "", "", "", "")
 
-        ' The synchronous deleteAddress runs on a separate task. Any exception it throws surfaces
+        ' The synchronous deleteAddressPostTask runs on a separate task. Any exception it throws surfaces
         ' at this Await.
-        Return Await Task.Factory.StartNew(Function() deleteAddress(userID, addressID, sToken))
+        Return Await Task.Factory.StartNew(Function() Me.deleteAddressPostTask(userID, addressID, sToken))
 
     End Function
 
@@ -62,7 +62,7 @@ Partial Public Class Service
         ' Arguments are positional and must follow the same order as the call in getTaxiPost
         ' below. A field added to cTaxiPostRequest has to go in at the same position in both
         ' calls.
-        Return Await Task.Factory.StartNew(Function() Modulo.getTaxiPost(taxiPostRequest.sPassenger,
+        Return Await Task.Factory.StartNew(Function() Me.getTaxiPostTask(taxiPostRequest.sPassenger,
                 taxiPostRequest.sAddress,
                 taxiPostRequest.sAddress_Number,
                 taxiPostRequest.sAddress_Complement,
@@ -117,7 +117,7 @@ Partial Public Class Service
 
     ''' <summary>
     ''' Takes the same fields as cTaxiPostRequest as separate parameters and hands them to the same
-    ''' Modulo.getTaxiPost. There is no null check, since no request object is dereferenced here.
+    ''' getTaxiPostTask. There is no null check, since no request object is dereferenced here.
     ''' </summary>
     Public Async Function getTaxiPost(ByVal sPassenger As String,
             ByVal sAddress As String,
@@ -172,7 +172,7 @@ Partial Public Class Service
 
         Call ACTION_MONITOR_SEND(OperationContext.Current, "getTaxiPost", sPassenger, sAddress, sCity, sState, sAddress_Reference, sCellphone, sDestiny, sCodCoop, sCodCoopSS, "")
 
-        Return Await Task.Factory.StartNew(Function() Modulo.getTaxiPost(sPassenger,
+        Return Await Task.Factory.StartNew(Function() Me.getTaxiPostTask(sPassenger,
                 sAddress,
                 sAddress_Number,
                 sAddress_Complement,
@@ -236,9 +236,9 @@ Partial Public Class Service
         ' monitor.
         Call ACTION_MONITOR_SEND(OperationContext.Current, "updatePasswordPost", sEmail, "", "", "", "", "", "", "", "", "")
 
-        ' The synchronous updatePassword runs on a separate task. Any exception it throws surfaces
+        ' The synchronous updatePasswordPostTask runs on a separate task. Any exception it throws surfaces
         ' at this Await.
-        Return Await Task.Factory.StartNew(Function() updatePassword(sEmail, sNewPws, sToken))
+        Return Await Task.Factory.StartNew(Function() Me.updatePasswordPostTask(sEmail, sNewPws, sToken))
 
     End Function
 

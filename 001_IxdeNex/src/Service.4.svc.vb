@@ -101,7 +101,7 @@ Partial Public Class Service
                     ' The random key, between 0 and 9999, is sent together with the service key
                     ' generated from it.
                     Dim key As Integer = rnd.Next(10000)
-                    retorno = objLandavio.GetValidateNorrator(Modulo.GenerateServiceKey(key, 2), key, sCodCoopSS, sCellphone)
+                    retorno = objLandavio.GetValidateWappa(Modulo.GenerateServiceKey(key, 2), key, sCodCoopSS, sCellphone)
                 Catch ex As Exception
                     ' Não fazer nada
                 End Try

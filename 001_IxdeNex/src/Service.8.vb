@@ -195,6 +195,7 @@ Public Class LandaVio
 
 
         ListParam.Add(oDA.CreateInParam("@Token", SqlDbType.VarChar, sToken))
+        ListParam.Add(oDA.CreateInParam("@COOP", SqlDbType.VarChar, sCooperativa))
 
         ListParam.Add(oDA.CreateInParam("@Car_marca", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sMarcaCarro)))
         ListParam.Add(oDA.CreateInParam("@Car_modelo", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sModeloCarro)))

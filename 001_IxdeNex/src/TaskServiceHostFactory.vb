@@ -12,6 +12,11 @@ Imports System.ServiceModel.Dispatcher
 Public Class TaskServiceHostFactory
     Inherits ServiceHostFactory
 
+    ' Mono's ServiceHostFactory does not implement this overload, which the .svc activation calls.
+    Public Overrides Function CreateServiceHost(constructorString As String, baseAddresses() As Uri) As ServiceHostBase
+        Return CreateServiceHost(System.Web.Compilation.BuildManager.GetType(constructorString, True), baseAddresses)
+    End Function
+
     Protected Overrides Function CreateServiceHost(serviceType As Type, baseAddresses() As Uri) As ServiceHost
         Dim host = MyBase.CreateServiceHost(serviceType, baseAddresses)
         For Each endpoint In host.Description.Endpoints

@@ -102,6 +102,7 @@ Public Class cCoop
                " from Pessoa_Juridica pj inner join Cooperativa c on c.pessoajuridicaID = pj.pessoajuridicaID " &
                " where c.cooperativaid = " & sID
 
+        cAcess.SetConnection(Modulo.TXONSQLConnection, Common.App.AppName)
         If cAcess.ExecReaderSQLCommand(cCmd, ds) Then
             If ds.Tables(0).Rows.Count > 0 Then
                 With ds.Tables(0).Rows(0)

@@ -907,35 +907,4 @@ Public Class cCorrida
 #End Region
 
 
-    Public Property PontuacaoAvaliacao As Integer
-    Public Property ObservacaoAvaliacao As String
-
-    ''' <summary>The ride with this ID, or Nothing when it is not found.</summary>
-    Public Shared Function GET_OBJECT_BY_CORRIDAID(ByVal sCorridaID As Integer) As cCorrida
-        Dim c As New cCorrida(sCorridaID)
-        Return If(c.corridaId > 0, c, Nothing)
-    End Function
-
-    ''' <summary>
-    ''' Saves the passenger's rating of the ride (PontuacaoAvaliacao, ObservacaoAvaliacao).
-    ''' Returns the procedure's @Ret (1 saved), 0 when the call fails.
-    ''' </summary>
-    Public Function SAVE_ALL() As Integer
-        Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
-        Dim params As New List(Of IDbDataParameter)
-        Try
-            Dim pRet As IDbDataParameter = dbc.CreateOutPutParam("@Ret", SqlDbType.Int, params, 0)
-            dbc.CreateOutPutParam("@CodGarnevio", SqlDbType.VarChar, params, 3)
-            params.Add(dbc.CreateInParam("@CorridaId", SqlDbType.Int, Me.corridaId))
-            params.Add(dbc.CreateInParam("@Pontuacao", SqlDbType.Int, Me.PontuacaoAvaliacao))
-            params.Add(dbc.CreateInParam("@Observacao", SqlDbType.VarChar, Me.ObservacaoAvaliacao))
-            params.Add(dbc.CreateInParam("@Avaliador", SqlDbType.Int, 1))
-            If dbc.ExecProcedure("usp_IxdeNex_SetAvaliacao_Insert", params) AndAlso Not IsDBNull(pRet.Value) Then Return pRet.Value
-        Catch ex As Exception
-            FixErrors.TrataErroAsync("cCorrida", "SAVE_ALL", ex, True, "CorridaID: " & Me.corridaId, False, "XX")
-        Finally
-            dbc.Dispose()
-        End Try
-        Return 0
-    End Function
 End Class

@@ -5,7 +5,7 @@ Imports System.IO
 #Region "Google Distance Matrix Class"
 Public Class cDistanceMatrixService
 
-    Public Const URLService As String = "https://maps.googleapis.com/maps/api/distancematrix/xml?origins="
+    Public Shared ReadOnly URLService As String = RSModule.GetAppSetting("GMatrix_Address")
     Public Const URLServiceDirections As String = "https://maps.googleapis.com/maps/api/directions/json?origins="
 
     ''' <summary>

@@ -23,7 +23,7 @@ Public Class cTuCompra
     ''' </summary>
     Public Shared LlaveDeEncripcion As String
     Dim serviceClient As svcTuCompra.MovilWSImplServiceClient
-    Dim endpointAddress As String = "https://movildemo.tucompra.net/wmv/MovilWSImplServiceService?wsdl"
+    Dim endpointAddress As String = RSModule.GetAppSetting("TuCompra_Address")
 
     ''' <summary>
     ''' Each instance gets its own client bound to endpointAddress.

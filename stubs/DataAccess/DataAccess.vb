@@ -59,6 +59,9 @@ Namespace DVO.Core.DataAccess
                 End Try
             Next
             If Not String.IsNullOrEmpty(applicationName) Then b.ApplicationName = applicationName
+            ' The code never uses System.Transactions; under Mono's WCF an ambient transaction can be current on a
+            ' request thread, and enlisting in it would leave every write uncommitted.
+            b.AutoEnlist = False
             If _conn.State <> ConnectionState.Closed Then _conn.Close()
             _conn.ConnectionString = b.ConnectionString
         End Sub
