@@ -21,6 +21,7 @@ dispatch_key=${IXDENEX_DISPATCH_KEY:-standin-dispatch-key}
 azurite_version=3.35.0
 containers="profile"
 
+if curl -sf -m 2 http://127.0.0.1:8706/_test/ping >/dev/null 2>&1; then echo "stand-ins already up"; exit 0; fi
 if [ ! -f "$exe" ] || [ -n "$(find $servers 002_IxdeNexBusiness/src -name '*.vb' -newer "$exe" -not -path '*/obj/*' | head -1)" ]; then
   dotnet build $servers/StandInServers.vbproj -nologo -v q
 fi

@@ -1,15 +1,6 @@
-Imports System.Net.Http
 Imports Newtonsoft.Json.Linq
 
-''' <summary>Calls the started service (scripts/start.sh) over HTTP, as its users do.</summary>
 Public Class ServiceHostTests
-    Private Shared ReadOnly Http As New HttpClient()
-
-    Friend Shared Function GetText(path As String) As String
-        Dim baseUrl = If(Configuration.ConfigurationManager.AppSettings("ServiceUrl"), "http://127.0.0.1:8080")
-        Return Http.GetStringAsync(baseUrl & path).Result
-    End Function
-
     <Fact>
     Public Sub Resolveai_OnLine_AnswersTrue()
         Assert.Equal("true", GetText("/Resolveai.svc/OnLine"))
