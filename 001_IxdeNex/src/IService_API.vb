@@ -649,6 +649,16 @@ Public Interface IService_API
     <WebGet(UriTemplate:="loginWithName?strLogin={strLogin}&sCodigoSS={sCodigoSS}&sVersao={sVersao}&sDeviceToken={sDeviceToken}", RequestFormat:=WebMessageFormat.Json, ResponseFormat:=WebMessageFormat.Json, BodyStyle:=WebMessageBodyStyle.Bare)>
     Function loginWithName(strLogin As String, sCodigoSS As String, sVersao As String, sDeviceToken As String) As Task(Of IxdeNex.Business.JsonUserInfo)
 
+    ' Service.19.svc.vb
+    <OperationContract()>
+    <WebGet(UriTemplate:="LoginPostAndroidTask?strLogin={strLogin}&sCodigoSS={sCodigoSS}&sVersao={sVersao}&sDeviceToken={sDeviceToken}", RequestFormat:=WebMessageFormat.Json, ResponseFormat:=WebMessageFormat.Json, BodyStyle:=WebMessageBodyStyle.Bare)>
+    Function LoginPostAndroidTask(strLogin As String, sCodigoSS As String, sVersao As String, sDeviceToken As String) As IxdeNex.Business.JsonUserInfo
+
+    ' Service.19.svc.vb
+    <OperationContract()>
+    <WebGet(UriTemplate:="LoginPostIosTask?strLogin={strLogin}&sCodigoSS={sCodigoSS}&sVersao={sVersao}", RequestFormat:=WebMessageFormat.Json, ResponseFormat:=WebMessageFormat.Json, BodyStyle:=WebMessageBodyStyle.Bare)>
+    Function LoginPostIosTask(strLogin As String, sCodigoSS As String, sVersao As String) As IxdeNex.Business.JsonUserInfo
+
     ' Service.6.vb
     <OperationContract()>
     <WebGet(UriTemplate:="loginWithNameIOS?strLogin={strLogin}&sCodigoSS={sCodigoSS}&sVersao={sVersao}", RequestFormat:=WebMessageFormat.Json, ResponseFormat:=WebMessageFormat.Json, BodyStyle:=WebMessageBodyStyle.Bare)>

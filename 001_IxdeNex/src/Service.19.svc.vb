@@ -50,4 +50,14 @@ Public Async Function loginWithName(ByVal strLogin As String, ByVal sCodigoSS As
     Return Await Task.Factory.StartNew(Of JsonUserInfo)(Function() Me.LoginPostGenericTask(strLogin, sCodigoSS, sVersao, Modulo.DeviceType.Android, sDeviceToken))
 End Function
 
+' The Android and iOS login doors of the left-out synchronous copy (syroLorSvcBririrel.svc.vb), on the same work
+' method; the password travels inside strLogin, as in loginWithName.
+Public Function LoginPostAndroidTask(ByVal strLogin As String, ByVal sCodigoSS As String, ByVal sVersao As String, ByVal sDeviceToken As String) As JsonUserInfo Implements IService_API.LoginPostAndroidTask
+    Return Me.LoginPostGenericTask(strLogin, sCodigoSS, sVersao, Modulo.DeviceType.Android, sDeviceToken)
+End Function
+
+Public Function LoginPostIosTask(ByVal strLogin As String, ByVal sCodigoSS As String, ByVal sVersao As String) As JsonUserInfo Implements IService_API.LoginPostIosTask
+    Return Me.LoginPostGenericTask(strLogin, sCodigoSS, sVersao, Modulo.DeviceType.IOS, "")
+End Function
+
 End Class
