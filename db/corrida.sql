@@ -30,7 +30,35 @@ CREATE TABLE IF NOT EXISTS Corrida (
   NomeMotorista VARCHAR(200) NULL,
   Placa VARCHAR(20) NULL,
   Valor DECIMAL(12,2) NULL,
+  ValorCheio DECIMAL(12,2) NULL,
+  Desconto DECIMAL(12,2) NULL,
   AvaliacaoMedia DECIMAL(5,2) NULL,
   Numcham INT NULL,
-  DriverChanged TINYINT(1) NOT NULL DEFAULT 0
+  DriverChanged TINYINT(1) NOT NULL DEFAULT 0,
+  -- Radio-taxi company the ride was given to (lugares.sql: usp_IxdeNex_SetRadio).
+  RadioID INT NULL,
+  -- Payment (pagamento_jobs.sql): PaidStatus 0 open, 1 paid, 2 value under review.
+  PaidStatus INT NOT NULL DEFAULT 0,
+  PaymentType VARCHAR(10) NULL,
+  PaymentValue DOUBLE NULL,
+  Authentication VARCHAR(100) NULL,
+  UserCardIDentifier CHAR(36) NULL,
+  EStoneOrderKey CHAR(36) NULL,
+  EStoneCreditCardTransactionStatus INT NOT NULL DEFAULT 0,
+  EStoneUniqueSequentialNumber BIGINT NOT NULL DEFAULT 0,
+  TuCompraCodigoSeguimiento BIGINT NULL,
+  TuCompraNumeroAutorizacion BIGINT NULL,
+  TuCompraNumeroTransaccion BIGINT NULL,
+  TuCompraTokenTarjeta VARCHAR(100) NULL,
+  Locked TINYINT(1) NOT NULL DEFAULT 0,
+  -- Following a ride (acompanhamento.sql): Origem the app (ServicoOrigem), OriginOS the ride's number in the
+  -- origin system, MotoristaID the driver assigned, DataRenovacao the last renewal of a waiting ('N') request,
+  -- RemovidaLista 1 once the passenger removed the ride from the recent-rides list.
+  Origem INT NOT NULL DEFAULT 0,
+  OriginOS INT NOT NULL DEFAULT 0,
+  MotoristaID INT NOT NULL DEFAULT 0,
+  DataRenovacao DATETIME NULL,
+  RemovidaLista TINYINT(1) NOT NULL DEFAULT 0,
+  -- Company the ride is billed to (voucher rides; pedidos.sql), 0 none.
+  EmpresaID INT NOT NULL DEFAULT 0
 );

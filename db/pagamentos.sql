@@ -90,6 +90,10 @@ CREATE TABLE IF NOT EXISTS Cooperativa_Tarifa (
   UnidadeEspera INT NOT NULL DEFAULT 0,
   DistanciaUnidadeEspera INT NOT NULL DEFAULT 0,
   AdicionalNoturno DOUBLE NOT NULL DEFAULT 0,
+  DiscountRule INT NOT NULL DEFAULT 0,
+  DiscountRuleType INT NOT NULL DEFAULT 0,
+  MaxDiscountAllowed DOUBLE NOT NULL DEFAULT 0,
+  PriceMinDiscountApp DOUBLE NOT NULL DEFAULT 0,
   Active TINYINT(1) NOT NULL DEFAULT 1
 );
 

@@ -13,6 +13,8 @@ bash scripts/stop.sh
 bash scripts/db.sh
 if [ -f stubs/start.sh ]; then bash stubs/start.sh "$run"; fi
 export MONO_IOMAP=all
+# The code reads and writes numbers and dates the Brazilian way, as on the servers it was written for.
+export LANG=pt_BR.UTF-8
 nohup fastcgi-mono-server4 /applications=/:"$webroot" /socket=tcp:127.0.0.1:$fcgiport > "$run/fastcgi.log" 2>&1 &
 echo $! > "$run/fastcgi.pid"
 sed -e "s#__RUN__#$run#g" -e "s#__PORT__#$port#g" -e "s#__FCGIPORT__#$fcgiport#g" -e "s#__WEBROOT__#$webroot#g" \

@@ -8,6 +8,17 @@ Public Class Global_asax
 
     Sub Application_Start(ByVal sender As Object, ByVal e As EventArgs)
         ' Fires when the application is started
+        ' The service areas (Modulo.Poligonos) load before the first request and refresh every
+        ' UpdateThreadTime ms.
+        IxdeNex.Business.Modulo.Poligonos.SetLastLoadInfo()
+        IxdeNex.Business.Modulo.Poligonos.LoadInfoAsync().Wait()
+        Task.Run(Async Function()
+                     Do
+                         Await Task.Delay(IxdeNex.Business.Modulo.Poligonos.UpdateThreadTime)
+                         IxdeNex.Business.Modulo.Poligonos.SetLastLoadInfo()
+                         Await IxdeNex.Business.Modulo.Poligonos.LoadInfoAsync()
+                     Loop
+                 End Function)
     End Sub
 
     Sub Session_Start(ByVal sender As Object, ByVal e As EventArgs)

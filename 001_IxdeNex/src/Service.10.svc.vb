@@ -116,7 +116,7 @@ Partial Public Class Service
     Public Function setUserUpdateTask(sToken As String, sName As String, sCellphone As String) As cResponse Implements IService_API.setUserUpdateTask
         Dim oUsuario As cUser = New cUser(sToken, False)
         Dim ret As New cResponse
-        Dim resultStr = String.Empty
+        Dim resultStr = "-1"
 
         Try
             Dim CodigoSS = "XX"
@@ -512,14 +512,14 @@ Partial Public Class Service
             If Not objCorrida Is Nothing AndAlso objCorrida.corridaId > 0 Then
                 Dim canPaid As Boolean
 
-                If (Not String.IsNullOrEmpty(sToken) AndAlso Modulo.ValidToken(sToken) = 1) OrElse sCPF = objCorrida.usuarioCPF4 Then
+                If (Not String.IsNullOrEmpty(sToken) AndAlso Modulo.ValidToken(sToken) = 1) OrElse (Not String.IsNullOrEmpty(sCPF) AndAlso sCPF = objCorrida.usuarioCPF4) Then
                     canPaid = True
                 End If
 
                 If canPaid Then
                     If objCorrida.formapgto = "32" OrElse objCorrida.formapgto = "CS" OrElse objCorrida.formapgto = "PP" OrElse objCorrida.formapgto = "E" Then
                         Dim objValue As New cStringToDouble(sValue)
-                        If Not objValue.Value > 0 OrElse sCPF = objCorrida.usuarioCPF4 Then
+                        If Not objValue.Value > 0 OrElse (Not String.IsNullOrEmpty(sCPF) AndAlso sCPF = objCorrida.usuarioCPF4) Then
                             If objValue.Value <> -1 Then
                                 objValue = New cStringToDouble(objCorrida.price)
                             End If

@@ -10,7 +10,7 @@ Partial Public Class Service
     Implements IService_API
 
     Public Async Function newUser(nUser As cUser, type As String, sCodigoSS As String, sSO As Integer) As Task(Of Integer) Implements IService_API.newUser
-        Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "newUser", IIf(Not nUser Is Nothing, nUser.Email, ""), type, sCodigoSS, sSO, "", "", "", "", "", "")
+        Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "newUser", If(Not nUser Is Nothing, nUser.Email, ""), type, sCodigoSS, sSO, "", "", "", "", "", "")
 
         Return Await Task.Factory.StartNew(
             Function()

@@ -113,7 +113,7 @@ Implements IService_API
 
         Dim result As Boolean = Await Task.Factory.StartNew(
             Function()
-                Return True
+                Return Me.OnlineTask()
             End Function
         )
         Return result

@@ -136,6 +136,7 @@ Partial Public Class Service
                                         End If
                                     Else
                                         ok = True
+                                        vResponseParcial = New cEStoneResponse With {.status = eStoneCreditCardTransactionStatus, .uniqueSequentialNumber = eStoneUniqueSequentialNumber}
                                     End If
                                     If ok Then
                                         If vCorridaTarget.paidStatus <> 1 AndAlso Corrida.origin = 3 AndAlso vCorridaTarget.corridaId > 0 AndAlso vCorridaTarget.corridaId <> Corrida.corridaId Then
@@ -288,7 +289,7 @@ Partial Public Class Service
                             End If
                         ElseIf e IsNot Nothing Then
                             vReturn.code = e.returnCode
-                            SetLogInfoTask(New SetLogRequest With {.CodGarnevio = vUser.CodigoSS, .Info = "setCredicardTask => " & e.returnCode, .Token = "YOUR_LOG_TOKEN"})
+                            SetLogInfoTask(New SetLogRequest With {.CodGarnevio = vUser.CodigoSS, .Info = "setCredicardTask => " & e.returnCode, .Token = "<LOG_INFO_TOKEN>"})
                         End If
                     End If
                 End If

@@ -29,7 +29,7 @@ Partial Public Class Service
 
     Public Sub SetStringDate(ByVal DateString As String, ByRef DateOutput As Date)
         Try
-            System.Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture
+            If CultureInfo.DefaultThreadCurrentCulture IsNot Nothing Then System.Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture
 
             If String.IsNullOrEmpty(DateString) OrElse Not IsDate(DateString) Then
                 DateOutput = DataAccess.MinValueDateTime

@@ -182,7 +182,7 @@ Partial Public Class Service
 
         Try
             If oCorrida.corridaId > 0 Then
-                Dim sMsgSMS As String = "Seu táxi será o " & oCorrida.titulo & " da Cooperativa " & oCorrida.coopName & " de placa " & oCorrida.placa & ". Previsao de chegada: " & oCorrida.time & " min. A RodaCerta agradece a preferência."
+                Dim sMsgSMS As String = "Seu táxi será o " & oCorrida.titulo & " da Cooperativa " & oCorrida.coopName & " de placa " & oCorrida.placa & ". Previsao de chegada: " & oCorrida.time & ". A RodaCerta agradece a preferência."
                 Dim oJson As svcssGarnevio.JSONString = Modulo.SVCSS_Garnevio_SendSMS("<SMS_SERVICE_KEY>", Modulo.TipoEnvioSMS_Normal, oCorrida.cellphone, sMsgSMS, "", Nothing, oCorrida.codigoSS)
                 'Disparo do ZAPI
                 Modulo.SendZAPIMessage(0, oCorrida.cellphone, sMsgSMS)

@@ -24,7 +24,7 @@ Partial Public Class Service
                     SendZAPIMessage(0, oCorrida.cellphone, sMsg)
                 Case 1
 
-                    sMsgIWS = "Seu táxi será o " & oCorrida.titulo & " da Cooperativa " & oCorrida.coopName & " de placa " & oCorrida.placa & ". Previsao de chegada: " & IIf(oCorrida.time = "-", "menos de um minuto", oCorrida.time & " min") & ". A IxneVio agradece a preferência."
+                    sMsgIWS = "Seu táxi será o " & oCorrida.titulo & " da Cooperativa " & oCorrida.coopName & " de placa " & oCorrida.placa & ". Previsao de chegada: " & IIf(oCorrida.time = "-", "menos de um minuto", oCorrida.time) & ". A IxneVio agradece a preferência."
 
                     oJSONString = SVCSS_Garnevio_SendSMS("GARNEVIO_APP_KEY_PLACEHOLDER", TipoEnvioSMS_Normal, oCorrida.cellphone, sMsgIWS, "", Nothing, oCorrida.codigoSS)
                     SendZAPIMessage(0, oCorrida.cellphone, sMsgIWS)
@@ -43,7 +43,7 @@ Partial Public Class Service
                     SendZAPIMessage(0, oCorrida.cellphone, sMsgIWS)
                 Case 4
 
-                    sMsgIWS = "Encontramos um carro ainda mais próximo de você, o Carro " & oCorrida.titulo & " da Cooperativa " & oCorrida.coopName & " de placa " & oCorrida.placa & ". Previsao de chegada: " & IIf(oCorrida.time = "-", "menos de um minuto", oCorrida.time & " min") & ". A IxneVio agradece a preferência."
+                    sMsgIWS = "Encontramos um carro ainda mais próximo de você, o Carro " & oCorrida.titulo & " da Cooperativa " & oCorrida.coopName & " de placa " & oCorrida.placa & ". Previsao de chegada: " & IIf(oCorrida.time = "-", "menos de um minuto", oCorrida.time) & ". A IxneVio agradece a preferência."
 
                     oJSONString = SVCSS_Garnevio_SendSMS("GARNEVIO_APP_KEY_PLACEHOLDER", TipoEnvioSMS_Normal, oCorrida.cellphone, sMsgIWS, "", Nothing, oCorrida.codigoSS)
                     SendZAPIMessage(0, oCorrida.cellphone, sMsgIWS)

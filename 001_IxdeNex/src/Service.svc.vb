@@ -21,7 +21,7 @@ Partial Public Class Service
 
         Dim _ncaption As String = "LandaVio"
 
-        If CodigoSS.ToUpper = "T1" Then
+        If UCase(CodigoSS) = "T1" Then
             _ncaption = "Rota Um"
         End If
 
@@ -153,7 +153,7 @@ Partial Public Class Service
 
         Dim _ncaption As String = "LandaVio"
 
-        If CodigoSS.ToUpper = "T1" Then
+        If UCase(CodigoSS) = "T1" Then
             _ncaption = "Rota Um"
         End If
 
@@ -355,7 +355,7 @@ Partial Public Class Service
 
         Dim _ncaption As String = "LandaVio"
 
-        If CodigoSS.ToUpper = "T1" Then
+        If UCase(CodigoSS) = "T1" Then
             _ncaption = "Rota Um"
         End If
 

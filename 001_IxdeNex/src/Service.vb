@@ -168,8 +168,9 @@ Partial Public Class Service
         Try
             If Not Email.Contains("@") Then Email = Email.Replace("+55", "")
             Dim Result As String = User.ResetActivateCode(Email)
-            If Result <> -1 Then
+            If Result <> "-1" Then
                 Response = 1
+                SendActivateCode(User)
             Else
                 Response = Result
             End If
@@ -190,27 +191,41 @@ Partial Public Class Service
                 res = -1
             Else
                 res = 1
+                SendActivateCode(User)
             End If
         Catch ex As Exception
             FixErrors.TrataErroAsync("Service", "ReSendActivateCode", ex, True, "Email: " & email, False, "XX")
         End Try
         Return res
     End Function
+
+    'Envia o novo código de ativação (ResetActivateCode): SMS e Twilio ao celular do cadastro, ou e-mail quando não há celular.
+    Private Sub SendActivateCode(User As cUser)
+        Try
+            If Not String.IsNullOrEmpty(User.Cellphone) Then
+                SVCSS_Garnevio_SendSMS("YOUR-SMS-API-CREDENTIAL", TipoEnvioSMS_Prioritario, User.Cellphone, "Utilize o código " & User.ActivateCode & " para liberar seu acesso ao LandaVio.", "", Nothing, "XX")
+                SendTwilioMessage(User.Cellphone, User.ActivateCode)
+            ElseIf Not String.IsNullOrEmpty(User.Email) Then
+                EnviarEmail("Ativação LandaVio", GetMessage_ActiveEmail(User, ""), User.Email, True, SendEmailsTo, Nothing, Nothing)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
     Public Function sendSMSClientTask(sCorridaID As Integer, sMsg As String, sTipoMsg As Integer) As Integer Implements IService_API.sendSMSClientTask
         Dim cc As New cCorrida(sCorridaID)
         Try
             Dim mMsg As String
             Select Case sTipoMsg
                 Case 0
-                    mMsg = ""
+                    mMsg = sMsg
                 Case 1
-                    mMsg = "Seu táxi será o " & cc.titulo & " da Cooperativa " & cc.coopName & " de placa " & cc.placa & ". Previsao de chegada: " & IIf(cc.time = "-", "menos de um minuto", cc.time & " min") & " min. A TáxiON agradece a preferência."
+                    mMsg = "Seu táxi será o " & cc.titulo & " da Cooperativa " & cc.coopName & " de placa " & cc.placa & ". Previsao de chegada: " & IIf(cc.time = "-", "menos de um minuto", cc.time) & ". A TáxiON agradece a preferência."
                 Case 2
                     mMsg = "Seu táxi " & cc.titulo & " da Cooperativa " & cc.coopName & " encontra-se no local. TáxiON agradece a preferência."
                 Case 3
                     mMsg = "Seu táxi " & cc.titulo & " da Cooperativa " & cc.coopName & " está no trânsito e pode atrasar um pouco. Pedimos desculpas pelo transtorno. A TáxiON agradece a preferência."
                 Case 4
-                    mMsg = "Encontramos um carro ainda mais próximo de você, o Carro " & cc.titulo & " da Cooperativa " & cc.coopName & " de placa " & cc.placa & ". Previsao de chegada: " & IIf(cc.time = "-", "menos de um minuto", cc.time & " min") & ". A TáxiON agradece a preferência."
+                    mMsg = "Encontramos um carro ainda mais próximo de você, o Carro " & cc.titulo & " da Cooperativa " & cc.coopName & " de placa " & cc.placa & ". Previsao de chegada: " & IIf(cc.time = "-", "menos de um minuto", cc.time) & ". A TáxiON agradece a preferência."
                 Case Else
                     mMsg = ""
             End Select
@@ -365,6 +380,7 @@ Partial Public Class Service
             Cellphone = Cellphone.Replace("+55", "")
             userval = ValidationUser(Cellphone)
             If Not String.IsNullOrEmpty(userval.Item1) Then
+                ValidationOK = False
                 BasicResponse.SetValue(cTipoStatus.Erro_Interno, userval.Item1, userval.Item2, userval.Item3, Nothing, Nothing)
             End If
             If ValidationOK Then

@@ -373,7 +373,7 @@ Partial Public Class Service
             Params.Add(oDB.CreateInParam("@CodCoop", SqlDbType.VarChar, 0))
             '========================================================================================
 
-            Params.Add(oDB.CreateInParam("@CompanyID", SqlDbType.Int, IIf(String.IsNullOrEmpty(sCompanyID), 0, EstoneID)))
+            Params.Add(oDB.CreateInParam("@CompanyID", SqlDbType.Int, IIf(String.IsNullOrEmpty(sCompanyID), 0, sCompanyID)))
 
             Params.Add(oDB.CreateInParam("@Numcham", SqlDbType.Int, 0))
             Params.Add(oDB.CreateInParam("@Origin", SqlDbType.Int, 4))

@@ -67,9 +67,10 @@ Public Module Modulo
 
 #Region " Enums "
 
+    ''' <summary>The app's phone system; the login messages (JsonUserInfo.Setmessages) are keyed by 1 and 2.</summary>
     Public Enum DeviceType
-        Android = 0
-        IOS = 1
+        Android = 1
+        IOS = 2
     End Enum
 
     ''' <summary>Operation code given to GenerateServiceKey.</summary>

@@ -128,10 +128,10 @@ Public Class cSSPAList
                     For j = 0 To nvert
                         inc = j + 1
 
-                        ' The string goes back to Double through the current culture, so these
-                        ' coordinates assume a culture whose decimal separator is a comma.
-                        xpont1 = .Item(i).Poligono.Pontos(j).Latitude.ToString().Replace(".", ",")
-                        ypont1 = .Item(i).Poligono.Pontos(j).Longitude.ToString().Replace(".", ",")
+                        ' The string goes back to Double through the current culture, so its dot
+                        ' becomes that culture's decimal separator first.
+                        xpont1 = .Item(i).Poligono.Pontos(j).Latitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
+                        ypont1 = .Item(i).Poligono.Pontos(j).Longitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
 
 
                         ' segundo ponto do poligono
@@ -141,8 +141,8 @@ Public Class cSSPAList
                             inc = 0
                         End If
 
-                        xpont2 = .Item(i).Poligono.Pontos(inc).Latitude.ToString().Replace(".", ",")
-                        ypont2 = .Item(i).Poligono.Pontos(inc).Longitude.ToString().Replace(".", ",")
+                        xpont2 = .Item(i).Poligono.Pontos(inc).Latitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
+                        ypont2 = .Item(i).Poligono.Pontos(inc).Longitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
 
 
                         ' http://www.realtimerendering.com/resources/GraphicsGems/gemsiv/ptpoly_haines/ptinpoly.c
@@ -213,8 +213,8 @@ Public Class cSSPAList
                     For j = 0 To nvert
                         inc = j + 1
 
-                        xpont1 = PA.Poligono.Pontos.Item(j).Latitude.ToString().Replace(".", ",")
-                        ypont1 = PA.Poligono.Pontos.Item(j).Longitude.ToString().Replace(".", ",")
+                        xpont1 = PA.Poligono.Pontos.Item(j).Latitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
+                        ypont1 = PA.Poligono.Pontos.Item(j).Longitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
 
 
                         'Proximo Ponto
@@ -222,8 +222,8 @@ Public Class cSSPAList
                             inc = 0
                         End If
 
-                        xpont2 = PA.Poligono.Pontos.Item(inc).Latitude.ToString().Replace(".", ",")
-                        ypont2 = PA.Poligono.Pontos.Item(inc).Longitude.ToString().Replace(".", ",")
+                        xpont2 = PA.Poligono.Pontos.Item(inc).Latitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
+                        ypont2 = PA.Poligono.Pontos.Item(inc).Longitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
 
                         ' http://www.realtimerendering.com/resources/GraphicsGems/gemsiv/ptpoly_haines/ptinpoly.c
                         ' x,y esta entre os vertices do Poligono? entra ou nao entra
@@ -363,8 +363,8 @@ Public Class cSSPAList
                     For j = 0 To nvert
                         inc = j + 1
 
-                        xpont1 = PA.Poligono.Pontos.Item(j).Latitude.ToString().Replace(".", ",")
-                        ypont1 = PA.Poligono.Pontos.Item(j).Longitude.ToString().Replace(".", ",")
+                        xpont1 = PA.Poligono.Pontos.Item(j).Latitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
+                        ypont1 = PA.Poligono.Pontos.Item(j).Longitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
 
 
                         'Proximo Ponto
@@ -372,8 +372,8 @@ Public Class cSSPAList
                             inc = 0
                         End If
 
-                        xpont2 = PA.Poligono.Pontos.Item(inc).Latitude.ToString().Replace(".", ",")
-                        ypont2 = PA.Poligono.Pontos.Item(inc).Longitude.ToString().Replace(".", ",")
+                        xpont2 = PA.Poligono.Pontos.Item(inc).Latitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
+                        ypont2 = PA.Poligono.Pontos.Item(inc).Longitude.ToString().Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
 
                         ' http://www.realtimerendering.com/resources/GraphicsGems/gemsiv/ptpoly_haines/ptinpoly.c
                         ' x,y esta entre os vertices do Poligono? entra ou nao entra
@@ -446,7 +446,7 @@ Public Class cSSPAList
                         Me.Add(New cSSPA(iPA(0), iPA(1), iPA(2), iPA(3), iPA(4), iPA(5), iPA(6), iPA(7), iPA(8), iPA(9), iPA(10), iPA(11), iPA(12), iPA(13)))
                         PAIdSListRemove.Add(iPA(0))
                     ElseIf PA.LastUpdateDate < iPA(7) Then
-                        PA = New cSSPA(iPA(0), iPA(1), iPA(2), iPA(3), iPA(4), iPA(5), iPA(6), iPA(7), iPA(8), iPA(9), iPA(10), iPA(11), iPA(12), iPA(13))
+                        PA.SetMe(iPA(0), iPA(1), iPA(2), iPA(3), iPA(4), iPA(5), iPA(6), iPA(7), iPA(8), iPA(9), iPA(10), iPA(11), iPA(12), iPA(13))
                         PA.Poligono.PontosTemp.Clear()
                         PAIdSListRemove.Add(iPA(0))
                     End If

@@ -7,7 +7,7 @@
 ' error to Console.Error and Trace.
 Namespace DVO.Core.DataAccess
 
-    Public Class DataAccess
+    Partial Public Class DataAccess
         Implements IDisposable
 
         ' Only LogFalse is named by a caller; the methods set Success or Failure.
@@ -210,6 +210,7 @@ Namespace DVO.Core.DataAccess
             Using cmd = NewCommand(text, params, isProcedure, tr)
                 work(cmd)
             End Using
+            If isProcedure Then SendQueuedMail(tr)
         End Sub
 
         Private Function NewCommand(text As String, params As IEnumerable(Of IDbDataParameter), isProcedure As Boolean, tr As MySqlConnector.MySqlTransaction) As MySqlConnector.MySqlCommand

@@ -268,8 +268,15 @@ Public Class DispatchServer
         Return d
     End Function
 
+    ' The dispatch server is a Brazilian server: numbers it writes as text carry decimal commas.
+    Private Shared ReadOnly Brazil As CultureInfo = CultureInfo.GetCultureInfo("pt-BR")
+
     Private Shared Function Money(value As Double) As String
-        Return value.ToString("0.00", CultureInfo.InvariantCulture)
+        Return value.ToString("0.00", Brazil)
+    End Function
+
+    Private Shared Function Br(value As Double) As String
+        Return value.ToString(Brazil)
     End Function
 
     Private Shared Function EtaMinutes(d As DispatchDriver, r As DispatchRide) As Integer
@@ -344,7 +351,7 @@ Public Class DispatchServer
             If Not Rides.TryGetValue(vCorridaID, r) OrElse Not SameCoop(r.CodGarnevio, Coop(vCodGarnevio)) Then Return ""
             Dim d = DriverOf(r)
             Dim fields As String() = {
-                If(d Is Nothing, "0", d.Titulo), If(d Is Nothing, "0", Inv(d.Lat)), If(d Is Nothing, "0", Inv(d.Lng)), r.Status, Money(r.Price),
+                If(d Is Nothing, "0", d.Titulo), If(d Is Nothing, "0", Br(d.Lat)), If(d Is Nothing, "0", Br(d.Lng)), r.Status, Money(r.Price),
                 If(d Is Nothing, "", d.Name), If(d Is Nothing, "", d.Phone), If(d Is Nothing, "", d.Plate),
                 If(d Is Nothing OrElse r.Status <> "TA" AndAlso r.Status <> "T", "", EtaMinutes(d, r) & " min"), r.RideID,
                 Money(r.PriceFull), Money(r.Discount) & "|"}
@@ -378,7 +385,7 @@ Public Class DispatchServer
     End Function
 
     Private Shared Function ToPosition(d As DispatchDriver) As S.Position
-        Return New S.Position With {._Lat = Inv(d.Lat), ._Lng = Inv(d.Lng), ._Datetime = d.PositionUtc, ._Titulo = d.Titulo, ._Status = d.Status, ._CodGarnevio = d.CodGarnevio,
+        Return New S.Position With {._Lat = Br(d.Lat), ._Lng = Br(d.Lng), ._Datetime = d.PositionUtc, ._Titulo = d.Titulo, ._Status = d.Status, ._CodGarnevio = d.CodGarnevio,
             ._TaxiComum = d.TaxiComum, ._TaxiCadeirante = d.TaxiCadeirante, ._TaxiExecutivo = d.TaxiExecutivo, ._TaxiMulher = d.TaxiMulher, ._TaxiCamioneta = d.TaxiCamioneta}
     End Function
 
@@ -537,10 +544,10 @@ Public Class DispatchServer
             Return New S.GetCorridaInfoWebResult With {
                 .Identifier = r.CorridaID & "-" & r.Identifier, .Status = r.Status, .Address = r.Address, .Rua = r.Address, .Numero = r.AddressNumber,
                 .Bairro = r.Neighborhood, .Cidade = r.City, .Complemento = "", .Destiny = r.Destination, .Prog = r.Prog,
-                .Lat = Inv(r.Lat), .Lng = Inv(r.Lng), .LatDestiny = Inv(r.LatDestiny), .LngDestiny = Inv(r.LngDestiny),
+                .Lat = Br(r.Lat), .Lng = Br(r.Lng), .LatDestiny = Br(r.LatDestiny), .LngDestiny = Br(r.LngDestiny),
                 .Titulo = If(d Is Nothing, "", d.Titulo), .DriversName = If(d Is Nothing, "", d.Name), .TelMotorista = If(d Is Nothing, "", d.Phone),
                 .Placa = If(d Is Nothing, "", d.Plate), .Marca = If(d Is Nothing, "", d.Brand), .Modelo = If(d Is Nothing, "", d.Model),
-                .LatVtr = If(d Is Nothing, "0", Inv(d.Lat)), .LngVtr = If(d Is Nothing, "0", Inv(d.Lng)), .DataGPS = If(d Is Nothing, Date.MinValue, d.PositionUtc),
+                .LatVtr = If(d Is Nothing, "0", Br(d.Lat)), .LngVtr = If(d Is Nothing, "0", Br(d.Lng)), .DataGPS = If(d Is Nothing, Date.MinValue, d.PositionUtc),
                 .Time = If(d Is Nothing, "", eta & " min"), .DataHoraChegada = If(d Is Nothing, Date.MinValue, Date.UtcNow.AddMinutes(eta)),
                 .LinkSmsFollowDriver = If(d Is Nothing, 0, 1)}
         End SyncLock
