@@ -1,4 +1,4 @@
--- Procedures of the business classes clsCoopParameters, CorridaInfo and cCorrida.SAVE_ALL.
+-- Procedures of the business classes clsCoopParameters, CorridaInfo and of Service.SetAvaliacaoTask.
 -- They read the rides table Corrida (created with the ride schema, not here), using the columns
 -- CorridaID, CorridaIDTarget, CorridaIDentifier, Celular, Telefone1, Telefone2, CodigoSS (as in usuarios.sql).
 -- Parameter names equal the callers' (without @); columns are always table-qualified, since an

@@ -5,15 +5,7 @@
 ''' </summary>
 Public Class AccountTests
 
-    ''' <summary>The test switches of the stand-in servers (stubs/Servers/Program.vb, fixed port).</summary>
-    Private Const StandIns As String = "http://127.0.0.1:8706"
     Private Const ManualActivationKey As String = "YOUR_MANUAL_ACTIVATION_KEY"
-
-    Private Shared Function NewCoop() As String
-        Dim code = UniqueCode("A")
-        TestDb.Exec("INSERT INTO Cooperativa (CodigoSS, NomeFantasia) VALUES (@p0, 'Coop Contas')", code)
-        Return code
-    End Function
 
     Private Shared Sub RemoveCoop(code As String)
         TestDb.Exec("DELETE FROM User_Temp WHERE CodigoSS = @p0", code)
@@ -21,42 +13,11 @@ Public Class AccountTests
         TestDb.Exec("DELETE FROM Cooperativa WHERE CodigoSS = @p0", code)
     End Sub
 
-    ''' <summary>A mobile number that passes the service's checks (DDD 11, nine digits starting with 9).</summary>
-    Private Shared Function NewCellphone() As String
-        Return "119" & (New Random(Guid.NewGuid.GetHashCode)).Next(10000000, 99999999).ToString
-    End Function
-
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As String
-        Using cn As New MySqlConnector.MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlConnector.MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return Convert.ToString(cmd.ExecuteScalar())
-            End Using
-        End Using
-    End Function
-
-    Private Shared Function Q(value As String) As String
-        Return Uri.EscapeDataString(value)
-    End Function
-
     ''' <summary>C of a cResponse answer, or the bare Integer answer.</summary>
     Private Shared Function Code(answer As String) As Integer
         Dim m = Text.RegularExpressions.Regex.Match(answer, """C"":(-?\d+)")
         If m.Success Then Return CInt(m.Groups(1).Value)
         Return CInt(answer.Trim)
-    End Function
-
-    ''' <summary>The texts the SMS relay stand-in was given for this cellphone, oldest first.</summary>
-    Private Shared Function SmsTo(cellphone As String) As List(Of String)
-        Dim journal As String
-        Using web As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
-            journal = web.DownloadString(StandIns & "/_test/journal/sms")
-        End Using
-        Return Newtonsoft.Json.Linq.JArray.Parse(journal).
-            Where(Function(i) CStr(i("cellPhone")) = cellphone).Select(Function(i) CStr(i("message"))).ToList
     End Function
 
     ''' <summary>The four-digit code of the last SMS sent to this cellphone.</summary>
@@ -75,7 +36,7 @@ Public Class AccountTests
 
     <Fact>
     Public Sub A1_Register_EveryVariantSavesAPreRegistrationAndSendsItsCodeBySms()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("A", "Coop Contas")
         Try
             For Each op In {"newUserPost", "newUserPostTask", "newUserPost2", "newUserPost2Task", "newUserPost3", "newUserPost3Task", "newUserPost4", "newUserPost4Task"}
                 Dim phone = NewCellphone()
@@ -98,7 +59,7 @@ Public Class AccountTests
 
     <Fact>
     Public Sub A2_Activate_WithTheCodeFromTheSmsCreatesTheAccount()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("A", "Coop Contas")
         Try
             Dim phone = NewCellphone()
             Assert.Equal(1, Code(RegisterByPhone(coop, phone)))
@@ -106,7 +67,7 @@ Public Class AccountTests
             Dim wrong = If(sms = "1000", "1001", "1000")
             Assert.Equal(4, Code(GetText("/Service.svc/accountValidatePost?code=" & wrong & "&email=" & phone)))
             Assert.Equal(1, Code(GetText("/Service.svc/accountValidatePost?code=" & sms & "&email=%2B55" & phone)))
-            Assert.Equal(coop, Scalar("SELECT CodigoSS FROM `User` WHERE Cellphone = @p0", phone))
+            Assert.Equal(coop, ScalarText("SELECT CodigoSS FROM `User` WHERE Cellphone = @p0", phone))
             ' The Integer variant on a second registration; an unknown login answers 3.
             Dim phone2 = NewCellphone()
             RegisterByPhone(coop, phone2)
@@ -119,7 +80,7 @@ Public Class AccountTests
 
     <Fact>
     Public Sub A3_CompletePreRegistration_SetsNameAndPasswordAndAnswersTheAccountId()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("A", "Coop Contas")
         Try
             ' Registered without a password: a pre-registration (Save gives 4) with its code by SMS.
             Dim phone = NewCellphone()
@@ -130,7 +91,7 @@ Public Class AccountTests
             Dim answer = PostJson("/Service.svc/AccountValidateAndEdit", body)
             Assert.Equal(1, Code(answer))
             Dim sid = Newtonsoft.Json.Linq.JObject.Parse(answer)("V").ToString
-            Assert.Equal(sid, Scalar("SELECT LoginTokenSID FROM `User` WHERE Cellphone = @p0 AND Email = @p1 AND Name = 'Cid'", phone, email))
+            Assert.Equal(sid, ScalarText("SELECT LoginTokenSID FROM `User` WHERE Cellphone = @p0 AND Email = @p1 AND Name = 'Cid'", phone, email))
             ' Again: the account exists now.
             Assert.Equal(3, Code(PostJson("/Service.svc/AccountValidateAndEditTask", body)))
             ' The mistake it checks for: no code.
@@ -144,7 +105,7 @@ Public Class AccountTests
 
     <Fact>
     Public Sub A4_ResendActivationCode_SendsANewCodeThatActivatesTheAccount()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("A", "Coop Contas")
         Try
             Dim phone = NewCellphone()
             RegisterByPhone(coop, phone)
@@ -156,7 +117,7 @@ Public Class AccountTests
             Assert.Equal("1", GetText("/Service.svc/ReSendActivateCode?Email=%2B55" & phone))
             Assert.Equal(sent + 1, SmsTo(phone).Count)
             Dim second = SmsCode(phone)
-            Assert.Equal(second, Scalar("SELECT Verification_Code FROM User_Temp WHERE Cellphone = @p0", phone))
+            Assert.Equal(second, ScalarText("SELECT Verification_Code FROM User_Temp WHERE Cellphone = @p0", phone))
             ' The variant without the interval sends at once.
             Assert.Equal("1", GetText("/Service.svc/ReSendActivateCodeTask?Email=" & phone))
             Assert.Equal(sent + 2, SmsTo(phone).Count)
@@ -170,7 +131,7 @@ Public Class AccountTests
 
     <Fact>
     Public Sub A5_ManualActivation_SendsTheActivationLinkOfThePreRegistration()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("A", "Coop Contas")
         Try
             Dim phone = NewCellphone()
             RegisterByPhone(coop, phone)
@@ -214,13 +175,13 @@ Public Class AccountTests
 
     <Fact>
     Public Sub Register_RefusesWhatItsChecksRefuseAndSavesNothing()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("A", "Coop Contas")
         Try
             ' A phone that is not a mobile number (newUserPost used to save it anyway).
             Dim badPhone = GetText("/Service.svc/newUserPost?Name=Ivo&Email=&Cellphone=1198765&Password=pw1&FacebookID=&Login=&CompanyID=" & coop & "&SystemOP=1")
             Assert.Equal(-1, Code(badPhone))
             Assert.Contains("Favor digitar DDD + Telefone", badPhone)
-            Assert.Equal("0", Scalar("SELECT COUNT(*) FROM User_Temp WHERE CodigoSS = @p0", coop))
+            Assert.Equal("0", ScalarText("SELECT COUNT(*) FROM User_Temp WHERE CodigoSS = @p0", coop))
             ' No cellphone: the e-mail must be well formed.
             Dim badEmail = GetText("/Service.svc/newUserPost3?Name=Ivo&Email=ivo%40&Password=pw1&CodigoSS=" & coop)
             Assert.Equal(-1, Code(badEmail))
@@ -231,7 +192,7 @@ Public Class AccountTests
             Assert.Equal("-1", PostJson("/Service.svc/newUser?type=&sCodigoSS=" & coop & "&sSO=1", "null"))
             ' No company at all (the parameter left out).
             Assert.Contains("Empresa não informada", GetText("/Service.svc/newUserPost2?Name=Ivo&Cellphone=" & NewCellphone() & "&Password=pw1"))
-            Assert.Equal("0", Scalar("SELECT COUNT(*) FROM User_Temp WHERE CodigoSS = @p0", coop))
+            Assert.Equal("0", ScalarText("SELECT COUNT(*) FROM User_Temp WHERE CodigoSS = @p0", coop))
         Finally
             RemoveCoop(coop)
         End Try
@@ -239,7 +200,7 @@ Public Class AccountTests
 
     <Fact>
     Public Sub Register_AnExistingLoginAnswersItsAccountAndSendsALoginCode()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("A", "Coop Contas")
         Try
             Dim phone = NewCellphone()
             RegisterByPhone(coop, phone)
@@ -247,10 +208,10 @@ Public Class AccountTests
             Dim sent = SmsTo(phone).Count
             Dim again = GetText("/Service.svc/newUserPost2?Name=Teste&Email=&Cellphone=" & phone & "&Password=pw1&CodigoSS=" & coop & "&SMSLogin=true")
             Assert.Equal(3, Code(again))
-            Assert.Equal(Scalar("SELECT LoginTokenSID FROM `User` WHERE Cellphone = @p0", phone), Newtonsoft.Json.Linq.JObject.Parse(again)("V").ToString)
+            Assert.Equal(ScalarText("SELECT LoginTokenSID FROM `User` WHERE Cellphone = @p0", phone), Newtonsoft.Json.Linq.JObject.Parse(again)("V").ToString)
             Assert.Equal(sent + 1, SmsTo(phone).Count)
             Assert.Contains("para acessar", SmsTo(phone).Last)
-            Assert.Equal(SmsCode(phone), Scalar("SELECT ActivateCode FROM `User` WHERE Cellphone = @p0", phone))
+            Assert.Equal(SmsCode(phone), ScalarText("SELECT ActivateCode FROM `User` WHERE Cellphone = @p0", phone))
         Finally
             RemoveCoop(coop)
         End Try
@@ -258,15 +219,15 @@ Public Class AccountTests
 
     <Fact>
     Public Sub FacebookSignUpWithoutPhone_IsActivatedAtOnce()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("A", "Coop Contas")
         Try
             Dim email = UniqueCode("fb") & "@example.com"
             Assert.Equal(8, Code(GetText("/Service.svc/newUserPost4?Name=Gil&Email=" & Q(email) & "&Password=pw1&FacebookID=fb123&CodigoSS=" & coop)))
-            Assert.Equal("fb123", Scalar("SELECT FacebookID FROM `User` WHERE Email = @p0 AND CodigoSS = @p1", email, coop))
+            Assert.Equal("fb123", ScalarText("SELECT FacebookID FROM `User` WHERE Email = @p0 AND CodigoSS = @p1", email, coop))
             Dim email2 = UniqueCode("fb") & "@example.com"
             Assert.Equal("1", PostJson("/Service.svc/newUser?type=FBK&sCodigoSS=" & coop & "&sSO=2", "{""Name"":""Gil"",""Email"":""" & email2 & """,""Password"":""pw1"",""FacebookID"":""fb456""}"))
-            Assert.Equal("fb456", Scalar("SELECT FacebookID FROM `User` WHERE Email = @p0 AND CodigoSS = @p1", email2, coop))
-            Assert.Equal("0", Scalar("SELECT COUNT(*) FROM User_Temp WHERE CodigoSS = @p0", coop))
+            Assert.Equal("fb456", ScalarText("SELECT FacebookID FROM `User` WHERE Email = @p0 AND CodigoSS = @p1", email2, coop))
+            Assert.Equal("0", ScalarText("SELECT COUNT(*) FROM User_Temp WHERE CodigoSS = @p0", coop))
         Finally
             RemoveCoop(coop)
         End Try

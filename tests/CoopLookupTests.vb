@@ -7,29 +7,8 @@ Imports Newtonsoft.Json.Linq
 ''' from the sample data db/lugares_amostra.sql, which the service loads at its start.
 ''' </summary>
 Public Class CoopLookupTests
-    Private Const StandIns As String = "http://127.0.0.1:8706"
     Private Const InCentro As String = "-23.55", InCentroLng As String = "-46.63"
     Private Const InSul As String = "-23.63", InSulLng As String = "-46.65"
-
-    Private Shared Sub TellDispatchCoop(json As String)
-        Using web As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
-            web.Headers(Net.HttpRequestHeader.ContentType) = "application/json"
-            web.UploadString(StandIns & "/_test/dispatch/coop", json)
-        End Using
-    End Sub
-
-    ''' <summary>A logged-in session of a new account: its token; userId is the account.</summary>
-    Private Shared Function NewSession(ByRef userId As Long) As String
-        Dim token = UniqueCode("TK")
-        userId = TestDb.Exec("INSERT INTO `User` (Name, Email, Login) VALUES ('Teste', @p0, @p0)", token & "@teste.local")
-        TestDb.Exec("INSERT INTO User_Session (Token, UserID, Active) VALUES (@p0, @p1, 1)", token, userId)
-        Return token
-    End Function
-
-    Private Shared Sub RemoveSession(token As String, userId As Long)
-        TestDb.Exec("DELETE FROM User_Session WHERE Token = @p0", token)
-        TestDb.Exec("DELETE FROM `User` WHERE UserID = @p0", userId)
-    End Sub
 
     Private Shared Sub AddCoop(code As String, Optional active As Integer = 1)
         TestDb.Exec("INSERT INTO Cooperativa (CodigoSS, NomeFantasia, Telefone1, Telefone2, Active, Cadastro_Empresa) VALUES (@p0, 'Coop Teste', '1111', '2222', @p1, 'Cadastre-se em teste.local')", code, active)
@@ -142,7 +121,7 @@ Public Class CoopLookupTests
     Public Sub C3_Parameters_AreTheAreasOwnInsideAnAreaAndTheCoopsOutside()
         Dim code = UniqueCode("P")
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Teste", userId)
         TestDb.Exec("INSERT INTO Cooperativa_Parametro (CodGarnevio, PaID, Parametros, MinCarYear) VALUES (@p0, 0, 'coop', 2010), (@p0, 9001, 'centro', 2016)", code)
         Try
             Dim inside = PostObject("/Service.svc/getParameters", "{""token"":""" & token & """,""codGarnevio"":""" & code & """,""latitude"":" & InCentro & ",""longitude"":" & InCentroLng & "}")
@@ -162,7 +141,7 @@ Public Class CoopLookupTests
             Assert.Equal("""xx""", GetText($"/Service.svc/GetStartupParametersTask?sToken={token}&sCodGarnevio={code}X"))
         Finally
             TestDb.Exec("DELETE FROM Cooperativa_Parametro WHERE CodGarnevio = @p0", code)
-            RemoveSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
@@ -192,7 +171,7 @@ Public Class CoopLookupTests
     <Fact>
     Public Sub C5_EstimatedTime_ComesFromTheChosenRouteService()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Teste", userId)
         Try
             Dim trip = """latitude"":-23.55,""longitude"":-46.63,""latitudeDestino"":-23.60,""longitudeDestino"":-46.68}"
             Dim google = PostObject("/Service.svc/getEstimatedTime", "{""token"":""" & token & """,""source"":1," & trip)
@@ -208,7 +187,7 @@ Public Class CoopLookupTests
             Dim badToken = PostObject("/Service.svc/getEstimatedTime", "{""token"":""" & token & "X"",""source"":1," & trip)
             Assert.Equal("Invalid access token", CStr(badToken("d1")))
         Finally
-            RemoveSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
@@ -218,7 +197,7 @@ Public Class CoopLookupTests
     Public Sub C6_Radios_AreListedPerAreaAndOneTakesTheRide()
         Dim code = UniqueCode("R")
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Teste", userId)
         Dim everywhere = TestDb.Exec("INSERT INTO Radio (CodGarnevio, PaID, Numero, Nome) VALUES (@p0, 0, 1, 'Rádio Geral')", code)
         Dim south = TestDb.Exec("INSERT INTO Radio (CodGarnevio, PaID, Numero, Nome) VALUES (@p0, 9002, 2, 'Rádio Sul')", code)
         Dim ride = TestDb.Exec("INSERT INTO Corrida (CodigoSS, Passageiro) VALUES (@p0, 'Teste')", code)
@@ -239,7 +218,7 @@ Public Class CoopLookupTests
         Finally
             TestDb.Exec("DELETE FROM Corrida WHERE CorridaID = @p0", ride)
             TestDb.Exec("DELETE FROM Radio WHERE CodGarnevio = @p0", code)
-            RemoveSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
@@ -248,7 +227,7 @@ Public Class CoopLookupTests
     <Fact>
     Public Sub C7_Favourites_AreAddedListedSinceTheLastSyncAndDeleted()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Teste", userId)
         Try
             Dim added = JObject.Parse(GetText($"/Service.svc/setInsertFavorits?sTitle=Casa&sAddress=Rua%20A&sAddress_Number=10&sNeighborhood=Centro&sCity=SP&sState=SP&sLat=-23.55&sLng=-46.63&sToken={token}&sFavoritoTypeId=0"))
             Assert.Equal("1", CStr(added("C")))
@@ -275,7 +254,7 @@ Public Class CoopLookupTests
             Assert.Equal({"2", "Session expired"}, {CStr(expired("C")), CStr(expired("D1"))})
         Finally
             TestDb.Exec("DELETE FROM Favorito WHERE UserID = @p0", userId)
-            RemoveSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 

@@ -6,48 +6,13 @@
 ''' </summary>
 Public Class MessageTests
 
-    ''' <summary>The test switches of the stand-in servers (stubs/Servers/Program.vb, fixed port).</summary>
-    Private Const StandIns As String = "http://127.0.0.1:8706"
     Private Const SendSmsToken As String = "YOUR-SEND-SMS-TOKEN"
 
     ' ---------------------------------------------------------------- helpers
 
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using cn As New MySqlConnector.MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlConnector.MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Private Shared Function Json(text As String) As Newtonsoft.Json.Linq.JToken
-        Return Newtonsoft.Json.Linq.JToken.Parse(text)
-    End Function
-
-    ''' <summary>What a stand-in was sent (journal "sms", "fcm", ...), oldest first.</summary>
-    Private Shared Function Journal(kind As String) As List(Of Newtonsoft.Json.Linq.JToken)
-        Using web As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
-            Return Newtonsoft.Json.Linq.JArray.Parse(web.DownloadString(StandIns & "/_test/journal/" & kind)).ToList
-        End Using
-    End Function
-
-    ''' <summary>The texts the SMS relay stand-in took for this cellphone, oldest first.</summary>
-    Private Shared Function SmsTo(cellphone As String) As List(Of String)
-        Return Journal("sms").Where(Function(i) CStr(i("cellPhone")) = cellphone).Select(Function(i) CStr(i("message"))).ToList
-    End Function
-
     ''' <summary>The pushes the FCM stand-in took for this receiver, oldest first.</summary>
     Private Shared Function PushesTo(sendTo As String) As List(Of Newtonsoft.Json.Linq.JToken)
         Return Journal("fcm").Where(Function(i) CStr(i("message")("to")) = sendTo).ToList
-    End Function
-
-    ''' <summary>A mobile number the relay takes (13 digits, unique per call).</summary>
-    Private Shared Function NewCellphone() As String
-        Return "55119" & (New Random(Guid.NewGuid.GetHashCode)).Next(10000000, 99999999).ToString
     End Function
 
     ''' <summary>A ride of the coop (made "Coop Msg" if new), driver 42, plate ABC1234, arriving in 7 minutes.</summary>
@@ -63,20 +28,6 @@ Public Class MessageTests
         TestDb.Exec("DELETE FROM Cooperativa WHERE CodigoSS = @p0", coop)
     End Sub
 
-    ''' <summary>An account with an open session; returns the session token.</summary>
-    Private Shared Function NewSession(ByRef userId As Long) As String
-        Dim token = UniqueCode("TK")
-        userId = TestDb.Exec("INSERT INTO `User` (Name, Login) VALUES ('Msg', @p0)", token)
-        TestDb.Exec("INSERT INTO User_Session (Token, UserID, Active) VALUES (@p0, @p1, 1)", token, userId)
-        Return token
-    End Function
-
-    Private Shared Sub DropSession(token As String, userId As Long)
-        TestDb.Exec("DELETE FROM User_Device WHERE UserID = @p0", userId)
-        TestDb.Exec("DELETE FROM User_Session WHERE Token = @p0", token)
-        TestDb.Exec("DELETE FROM `User` WHERE UserID = @p0", userId)
-    End Sub
-
     Private Shared Function FcmBody(fields As String) As String
         Return "{" & fields & ",""title"":""Oi"",""text"":""Seu carro"",""action"":""RIDE"",""dataValues"":""" &
                Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("{""corrida"":""77""}")) & """}"
@@ -87,7 +38,7 @@ Public Class MessageTests
     <Fact>
     Public Sub M1_Push_ReachesFcm()
         Dim userId As Long
-        Dim session = NewSession(userId)
+        Dim session = NewSession("Msg", userId)
         Dim coop = UniqueCode("M")
         Try
             ' To a registration token given by the caller, with the data values decoded into the message.
@@ -101,7 +52,7 @@ Public Class MessageTests
             ' To the devices of a ride's passenger.
             Dim device2 = UniqueCode("dev")
             TestDb.Exec("INSERT INTO User_Device (DeviceToken, UserID) VALUES (@p0, @p1)", device2, userId)
-            Dim ride = NewRide(coop, NewCellphone(), "T", userId)
+            Dim ride = NewRide(coop, "55" & NewCellphone(), "T", userId)
             Assert.Equal(1, CInt(Json(PostJson("/Service.svc/sendFCMGoogleTask", FcmBody("""corridaId"":" & ride)))("code")))
             Assert.Equal("RIDE", CStr(PushesTo(device2).Single()("message")("data")("action")))
 
@@ -111,14 +62,14 @@ Public Class MessageTests
             Assert.Equal("Invalid input parameters.", CStr(refused("d1")))
         Finally
             DropRides(coop)
-            DropSession(session, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
     <Fact>
     Public Sub M2_RideSms_ReachesPassenger()
         Dim coop = UniqueCode("M")
-        Dim phone = NewCellphone()
+        Dim phone = "55" & NewCellphone()
         Try
             Dim ride = NewRide(coop, phone)
             Assert.Equal(1, CInt(Json(GetText("/Service.svc/setSendSMSDispatch?sCorridaID=" & ride))("C")))
@@ -141,7 +92,7 @@ Public Class MessageTests
 
     <Fact>
     Public Sub M3_SendSms_ReachesRelay()
-        Dim phone = NewCellphone()
+        Dim phone = "55" & NewCellphone()
         Dim answer = Json(GetText("/Service.svc/SendSMS?Token=" & SendSmsToken & "&cellphone=" & phone & "&message=Teste%201&provider=2"))
         Assert.Equal("OK", CStr(answer("v")))
         Assert.Equal("OK", CStr(Json(GetText("/Service.svc/SendSMStask?Token=" & SendSmsToken & "&cellphone=" & phone & "&message=Teste%202&provider=1"))("v")))
@@ -157,7 +108,7 @@ Public Class MessageTests
     <Fact>
     Public Sub M4_LocationByEmail_IsMailed()
         Dim userId As Long
-        Dim session = NewSession(userId)
+        Dim session = NewSession("Msg", userId)
         Dim email = UniqueCode("loc") & "@example.com"
         Try
             Dim answer = Json(PostJson("/Service.svc/SendLocationToEmail", "{""token"":""" & session & """,""email"":""" & email & """,""lang"":""en-us"",""latitude"":-23.55052,""longitude"":-46.633308}"))
@@ -175,7 +126,7 @@ Public Class MessageTests
         Finally
             TestDb.Exec("DELETE FROM DBMail_Queue WHERE Recipients = @p0", email)
             TestDb.Exec("DELETE FROM SSGPS_SendLocation WHERE Email = @p0", email)
-            DropSession(session, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
@@ -186,8 +137,8 @@ Public Class MessageTests
     <Fact>
     Public Sub RideSms_ArrivalText()
         Dim coop = UniqueCode("M")
-        Dim phone = NewCellphone()
-        Dim phone2 = NewCellphone()
+        Dim phone = "55" & NewCellphone()
+        Dim phone2 = "55" & NewCellphone()
         Try
             Dim ride = NewRide(coop, phone)
             Assert.Equal("1", GetText("/Service.svc/sendSMSClient?sCorridaID=" & ride & "&sMsg=&sTipoMsg=1"))
@@ -210,7 +161,7 @@ Public Class MessageTests
     <Fact>
     Public Sub Push_SenderKeyAndSession()
         Dim userId As Long
-        Dim session = NewSession(userId)
+        Dim session = NewSession("Msg", userId)
         Dim sender = Guid.NewGuid.ToString
         Dim key = UniqueCode("key")
         Try
@@ -228,7 +179,7 @@ Public Class MessageTests
             Assert.Equal("local-fcm-key", CStr(PushesTo(device2).Single()("serverKey")))
         Finally
             TestDb.Exec("DELETE FROM FCM_ServerKey WHERE FCMServerKeySS = @p0", sender)
-            DropSession(session, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
@@ -237,7 +188,7 @@ Public Class MessageTests
     <Fact>
     Public Sub LocationByEmail_Refusals()
         Dim userId As Long
-        Dim session = NewSession(userId)
+        Dim session = NewSession("Msg", userId)
         Try
             Dim badMail = Json(PostJson("/Service.svc/SendLocationToEmail", "{""token"":""" & session & """,""email"":""ana.example.com"",""lang"":""es"",""latitude"":-22.9,""longitude"":-43.2}"))
             Assert.Equal(400, CInt(badMail("code")))
@@ -249,7 +200,7 @@ Public Class MessageTests
             Assert.Equal(400, CInt(noToken("code")))
             Assert.Equal("Invalid input parameters", CStr(noToken("d")))
         Finally
-            DropSession(session, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 

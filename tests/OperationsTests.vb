@@ -1,4 +1,3 @@
-Imports MySqlConnector
 Imports Newtonsoft.Json.Linq
 
 ''' <summary>
@@ -7,35 +6,6 @@ Imports Newtonsoft.Json.Linq
 ''' own cooperative and removes what it wrote in Finally.
 ''' </summary>
 Public Class OperationsTests
-
-    Private Const Svc As String = "/Service.svc/"
-
-    Private Shared Function Call_(operation As String) As JToken
-        Return JToken.Parse(GetText(Svc & operation))
-    End Function
-
-    Private Shared Function Post(operation As String, body As JObject) As JObject
-        Return JObject.Parse(PostJson(Svc & operation, body.ToString(Newtonsoft.Json.Formatting.None)))
-    End Function
-
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using cn As New MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    ''' <summary>A new cooperative; its code.</summary>
-    Private Shared Function NewCoop() As String
-        Dim code = UniqueCode("O")
-        TestDb.Exec("INSERT INTO Cooperativa (CodigoSS, NomeFantasia) VALUES (@p0, 'Coop Operacoes')", code)
-        Return code
-    End Function
 
     Private Shared Sub RemoveCoop(code As String)
         For Each table In {"Cooperativa_Log", "Cooperativa_ServerControl", "Cooperativa_Tarifa"}
@@ -61,17 +31,17 @@ Public Class OperationsTests
 
     <Fact>
     Public Sub CoopInfoAndLog_StoreTheFaresTheAppVersionsAndTheLogLines()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("O", "Coop Operacoes")
         Try
-            Dim stored = Post("SetCoopInfo", CoopInfo(coop, 1))
+            Dim stored = PostOperation("SetCoopInfo", CoopInfo(coop, 1))
             Assert.Equal(200, Code(stored))
             Assert.True(CBool(stored("value")))
             Assert.Equal(2.75, CDbl(Scalar("SELECT KmRodado FROM Cooperativa_Tarifa WHERE CodGarnevio = @p0", coop)))
             Assert.Equal("2.0.1", Scalar("SELECT VersaoAndroid FROM Cooperativa_App WHERE CodigoSS = @p0", coop))
-            Assert.Equal(200, Code(Post("SetCoopInfoTask", CoopInfo(coop, 2))))
+            Assert.Equal(200, Code(PostOperation("SetCoopInfoTask", CoopInfo(coop, 2))))
 
             For Each op In {"SetLogInfo", "SetLogInfoTask"}
-                Dim logged = Post(op, New JObject From {{"Token", "<LOG_INFO_TOKEN>"}, {"CodGarnevio", coop}, {"Info", "linha " & op}})
+                Dim logged = PostOperation(op, New JObject From {{"Token", "<LOG_INFO_TOKEN>"}, {"CodGarnevio", coop}, {"Info", "linha " & op}})
                 Assert.Equal(200, Code(logged))
             Next
             Assert.Equal(2L, CLng(Scalar("SELECT COUNT(*) FROM Cooperativa_Log WHERE CodGarnevio = @p0 AND Info LIKE 'linha SetLogInfo%'", coop)))
@@ -82,7 +52,7 @@ Public Class OperationsTests
 
     <Fact>
     Public Sub AppStatistics_CountTheCoopsAccountsAndRidesPerMonth()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("O", "Coop Operacoes")
         Try
             Dim user = TestDb.Exec("INSERT INTO `User` (Name, Login, CodigoSS, Date_Inclusion) VALUES ('Ana', @p1, @p0, '2026-02-10')", coop, coop & "@x.test")
             For Each ride In {"2026-01-05 Z", "2026-01-06 C", "2026-02-11 Z", "2026-02-12 A", "2026-02-13 Q"}
@@ -90,7 +60,7 @@ Public Class OperationsTests
             Next
 
             For Each op In {"GetStatisticApp", "GetStatisticAppTask"}
-                Dim stats = Call_($"{op}?sToken=t&sCodGarnevio={coop}")
+                Dim stats = GetOperation($"{op}?sToken=t&sCodGarnevio={coop}")
                 Assert.Equal(1, CInt(stats("c")))
                 Dim months = stats("v").Select(Function(m) String.Join(",", m("periodo"), m("usuariosCadastrados"), m("usuariosAtivos"), m("corridasSolicitadas"),
                                                                       m("corridasAtendidas"), m("corridasCanceladas"), m("corridasNaoAtendidas"))).ToArray()
@@ -103,31 +73,31 @@ Public Class OperationsTests
 
     <Fact>
     Public Sub KeyPool_ReloadsWithTheControlTokenAndAnUnknownKeyIsNotFound()
-        Assert.Contains(CStr(Call_("ReloadKeysBalance?token=CONTROL_TOKEN_PLACEHOLDER")), {"Loaded", "Empty"})
+        Assert.Contains(CStr(GetOperation("ReloadKeysBalance?token=CONTROL_TOKEN_PLACEHOLDER")), {"Loaded", "Empty"})
         Dim key = UniqueCode("key")
-        Assert.Equal("NotFound", CStr(Call_("GetKeyStatus?key=" & key)))
-        Assert.Equal("NotFound", CStr(Call_("GetKeyStatusTask?key=" & key)))
+        Assert.Equal("NotFound", CStr(GetOperation("GetKeyStatus?key=" & key)))
+        Assert.Equal("NotFound", CStr(GetOperation("GetKeyStatusTask?key=" & key)))
     End Sub
 
     <Fact>
     Public Sub Health_AnswersOnlineDoWorkThePathAndTheGatewayCheck()
-        Assert.True(CBool(Call_("Online")))
-        Assert.Equal("OK", CStr(Call_("DoWork?value=7")))
-        Assert.True(IO.Directory.Exists(CStr(Call_("AppPath"))))
-        Assert.StartsWith("TLS OK", CStr(Call_("Homolog?ResourceKey=YOUR-HOMOLOG-RESOURCE-KEY")))
+        Assert.True(CBool(GetOperation("Online")))
+        Assert.Equal("OK", CStr(GetOperation("DoWork?value=7")))
+        Assert.True(IO.Directory.Exists(CStr(GetOperation("AppPath"))))
+        Assert.StartsWith("TLS OK", CStr(GetOperation("Homolog?ResourceKey=YOUR-HOMOLOG-RESOURCE-KEY")))
     End Sub
 
     ' ---------------------------------------------------------------- rules and error paths
 
     <Fact>
     Public Sub CoopInfoAndLog_RefuseAWrongTokenOrNoCoopCodeAndAnUnknownCoop()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("O", "Coop Operacoes")
         Try
-            Assert.Equal(401, Code(Post("SetCoopInfo", CoopInfo(coop, 1, "<LOG_INFO_TOKEN>"))))
-            Assert.Equal(401, Code(Post("SetCoopInfoTask", CoopInfo("", 1))))
-            Assert.Equal(500, Code(Post("SetCoopInfo", CoopInfo(coop & "X", 1))))
-            Assert.Equal(401, Code(Post("SetLogInfo", New JObject From {{"Token", "<COOP_INFO_TOKEN>"}, {"CodGarnevio", coop}, {"Info", "x"}})))
-            Assert.Equal(401, Code(Post("SetLogInfoTask", New JObject From {{"Token", "<LOG_INFO_TOKEN>"}, {"CodGarnevio", ""}, {"Info", "x"}})))
+            Assert.Equal(401, Code(PostOperation("SetCoopInfo", CoopInfo(coop, 1, "<LOG_INFO_TOKEN>"))))
+            Assert.Equal(401, Code(PostOperation("SetCoopInfoTask", CoopInfo("", 1))))
+            Assert.Equal(500, Code(PostOperation("SetCoopInfo", CoopInfo(coop & "X", 1))))
+            Assert.Equal(401, Code(PostOperation("SetLogInfo", New JObject From {{"Token", "<COOP_INFO_TOKEN>"}, {"CodGarnevio", coop}, {"Info", "x"}})))
+            Assert.Equal(401, Code(PostOperation("SetLogInfoTask", New JObject From {{"Token", "<LOG_INFO_TOKEN>"}, {"CodGarnevio", ""}, {"Info", "x"}})))
             Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Cooperativa_Tarifa WHERE CodGarnevio = @p0", coop)))
             Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Cooperativa_Log WHERE CodGarnevio = @p0", coop)))
         Finally
@@ -137,13 +107,13 @@ Public Class OperationsTests
 
     <Fact>
     Public Sub CoopInfo_WithoutPriceInfoKeepsTheFaresAndRecordsTheServerVersion()
-        Dim coop = NewCoop()
+        Dim coop = NewCoop("O", "Coop Operacoes")
         Try
-            Assert.Equal(200, Code(Post("SetCoopInfo", CoopInfo(coop, 2))))
+            Assert.Equal(200, Code(PostOperation("SetCoopInfo", CoopInfo(coop, 2))))
             Dim versionOnly = CoopInfo(coop, 0)
             versionOnly("SSSCVersion") = 13
             versionOnly("KmRodado") = 9.9
-            Assert.Equal(200, Code(Post("SetCoopInfo", versionOnly)))
+            Assert.Equal(200, Code(PostOperation("SetCoopInfo", versionOnly)))
             Assert.Equal(2.75, CDbl(Scalar("SELECT KmRodado FROM Cooperativa_Tarifa WHERE CodGarnevio = @p0", coop)))
             Assert.Equal(13, CInt(Scalar("SELECT SSSCVersion FROM Cooperativa_ServerControl WHERE CodGarnevio = @p0", coop)))
         Finally
@@ -153,15 +123,15 @@ Public Class OperationsTests
 
     <Fact>
     Public Sub AppStatistics_AnUnknownCoopIsAnInvalidCustomer()
-        Dim stats = Call_($"GetStatisticApp?sToken=t&sCodGarnevio={UniqueCode("O")}")
+        Dim stats = GetOperation($"GetStatisticApp?sToken=t&sCodGarnevio={UniqueCode("O")}")
         Assert.Equal(-2, CInt(stats("c")))
         Assert.Empty(stats("v"))
     End Sub
 
     <Fact>
     Public Sub ControlChecks_AnyOtherTokenOrKeyIsRefused()
-        Assert.Equal("InvalidToken", CStr(Call_("ReloadKeysBalance?token=" & UniqueCode("t"))))
-        Assert.Equal("404 RESOURCE NOT FOUND", CStr(Call_("Homolog?ResourceKey=" & UniqueCode("k"))))
-        Assert.Equal("", CStr(Call_("GetServicePath?Token=" & UniqueCode("t"))))
+        Assert.Equal("InvalidToken", CStr(GetOperation("ReloadKeysBalance?token=" & UniqueCode("t"))))
+        Assert.Equal("404 RESOURCE NOT FOUND", CStr(GetOperation("Homolog?ResourceKey=" & UniqueCode("k"))))
+        Assert.Equal("", CStr(GetOperation("GetServicePath?Token=" & UniqueCode("t"))))
     End Sub
 End Class

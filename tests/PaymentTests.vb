@@ -8,8 +8,6 @@ Imports Newtonsoft.Json.Linq
 ''' </summary>
 Public Class PaymentTests
 
-    ''' <summary>The test switches of the stand-in servers (stubs/Servers/Program.vb, fixed port).</summary>
-    Private Const StandIns As String = "http://127.0.0.1:8706"
     Private Const CalculoKey As String = "<CALCULO_CORRIDA_AUTH_KEY>"
     Private Const Stone As Integer = 1, TuCompra As Integer = 2, PagarMe As Integer = 3
 
@@ -55,50 +53,14 @@ Public Class PaymentTests
         TestDb.Exec("DELETE FROM Cooperativa WHERE CodigoSS = @p0", coop)
     End Sub
 
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As String
-        Using cn As New MySqlConnector.MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlConnector.MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return Convert.ToString(cmd.ExecuteScalar(), Globalization.CultureInfo.InvariantCulture)
-            End Using
-        End Using
-    End Function
-
-    Private Shared Function Post(operation As String, body As Object) As JObject
-        Return JObject.Parse(PostJson("/Service.svc/" & operation, JObject.FromObject(body).ToString()))
-    End Function
-
-    Private Shared Function [Get](operationAndQuery As String) As JObject
-        Return JObject.Parse(GetText("/Service.svc/" & operationAndQuery))
-    End Function
-
     ''' <summary>The next count charges of gateway ("stone" or "tucompra") are approved; 0 disarms.</summary>
     Private Shared Sub Approve(gateway As String, count As Integer)
-        Using web As New Net.WebClient
-            web.Headers(Net.HttpRequestHeader.ContentType) = "application/json"
-            web.UploadString(StandIns & "/_test/approve", "{""gateway"":""" & gateway & """,""count"":" & count & "}")
-        End Using
-    End Sub
-
-    Private Shared Function Journal(kind As String) As JArray
-        Using web As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
-            Return JArray.Parse(web.DownloadString(StandIns & "/_test/journal/" & kind))
-        End Using
-    End Function
-
-    Private Shared Sub TellDispatchCoop(json As String)
-        Using web As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
-            web.Headers(Net.HttpRequestHeader.ContentType) = "application/json"
-            web.UploadString(StandIns & "/_test/dispatch/coop", json)
-        End Using
+        TellStandIn("/_test/approve", "{""gateway"":""" & gateway & """,""count"":" & count & "}")
     End Sub
 
     ''' <summary>Registers a card for the session through the service (the gateway stores it); returns its identifier.</summary>
     Private Shared Function NewCard(token As String, number As String, Optional brand As Integer = 1) As String
-        Dim r = Post("setCredicardTask", New With {token, .creditCardBrand = brand, .creditCardNumber = number, .expMonth = 12, .expYear = Date.Today.Year + 3,
+        Dim r = PostOperation("setCredicardTask", New With {token, .creditCardBrand = brand, .creditCardNumber = number, .expMonth = 12, .expYear = Date.Today.Year + 3,
                                                    .holderName = "PAGADOR TESTE", .securityCode = 123, .cpf = "12345678901"})
         Assert.Equal(1, CInt(r("code")))
         Return CStr(r("eStoneCard")("UserCardIDentifier"))
@@ -118,14 +80,14 @@ Public Class PaymentTests
             Dim ride = NewRide(coop, userId, "E", 25D)
             Dim other = NewRide(coop, userId, "PP", 18D)
 
-            Dim r = [Get]("setPayment?sCorridaID=" & ride & "&sType=E&sValue=0&sAuthentication=AUT-1&sToken=" & token & "&sCPF=")
+            Dim r = GetOperation("setPayment?sCorridaID=" & ride & "&sType=E&sValue=0&sAuthentication=AUT-1&sToken=" & token & "&sCPF=")
             Assert.Equal(1, CInt(r("C")))
             Assert.Equal("Pagamento confirmado.", CStr(r("D")))
-            Assert.Equal("1|E|25|AUT-1", Scalar("SELECT CONCAT(PaidStatus, '|', PaymentType, '|', PaymentValue, '|', Authentication) FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("1|E|25|AUT-1", ScalarText("SELECT CONCAT(PaidStatus, '|', PaymentType, '|', PaymentValue, '|', Authentication) FROM Corrida WHERE CorridaID = @p0", ride))
 
-            r = [Get]("setPaymentTask?sCorridaID=" & other & "&sType=PP&sValue=0&sAuthentication=AUT-2&sToken=unknown-token&sCPF=")
+            r = GetOperation("setPaymentTask?sCorridaID=" & other & "&sType=PP&sValue=0&sAuthentication=AUT-2&sToken=unknown-token&sCPF=")
             Assert.Equal(-1, CInt(r("C")))
-            Assert.Equal("0", Scalar("SELECT PaidStatus FROM Corrida WHERE CorridaID = @p0", other))
+            Assert.Equal("0", ScalarText("SELECT PaidStatus FROM Corrida WHERE CorridaID = @p0", other))
         Finally
             RemoveCoop(coop)
         End Try
@@ -140,17 +102,17 @@ Public Class PaymentTests
             Dim ride = NewRide(coop, userId, "32", 20D, card)
 
             Approve("stone", 0)
-            Dim r = Post("setCredicardPayment", PayRequest(token, ride))
+            Dim r = PostOperation("setCredicardPayment", PayRequest(token, ride))
             Assert.Equal(-1, CInt(r("C")))
             Assert.Equal("Pagamento não autorizado.", CStr(r("D")))
-            Assert.Equal("0|2", Scalar("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus) FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("0|2", ScalarText("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus) FROM Corrida WHERE CorridaID = @p0", ride))
 
             Approve("stone", 1)
-            r = [Get]("setCredicardPaymentTask?sToken=" & token & "&sCorridaID=" & ride & "&sUserCardIDentifier=" & card & "&sValue=0&sForcePayment=0&sLatitude=0&sLongitude=0&sCPF=")
+            r = GetOperation("setCredicardPaymentTask?sToken=" & token & "&sCorridaID=" & ride & "&sUserCardIDentifier=" & card & "&sValue=0&sForcePayment=0&sLatitude=0&sLongitude=0&sCPF=")
             Assert.Equal(1, CInt(r("C")))
             Assert.Equal("Pagamento confirmado.", CStr(r("D")))
-            Assert.Equal("1|6", Scalar("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus) FROM Corrida WHERE CorridaID = @p0", ride))
-            Assert.Equal("2,6", Scalar("SELECT GROUP_CONCAT(CreditCardTransactionStatus ORDER BY EstoneHistoryID) FROM Corrida_EstoneHistory WHERE CorridaID = @p0", ride))
+            Assert.Equal("1|6", ScalarText("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus) FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("2,6", ScalarText("SELECT GROUP_CONCAT(CreditCardTransactionStatus ORDER BY EstoneHistoryID) FROM Corrida_EstoneHistory WHERE CorridaID = @p0", ride))
         Finally
             Approve("stone", 0)
             RemoveCoop(coop)
@@ -164,20 +126,20 @@ Public Class PaymentTests
             Dim token = NewSession(coop, "12345678901", userId)
             Dim card = New With {token, .creditCardBrand = 2, .creditCardNumber = "5555555555554444", .expMonth = 11, .expYear = Date.Today.Year + 2, .holderName = "PAGADOR TESTE", .securityCode = 321}
 
-            Dim r = Post("setCredicard", card)
+            Dim r = PostOperation("setCredicard", card)
             Assert.Equal(1, CInt(r("code")))
             Assert.Equal("**** 4444", CStr(r("eStoneCard")("MaskedCreditCardNumber")))
             Dim id = CStr(r("eStoneCard")("UserCardIDentifier"))
             ' Stored with the gateway's instant-buy key, never the full number in the masked column.
-            Assert.Equal("555555****4444|1", Scalar("SELECT CONCAT(MaskedCreditCardNumber, '|', InstantBuyKey <> '00000000-0000-0000-0000-000000000000') FROM User_Card WHERE UserCardIDentifier = @p0", id))
+            Assert.Equal("555555****4444|1", ScalarText("SELECT CONCAT(MaskedCreditCardNumber, '|', InstantBuyKey <> '00000000-0000-0000-0000-000000000000') FROM User_Card WHERE UserCardIDentifier = @p0", id))
 
-            r = Post("setCredicardTask", card)
+            r = PostOperation("setCredicardTask", card)
             Assert.Equal(2, CInt(r("code")))
             Assert.Equal(id, CStr(r("eStoneCard")("UserCardIDentifier")))
 
-            r = Post("setCredicardTask", New With {.token = "unknown-token", card.creditCardBrand, card.creditCardNumber, card.expMonth, card.expYear, card.holderName, card.securityCode})
+            r = PostOperation("setCredicardTask", New With {.token = "unknown-token", card.creditCardBrand, card.creditCardNumber, card.expMonth, card.expYear, card.holderName, card.securityCode})
             Assert.Equal(401, CInt(r("code")))
-            Assert.Equal("1", Scalar("SELECT COUNT(*) FROM User_Card WHERE CodGarnevio = @p0", coop))
+            Assert.Equal("1", ScalarText("SELECT COUNT(*) FROM User_Card WHERE CodGarnevio = @p0", coop))
         Finally
             RemoveCoop(coop)
         End Try
@@ -191,15 +153,15 @@ Public Class PaymentTests
             Dim otherToken = NewSession(coop, "", otherId)
             Dim card = NewCard(token, "4111111111111111")
 
-            Assert.Equal(-2, CInt(Post("setRemoveCredicardTask", New With {.token = otherToken, .userCardIDentifier = card})("code")))
-            Assert.Equal(-1, CInt(Post("setRemoveCredicardTask", New With {.token = "unknown-token", .userCardIDentifier = card})("code")))
-            Assert.Equal("1", Scalar("SELECT Active + 0 FROM User_Card WHERE UserCardIDentifier = @p0", card))
+            Assert.Equal(-2, CInt(PostOperation("setRemoveCredicardTask", New With {.token = otherToken, .userCardIDentifier = card})("code")))
+            Assert.Equal(-1, CInt(PostOperation("setRemoveCredicardTask", New With {.token = "unknown-token", .userCardIDentifier = card})("code")))
+            Assert.Equal("1", ScalarText("SELECT Active + 0 FROM User_Card WHERE UserCardIDentifier = @p0", card))
 
-            Dim r = Post("setRemoveCredicard", New With {token, .userCardIDentifier = card})
+            Dim r = PostOperation("setRemoveCredicard", New With {token, .userCardIDentifier = card})
             Assert.Equal(1, CInt(r("code")))
             Assert.Equal("Cartão removido com sucesso.", CStr(r("d")))
-            Assert.Equal("0", Scalar("SELECT Active + 0 FROM User_Card WHERE UserCardIDentifier = @p0", card))
-            Assert.Equal(2, CInt(Post("setRemoveCredicardTask", New With {token, .userCardIDentifier = card})("code")))
+            Assert.Equal("0", ScalarText("SELECT Active + 0 FROM User_Card WHERE UserCardIDentifier = @p0", card))
+            Assert.Equal(2, CInt(PostOperation("setRemoveCredicardTask", New With {token, .userCardIDentifier = card})("code")))
         Finally
             RemoveCoop(coop)
         End Try
@@ -215,15 +177,15 @@ Public Class PaymentTests
             Dim second = NewCard(token, "5555555555554444", 2)
             Dim ride = NewRide(coop, userId, "32", 30D, first)
 
-            Dim r = Post("setChangeCredicard", New With {token, .corridaId = ride, .userCardIDentifier = first, .newUserCardIDentifier = second})
+            Dim r = PostOperation("setChangeCredicard", New With {token, .corridaId = ride, .userCardIDentifier = first, .newUserCardIDentifier = second})
             Assert.Equal(1, CInt(r("code")))
-            Assert.Equal(second, Scalar("SELECT UserCardIDentifier FROM Corrida WHERE CorridaID = @p0", ride))
-            Assert.Equal(2, CInt(Post("setChangeCredicardTask", New With {token, .corridaId = ride, .userCardIDentifier = first, .newUserCardIDentifier = second})("code")))
+            Assert.Equal(second, ScalarText("SELECT UserCardIDentifier FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal(2, CInt(PostOperation("setChangeCredicardTask", New With {token, .corridaId = ride, .userCardIDentifier = first, .newUserCardIDentifier = second})("code")))
 
             ' Another account can neither use these cards nor change this ride.
-            Assert.Equal(-2, CInt(Post("setChangeCredicardTask", New With {.token = otherToken, .corridaId = ride, .userCardIDentifier = second, .newUserCardIDentifier = first})("code")))
-            Assert.Equal(-1, CInt(Post("setChangeCredicardTask", New With {token, .corridaId = 0, .userCardIDentifier = second, .newUserCardIDentifier = first})("code")))
-            Assert.Equal(second, Scalar("SELECT UserCardIDentifier FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal(-2, CInt(PostOperation("setChangeCredicardTask", New With {.token = otherToken, .corridaId = ride, .userCardIDentifier = second, .newUserCardIDentifier = first})("code")))
+            Assert.Equal(-1, CInt(PostOperation("setChangeCredicardTask", New With {token, .corridaId = 0, .userCardIDentifier = second, .newUserCardIDentifier = first})("code")))
+            Assert.Equal(second, ScalarText("SELECT UserCardIDentifier FROM Corrida WHERE CorridaID = @p0", ride))
         Finally
             RemoveCoop(coop)
         End Try
@@ -238,14 +200,14 @@ Public Class PaymentTests
             Dim first = NewCard(token, "4111111111111111")
             Dim second = NewCard(token, "5555555555554444", 2)
 
-            Dim r = Post("getCredicardList", New With {token})
+            Dim r = PostOperation("getCredicardList", New With {token})
             Assert.Equal(200, CInt(r("code")))
             Assert.Equal({second, first}, r("result").Select(Function(c) CStr(c("UserCardIDentifier"))).ToArray())
             Assert.Equal("555555****4444", CStr(r("result")(0)("MaskedCreditCardNumber")))
 
-            Assert.Empty(Post("getCredicardListTask", New With {.token = otherToken})("result"))
-            Assert.Equal(400, CInt(Post("getCredicardListTask", New With {.token = ""})("code")))
-            Assert.Equal(401, CInt(Post("getCredicardListTask", New With {.token = "unknown-token"})("code")))
+            Assert.Empty(PostOperation("getCredicardListTask", New With {.token = otherToken})("result"))
+            Assert.Equal(400, CInt(PostOperation("getCredicardListTask", New With {.token = ""})("code")))
+            Assert.Equal(401, CInt(PostOperation("getCredicardListTask", New With {.token = "unknown-token"})("code")))
         Finally
             RemoveCoop(coop)
         End Try
@@ -259,19 +221,19 @@ Public Class PaymentTests
             TestDb.Exec("INSERT INTO FormaPgto_Coop (CodGarnevio, PaID, CarType, Sigla, Descricao, Descricao_EN, Prioridade) VALUES " &
                         "(@p0, 0, 0, 'D', 'Dinheiro', 'Cash', 1), (@p0, 0, 0, '32', 'Cartão no app', 'Card in app', 2), (@p0, 0, 2, 'E', 'E-ticket', 'E-ticket', 3)", coop)
 
-            Dim r = Post("getFormaPgtoList", New With {token, .codGarnevio = coop, .lang = "en-us", .carType = 1})
+            Dim r = PostOperation("getFormaPgtoList", New With {token, .codGarnevio = coop, .lang = "en-us", .carType = 1})
             Assert.Equal(1, CInt(r("code")))
             Assert.Equal({"D|Cash", "32|Card in app"}, r("result").Select(Function(f) CStr(f("sigla")) & "|" & CStr(f("descricao"))).ToArray())
 
-            r = Post("getFormaPgtoListTask", New With {token, .codGarnevio = coop, .lang = "pt-br", .carType = 2})
+            r = PostOperation("getFormaPgtoListTask", New With {token, .codGarnevio = coop, .lang = "pt-br", .carType = 2})
             Assert.Equal({"D|Dinheiro", "32|Cartão no app", "E|E-ticket"}, r("result").Select(Function(f) CStr(f("sigla")) & "|" & CStr(f("descricao"))).ToArray())
 
-            r = Post("getFormaPgtoListTask", New With {.token = "unknown-token", .codGarnevio = coop})
+            r = PostOperation("getFormaPgtoListTask", New With {.token = "unknown-token", .codGarnevio = coop})
             Assert.Equal(-1, CInt(r("code")))
             Assert.Equal("Token de acesso inválido", CStr(r("d")))
 
             ' The bot's list answers only the web app's key.
-            Assert.Equal("403", CStr(Post("GetSmartbotFormaPgtoList", New With {.codGarnevio = coop, .appToken = "wrong-key", .appUID = "wrong-app"})("returnCode")))
+            Assert.Equal("403", CStr(PostOperation("GetSmartbotFormaPgtoList", New With {.codGarnevio = coop, .appToken = "wrong-key", .appUID = "wrong-app"})("returnCode")))
         Finally
             RemoveCoop(coop)
         End Try
@@ -283,17 +245,17 @@ Public Class PaymentTests
         TellDispatchCoop("{""CodGarnevio"":""" & coop & """,""Areas"":[{""PAId"":71,""PA"":""Centro"",""Lat"":-23.55,""Lng"":-46.63,""RadiusKm"":5,""DiscountAllowed"":true}," &
                          "{""PAId"":72,""PA"":""Norte"",""Lat"":-23.45,""Lng"":-46.63,""RadiusKm"":3,""DiscountAllowed"":false}]}")
 
-        Dim r = Post("GetSyroLorDiscountAllowed", New With {.codGarnevio = coop, .originLatitude = -23.55, .originLongitude = -46.63, .destinyLatitude = -23.56, .destinyLongitude = -46.64})
+        Dim r = PostOperation("GetSyroLorDiscountAllowed", New With {.codGarnevio = coop, .originLatitude = -23.55, .originLongitude = -46.63, .destinyLatitude = -23.56, .destinyLongitude = -46.64})
         Assert.True(CBool(r("discountAllowed")))
         Assert.Equal(71, CInt(r("destinyAreaInfoResult")("PAId")))
 
-        r = Post("GetSyroLorDiscountAllowedTask", New With {.codGarnevio = coop, .originLatitude = -23.55, .originLongitude = -46.63, .destinyLatitude = -23.45, .destinyLongitude = -46.63})
+        r = PostOperation("GetSyroLorDiscountAllowedTask", New With {.codGarnevio = coop, .originLatitude = -23.55, .originLongitude = -46.63, .destinyLatitude = -23.45, .destinyLongitude = -46.63})
         Assert.False(CBool(r("discountAllowed")))
         Assert.Equal("200", CStr(r("returnCode")))
         Assert.Equal(72, CInt(r("destinyAreaInfoResult")("PAId")))
 
         ' A point outside every area of the coop.
-        r = Post("GetSyroLorDiscountAllowedTask", New With {.codGarnevio = coop, .originLatitude = 10.0, .originLongitude = 10.0, .destinyLatitude = -23.55, .destinyLongitude = -46.63})
+        r = PostOperation("GetSyroLorDiscountAllowedTask", New With {.codGarnevio = coop, .originLatitude = 10.0, .originLongitude = 10.0, .destinyLatitude = -23.55, .destinyLongitude = -46.63})
         Assert.False(CBool(r("discountAllowed")))
         Assert.Equal("404", CStr(r("returnCode")))
     End Sub
@@ -305,16 +267,16 @@ Public Class PaymentTests
             TestDb.Exec("INSERT INTO Cooperativa_Tarifa (CodGarnevio, Bandeirada, KmRodado, FormulaKM, ValorMin, ValorMinDiscount, ValorMinOffType, DiscountRule, DiscountRuleType, MaxDiscountAllowed, PriceMinDiscountApp) " &
                         "VALUES (@p0, 5.5, 2.75, 1, 12, 10, 8, 2, 1, 15, 20)", coop)
 
-            Dim r = [Get]("GetCalculoCorrida?sAuthentication=" & Uri.EscapeDataString(CalculoKey) & "&sCodGarnevio=" & coop)
+            Dim r = GetOperation("GetCalculoCorrida?sAuthentication=" & Uri.EscapeDataString(CalculoKey) & "&sCodGarnevio=" & coop)
             Assert.Equal(1, CInt(r("c")))
             Dim v = r("v")
             Assert.Equal({2.75, 5.5, 1, 12, 2, 1, 15, 10, 8, 20},
                          {CDbl(v("valorKm")), CDbl(v("bandeirada")), CDbl(v("formulaKM")), CDbl(v("valorMin")), CDbl(v("discountRule")), CDbl(v("discountRuleType")),
                           CDbl(v("maxDiscountAllowed")), CDbl(v("valorMinDiscount")), CDbl(v("valorMinOffType")), CDbl(v("priceMinDiscountApp"))})
 
-            Assert.Equal(-2, CInt([Get]("GetCalculoCorrida?sAuthentication=wrong-key&sCodGarnevio=" & coop)("c")))
-            Assert.Equal(-3, CInt([Get]("GetCalculoCorrida?sAuthentication=wrong-key&sCodGarnevio=")("c")))
-            r = [Get]("GetCalculoCorridaTask?sAuthentication=&sCodGarnevio=" & UniqueCode("PY"))
+            Assert.Equal(-2, CInt(GetOperation("GetCalculoCorrida?sAuthentication=wrong-key&sCodGarnevio=" & coop)("c")))
+            Assert.Equal(-3, CInt(GetOperation("GetCalculoCorrida?sAuthentication=wrong-key&sCodGarnevio=")("c")))
+            r = GetOperation("GetCalculoCorridaTask?sAuthentication=&sCodGarnevio=" & UniqueCode("PY"))
             Assert.Equal(-1, CInt(r("c")))
             Assert.Equal(0.0, CDbl(r("v")("valorKm")))
         Finally
@@ -333,27 +295,27 @@ Public Class PaymentTests
 
             ' A value other than the ride's price is recorded for review.
             Dim ride = NewRide(coop, userId, "E", 25D)
-            Dim r = [Get]("setPaymentTask?sCorridaID=" & ride & "&sType=E&sValue=31.40&sAuthentication=AUT&sToken=" & token & "&sCPF=")
+            Dim r = GetOperation("setPaymentTask?sCorridaID=" & ride & "&sType=E&sValue=31.40&sAuthentication=AUT&sToken=" & token & "&sCPF=")
             Assert.Equal(1, CInt(r("C")))
             Assert.Equal("Revisão de valor solicitada.", CStr(r("D")))
-            Assert.Equal("2|31.4", Scalar("SELECT CONCAT(PaidStatus, '|', PaymentValue) FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("2|31.4", ScalarText("SELECT CONCAT(PaidStatus, '|', PaymentValue) FROM Corrida WHERE CorridaID = @p0", ride))
 
             ' Without a token the first four digits of the passenger's CPF confirm it, at the ride's price.
             ride = NewRide(coop, userId, "PP", 18D)
-            Assert.Equal(-1, CInt([Get]("setPaymentTask?sCorridaID=" & ride & "&sType=PP&sValue=50&sAuthentication=&sToken=&sCPF=9999")("C")))
-            Assert.Equal(1, CInt([Get]("setPaymentTask?sCorridaID=" & ride & "&sType=PP&sValue=50&sAuthentication=&sToken=&sCPF=1234")("C")))
-            Assert.Equal("1|18", Scalar("SELECT CONCAT(PaidStatus, '|', PaymentValue) FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal(-1, CInt(GetOperation("setPaymentTask?sCorridaID=" & ride & "&sType=PP&sValue=50&sAuthentication=&sToken=&sCPF=9999")("C")))
+            Assert.Equal(1, CInt(GetOperation("setPaymentTask?sCorridaID=" & ride & "&sType=PP&sValue=50&sAuthentication=&sToken=&sCPF=1234")("C")))
+            Assert.Equal("1|18", ScalarText("SELECT CONCAT(PaidStatus, '|', PaymentValue) FROM Corrida WHERE CorridaID = @p0", ride))
 
             ' A passenger without a CPF can only be confirmed with a session: an empty CPF is no authorization.
             ride = NewRide(coop, noCpfId, "PP", 18D)
-            Assert.Equal(-1, CInt([Get]("setPaymentTask?sCorridaID=" & ride & "&sType=PP&sValue=0&sAuthentication=&sToken=&sCPF=")("C")))
-            Assert.Equal("0", Scalar("SELECT PaidStatus FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal(-1, CInt(GetOperation("setPaymentTask?sCorridaID=" & ride & "&sType=PP&sValue=0&sAuthentication=&sToken=&sCPF=")("C")))
+            Assert.Equal("0", ScalarText("SELECT PaidStatus FROM Corrida WHERE CorridaID = @p0", ride))
 
             ' Payment forms settled outside the app are confirmed without a record.
             ride = NewRide(coop, userId, "D", 15D)
-            r = [Get]("setPaymentTask?sCorridaID=" & ride & "&sType=D&sValue=15&sAuthentication=&sToken=" & token & "&sCPF=")
+            r = GetOperation("setPaymentTask?sCorridaID=" & ride & "&sType=D&sValue=15&sAuthentication=&sToken=" & token & "&sCPF=")
             Assert.Equal("Pagamento confirmado.", CStr(r("D")))
-            Assert.Equal("0", Scalar("SELECT PaidStatus FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("0", ScalarText("SELECT PaidStatus FROM Corrida WHERE CorridaID = @p0", ride))
         Finally
             RemoveCoop(coop)
         End Try
@@ -366,11 +328,11 @@ Public Class PaymentTests
             Dim token = NewSession(coop, "12345678901", userId)
             Dim ride = NewRide(coop, userId, "32", 20D, NewCard(token, "4111111111111111"))
             Approve("stone", 0)
-            Post("setCredicardPayment", PayRequest(token, ride))
-            Dim orderKey = Scalar("SELECT EStoneOrderKey FROM Corrida WHERE CorridaID = @p0", ride)
+            PostOperation("setCredicardPayment", PayRequest(token, ride))
+            Dim orderKey = ScalarText("SELECT EStoneOrderKey FROM Corrida WHERE CorridaID = @p0", ride)
             Dim charge = Journal("stone").Where(Function(j) CStr(j("orderKey")) = orderKey).Last()
             Assert.Equal(2000, CLng(charge("amountInCents")))
-            Assert.Equal("20", Scalar("SELECT PaymentValue FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("20", ScalarText("SELECT PaymentValue FROM Corrida WHERE CorridaID = @p0", ride))
         Finally
             RemoveCoop(coop)
         End Try
@@ -386,23 +348,23 @@ Public Class PaymentTests
             Approve("stone", 0)
 
             ' A card the passenger does not have.
-            Dim r = Post("setCredicardPayment", PayRequest(token, ride, Guid.NewGuid().ToString()))
+            Dim r = PostOperation("setCredicardPayment", PayRequest(token, ride, Guid.NewGuid().ToString()))
             Assert.Equal("Cartão não cadastrado.", CStr(r("D")))
 
             ' Forced by the driver: the CPF prefix must be the passenger's; then the gateway decides.
-            r = Post("setCredicardPayment", PayRequest("unknown-token", ride, force:=1, cpf:="9999"))
+            r = PostOperation("setCredicardPayment", PayRequest("unknown-token", ride, force:=1, cpf:="9999"))
             Assert.Equal(-1, CInt(r("C")))
             Assert.Equal("Ocorreu um erro de autenticação ao confirmar o pagamento", CStr(r("D")))
-            r = Post("setCredicardPayment", PayRequest("unknown-token", ride, force:=1, cpf:="1234"))
+            r = PostOperation("setCredicardPayment", PayRequest("unknown-token", ride, force:=1, cpf:="1234"))
             Assert.Equal("Pagamento não autorizado.", CStr(r("D")))
 
             ' A charge the gateway captured before, not yet marked on the ride: confirmed without a new charge.
             Dim captured = NewRide(coop, userId, "32", 20D, card)
             TestDb.Exec("UPDATE Corrida SET EStoneCreditCardTransactionStatus = 6, EStoneOrderKey = @p1 WHERE CorridaID = @p0", captured, Guid.NewGuid().ToString())
             Dim charges = Journal("stone").Count
-            r = Post("setCredicardPayment", PayRequest(token, captured))
+            r = PostOperation("setCredicardPayment", PayRequest(token, captured))
             Assert.Equal(1, CInt(r("C")))
-            Assert.Equal("1", Scalar("SELECT PaidStatus FROM Corrida WHERE CorridaID = @p0", captured))
+            Assert.Equal("1", ScalarText("SELECT PaidStatus FROM Corrida WHERE CorridaID = @p0", captured))
             Assert.Equal(charges, Journal("stone").Count)
         Finally
             RemoveCoop(coop)
@@ -416,20 +378,20 @@ Public Class PaymentTests
             Dim token = NewSession(tuCompraCoop, "12345678901", userId)
             Dim ride = NewRide(tuCompraCoop, userId, "CS", 30D, NewCard(token, "4111111111111111"))
             Approve("tucompra", 0)
-            Assert.Equal(-1, CInt(Post("setCredicardPayment", PayRequest(token, ride))("C")))
+            Assert.Equal(-1, CInt(PostOperation("setCredicardPayment", PayRequest(token, ride))("C")))
             Approve("tucompra", 1)
-            Assert.Equal(1, CInt(Post("setCredicardPayment", PayRequest(token, ride))("C")))
-            Assert.Equal("1|6|1", Scalar("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus, '|', TuCompraNumeroAutorizacion > 0) FROM Corrida WHERE CorridaID = @p0", ride))
-            Assert.Equal("2,6", Scalar("SELECT GROUP_CONCAT(CreditCardTransactionStatus ORDER BY EstoneHistoryID) FROM Corrida_EstoneHistory WHERE CorridaID = @p0", ride))
+            Assert.Equal(1, CInt(PostOperation("setCredicardPayment", PayRequest(token, ride))("C")))
+            Assert.Equal("1|6|1", ScalarText("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus, '|', TuCompraNumeroAutorizacion > 0) FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("2,6", ScalarText("SELECT GROUP_CONCAT(CreditCardTransactionStatus ORDER BY EstoneHistoryID) FROM Corrida_EstoneHistory WHERE CorridaID = @p0", ride))
 
             ' Nothing can make the in-service Pagar.me stand-in approve: its refusal is carried through.
             Dim otherToken = NewSession(pagarMeCoop, "98765432100", otherId)
             ride = NewRide(pagarMeCoop, otherId, "32", 42.5D, NewCard(otherToken, "4000000000000010"))
-            Dim r = Post("setCredicardPayment", PayRequest(otherToken, ride))
+            Dim r = PostOperation("setCredicardPayment", PayRequest(otherToken, ride))
             Assert.Equal(-1, CInt(r("C")))
             Assert.Equal("Pagamento não autorizado.", CStr(r("D")))
-            Assert.Equal("0|2", Scalar("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus) FROM Corrida WHERE CorridaID = @p0", ride))
-            Assert.Equal("failed", Scalar("SELECT Status FROM Corrida_PagarmeHistory WHERE CorridaID = @p0", ride))
+            Assert.Equal("0|2", ScalarText("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus) FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("failed", ScalarText("SELECT Status FROM Corrida_PagarmeHistory WHERE CorridaID = @p0", ride))
         Finally
             Approve("tucompra", 0)
             RemoveCoop(tuCompraCoop)
@@ -444,24 +406,24 @@ Public Class PaymentTests
             Dim token = NewSession(coop, "12345678901", userId)
             Dim card = New With {token, .creditCardBrand = 1, .creditCardNumber = "4111111111111111", .expMonth = 12, .expYear = Date.Today.Year + 3, .holderName = "PAGADOR TESTE", .securityCode = 123}
 
-            Assert.Equal(403, CInt(Post("setCredicardTask", New With {token, .creditCardBrand = 4, card.creditCardNumber, card.expMonth, card.expYear, card.holderName, card.securityCode})("code")))
+            Assert.Equal(403, CInt(PostOperation("setCredicardTask", New With {token, .creditCardBrand = 4, card.creditCardNumber, card.expMonth, card.expYear, card.holderName, card.securityCode})("code")))
 
             ' TuCompra charges the card data itself: stored without a gateway key.
-            Dim id = CStr(Post("setCredicardTask", card)("eStoneCard")("UserCardIDentifier"))
-            Assert.Equal("2|1", Scalar("SELECT CONCAT(PaymentAPIId, '|', InstantBuyKey = '00000000-0000-0000-0000-000000000000') FROM User_Card WHERE UserCardIDentifier = @p0", id))
+            Dim id = CStr(PostOperation("setCredicardTask", card)("eStoneCard")("UserCardIDentifier"))
+            Assert.Equal("2|1", ScalarText("SELECT CONCAT(PaymentAPIId, '|', InstantBuyKey = '00000000-0000-0000-0000-000000000000') FROM User_Card WHERE UserCardIDentifier = @p0", id))
 
             ' A removed card registered again comes back as the same card.
-            Post("setRemoveCredicardTask", New With {token, .userCardIDentifier = id})
-            Dim r = Post("setCredicardTask", card)
+            PostOperation("setRemoveCredicardTask", New With {token, .userCardIDentifier = id})
+            Dim r = PostOperation("setCredicardTask", card)
             Assert.Equal(4, CInt(r("code")))
             Assert.Equal(id, CStr(r("eStoneCard")("UserCardIDentifier")))
-            Assert.Equal("1", Scalar("SELECT Active + 0 FROM User_Card WHERE UserCardIDentifier = @p0", id))
+            Assert.Equal("1", ScalarText("SELECT Active + 0 FROM User_Card WHERE UserCardIDentifier = @p0", id))
 
             ' A Pagar.me coop tokenizes the card at its gateway first.
             Dim otherToken = NewSession(pagarMeCoop, "98765432100", otherId)
-            r = Post("setCredicard", New With {.token = otherToken, card.creditCardBrand, card.creditCardNumber, card.expMonth, card.expYear, card.holderName, card.securityCode})
+            r = PostOperation("setCredicard", New With {.token = otherToken, card.creditCardBrand, card.creditCardNumber, card.expMonth, card.expYear, card.holderName, card.securityCode})
             Assert.Equal(1, CInt(r("code")))
-            Assert.Equal("3", Scalar("SELECT PaymentAPIId FROM User_Card WHERE UserCardIDentifier = @p0", CStr(r("eStoneCard")("UserCardIDentifier"))))
+            Assert.Equal("3", ScalarText("SELECT PaymentAPIId FROM User_Card WHERE UserCardIDentifier = @p0", CStr(r("eStoneCard")("UserCardIDentifier"))))
         Finally
             RemoveCoop(coop)
             RemoveCoop(pagarMeCoop)
@@ -476,11 +438,11 @@ Public Class PaymentTests
         Dim coop = UniqueCode("PY")
         TellDispatchCoop("{""CodGarnevio"":""" & coop & """,""PaymentTypes"":[{""Abrev"":""D"",""Description"":""Dinheiro"",""Order"":2},{""Abrev"":""32"",""Description"":""Cartão"",""Order"":1,""OffType"":1}]}")
 
-        Dim r = Post("GetSmartbotFormaPgtoListTask", New With {.codGarnevio = coop, .appToken = key, .appUID = app.Split(";"c)(0)})
+        Dim r = PostOperation("GetSmartbotFormaPgtoListTask", New With {.codGarnevio = coop, .appToken = key, .appUID = app.Split(";"c)(0)})
         Assert.Equal("200", CStr(r("returnCode")))
         Assert.Equal({"32|Cartão", "D|Dinheiro"}, r("value").Select(Function(p) CStr(p("Abrev")) & "|" & CStr(p("Description"))).ToArray())
-        Assert.Equal("404", CStr(Post("GetSmartbotFormaPgtoList", New With {.codGarnevio = UniqueCode("PY"), .appToken = key, .appUID = app.Split(";"c)(0)})("returnCode")))
-        Assert.Equal("403", CStr(Post("GetSmartbotFormaPgtoList", New With {.codGarnevio = "", .appToken = key, .appUID = app.Split(";"c)(0)})("returnCode")))
+        Assert.Equal("404", CStr(PostOperation("GetSmartbotFormaPgtoList", New With {.codGarnevio = UniqueCode("PY"), .appToken = key, .appUID = app.Split(";"c)(0)})("returnCode")))
+        Assert.Equal("403", CStr(PostOperation("GetSmartbotFormaPgtoList", New With {.codGarnevio = "", .appToken = key, .appUID = app.Split(";"c)(0)})("returnCode")))
     End Sub
 
 End Class

@@ -1,5 +1,4 @@
 Imports System.Net.Http
-Imports MySqlConnector
 Imports Newtonsoft.Json.Linq
 
 ''' <summary>
@@ -17,30 +16,8 @@ Public Class ProfileTests
         Return (id, token)
     End Function
 
-    Private Shared Function NewCellphone() As String
-        Return "119" & (New Random(Guid.NewGuid.GetHashCode)).Next(10000000, 99999999).ToString
-    End Function
-
-    Private Shared Sub RemoveAccount(id As Long)
-        TestDb.Exec("DELETE FROM User_Device WHERE UserID = @p0", id)
-        TestDb.Exec("DELETE FROM User_Session WHERE UserID = @p0", id)
-        TestDb.Exec("DELETE FROM `User` WHERE UserID = @p0", id)
-    End Sub
-
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using cn As New MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     Private Shared Function Complete(token As String) As JObject
-        Return JObject.Parse(GetText("/Service.svc/getUserInfoComplete?sToken=" & token))
+        Return GetOperation("getUserInfoComplete?sToken=" & token)
     End Function
 
     ' ---------------------------------------------------------------- one test per job

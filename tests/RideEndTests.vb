@@ -7,19 +7,6 @@ Public Class RideEndTests
 
     ' ---------------------------------------------------------------- helpers
 
-    ''' <summary>An account with an open session; returns the session token.</summary>
-    Private Shared Function NewSession(ByRef userId As Long) As String
-        Dim token = UniqueCode("TK")
-        userId = TestDb.Exec("INSERT INTO `User` (Name, Login) VALUES ('Ride End', @p0)", token)
-        TestDb.Exec("INSERT INTO User_Session (Token, UserID) VALUES (@p0, @p1)", token, userId)
-        Return token
-    End Function
-
-    Private Shared Sub DropSession(token As String, userId As Long)
-        TestDb.Exec("DELETE FROM User_Session WHERE Token = @p0", token)
-        TestDb.Exec("DELETE FROM `User` WHERE UserID = @p0", userId)
-    End Sub
-
     ''' <summary>A ride of coop with status; returns its CorridaID.</summary>
     Private Shared Function NewRide(coop As String, status As String, Optional identifier As String = Nothing, Optional cellphone As String = Nothing) As Integer
         Return CInt(TestDb.Exec("INSERT INTO Corrida (CodigoSS, Passageiro, Celular, CorridaIDentifier, FlgStatus) VALUES (@p0, 'Passageiro', @p1, @p2, @p3)",
@@ -30,23 +17,6 @@ Public Class RideEndTests
         TestDb.Exec("DELETE a FROM Corrida_Avaliacao a JOIN Corrida c ON c.CorridaID = a.CorridaID WHERE c.CodigoSS = @p0", coop)
         TestDb.Exec("DELETE FROM Corrida WHERE CodigoSS = @p0", coop)
     End Sub
-
-    ''' <summary>The first column of the first row of sql.</summary>
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using cn As New MySqlConnector.MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlConnector.MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Private Shared Function Json(text As String) As Newtonsoft.Json.Linq.JToken
-        Return Newtonsoft.Json.Linq.JToken.Parse(text)
-    End Function
 
     Private Shared Function Status(corridaId As Integer) As String
         Return CStr(Scalar("SELECT FlgStatus FROM Corrida WHERE CorridaID = @p0", corridaId))
@@ -65,7 +35,7 @@ Public Class RideEndTests
     <Fact>
     Public Sub FinishRide_ClosesTheRideWithThePricesGiven()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride End", userId)
         Dim coop = UniqueCode("F")
         Try
             Dim ride = NewRide(coop, "T")
@@ -77,14 +47,14 @@ Public Class RideEndTests
             Assert.Equal(1.5D, CDec(Scalar("SELECT Desconto FROM Corrida WHERE CorridaID = @p0", ride)))
         Finally
             DropRides(coop)
-            DropSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
     <Fact>
     Public Sub CancelRide_CancelsTheRide()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride End", userId)
         Dim coop = UniqueCode("C")
         Try
             Dim ride = NewRide(coop, "A")
@@ -93,14 +63,14 @@ Public Class RideEndTests
             Assert.Equal("C", Status(ride))
         Finally
             DropRides(coop)
-            DropSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
     <Fact>
     Public Sub RateRide_SavesTheRating()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride End", userId)
         Dim coop = UniqueCode("R")
         Try
             Dim ride = NewRide(coop, "Z")
@@ -110,7 +80,7 @@ Public Class RideEndTests
             Assert.Equal("bom", CStr(Scalar("SELECT Observacao FROM Corrida_Avaliacao WHERE CorridaID = @p0", ride)))
         Finally
             DropRides(coop)
-            DropSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
@@ -154,7 +124,7 @@ Public Class RideEndTests
     <Fact>
     Public Sub Finish_RefusesAnUnknownTokenAndACancelledRide()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride End", userId)
         Dim coop = UniqueCode("F")
         Try
             Dim open = NewRide(coop, "T")
@@ -170,14 +140,14 @@ Public Class RideEndTests
             Assert.Equal("C", Status(cancelled))
         Finally
             DropRides(coop)
-            DropSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
     <Fact>
     Public Sub Cancel_ChecksPhoneAndIdentifierAndLeavesEndedRides()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride End", userId)
         Dim coop = UniqueCode("C")
         Try
             Dim ride = NewRide(coop, "A", "aaaaaaaa-bc12-4000-8000-000000000001", "11999990000")
@@ -198,14 +168,14 @@ Public Class RideEndTests
             Assert.Equal("Z", Status(finished))
         Finally
             DropRides(coop)
-            DropSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
     <Fact>
     Public Sub Cancel_AlsoCancelsTheRidePassedOnAndRefusesAnUnknownToken()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride End", userId)
         Dim coop = UniqueCode("C")
         Try
             Dim target = NewRide(coop, "A")
@@ -220,14 +190,14 @@ Public Class RideEndTests
             Assert.Equal("C", Status(target))
         Finally
             DropRides(coop)
-            DropSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 
     <Fact>
     Public Sub Rate_NeedsAnOpenSessionAndAKnownRideAndReplacesAnEarlierRating()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride End", userId)
         Dim coop = UniqueCode("R")
         Try
             Dim ride = NewRide(coop, "Z")
@@ -245,7 +215,7 @@ Public Class RideEndTests
             Assert.Equal("Session expired", CStr(r("D1")))
         Finally
             DropRides(coop)
-            DropSession(token, userId)
+            RemoveAccount(userId)
         End Try
     End Sub
 

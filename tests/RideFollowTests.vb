@@ -6,40 +6,20 @@
 ''' </summary>
 Public Class RideFollowTests
 
-    ''' <summary>The test switches of the stand-in servers (stubs/Servers/Program.vb, fixed port).</summary>
-    Private Const StandIns As String = "http://127.0.0.1:8706"
-
     ' ---------------------------------------------------------------- helpers
-
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using cn As New MySqlConnector.MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlConnector.MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Private Shared Function Json(text As String) As Newtonsoft.Json.Linq.JToken
-        Return Newtonsoft.Json.Linq.JToken.Parse(text)
-    End Function
 
     ''' <summary>A coop, an account of it with an open session, and a driver (car 123, plate ABC1D23) the dispatch
     ''' stand-in sees at lat/lng.</summary>
     Private Class Scene
         Public Coop As String = UniqueCode("F")
-        Public Token As String = UniqueCode("TK")
+        Public Token As String
         Public UserId As Long
         Public DriverId As Integer = New Random(Guid.NewGuid.GetHashCode).Next(10000000, 99999999)
         Public Rides As New List(Of Integer)
 
         Public Sub New(Optional lat As Double = -23.551, Optional lng As Double = -46.632)
             TestDb.Exec("INSERT INTO Cooperativa (CodigoSS, NomeFantasia, Telefone1) VALUES (@p0, 'Coop Follow', '1133334444')", Coop)
-            UserId = TestDb.Exec("INSERT INTO `User` (Name, Login, CodigoSS) VALUES ('Ana Teste', @p0, @p1)", Token, Coop)
-            TestDb.Exec("INSERT INTO User_Session (Token, UserID, Active) VALUES (@p0, @p1, 1)", Token, UserId)
+            Token = NewSession("Ana Teste", UserId, coop:=Coop)
             TestDb.Exec("INSERT INTO Motorista (MotoristaID, CodigoSS, Titulo, Nome, Telefone) VALUES (@p0, @p1, '123', 'Joao Motorista', '11888887777')", DriverId, Coop)
             TestDb.Exec("INSERT INTO Motorista_Veiculo (MotoristaID, Placa, Marca, Modelo) VALUES (@p0, 'ABC1D23', 'Fiat', 'Siena')", DriverId)
             TellStandIn("/_test/dispatch/driver", "{""DriverID"":""" & DriverId & """,""CodGarnevio"":""" & Coop & """,""Titulo"":""123"",""Lat"":" &
@@ -65,19 +45,10 @@ Public Class RideFollowTests
             TestDb.Exec("DELETE FROM Corrida WHERE CodigoSS = @p0", Coop)
             TestDb.Exec("DELETE FROM Motorista_Veiculo WHERE MotoristaID = @p0", DriverId)
             TestDb.Exec("DELETE FROM Motorista WHERE MotoristaID = @p0", DriverId)
-            TestDb.Exec("DELETE FROM User_Session WHERE Token = @p0", Token)
-            TestDb.Exec("DELETE FROM `User` WHERE UserID = @p0", UserId)
+            RemoveAccount(UserId)
             TestDb.Exec("DELETE FROM Cooperativa WHERE CodigoSS = @p0", Coop)
         End Sub
     End Class
-
-    ''' <summary>POST of a JSON body to a test switch of the stand-ins.</summary>
-    Private Shared Function TellStandIn(path As String, body As String) As String
-        Using web As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
-            web.Headers(Net.HttpRequestHeader.ContentType) = "application/json"
-            Return web.UploadString(StandIns & path, body)
-        End Using
-    End Function
 
     ''' <summary>Hands a ride to the dispatch stand-in as the ride request does (the nearest free car of the coop
     ''' takes it).</summary>

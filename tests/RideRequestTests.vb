@@ -30,44 +30,19 @@ Public Class RideRequestTests
         Return Json(PostJson("/Service.svc/getTaxiPostTask?" & query, "[]"))
     End Function
 
-    ''' <summary>An account with an open session; returns the session token.</summary>
-    Private Shared Function NewSession(ByRef userId As Long) As String
-        Dim token = UniqueCode("TK")
-        userId = TestDb.Exec("INSERT INTO `User` (Name, Login, Cellphone) VALUES ('Ride Request', @p0, '11999990000')", token)
-        TestDb.Exec("INSERT INTO User_Session (Token, UserID) VALUES (@p0, @p1)", token, userId)
-        Return token
-    End Function
-
-    Private Shared Sub Drop(token As String, userId As Long, ParamArray coops() As String)
+    Private Shared Sub Drop(userId As Long, ParamArray coops() As String)
         For Each coop In coops
             TestDb.Exec("DELETE FROM Corrida WHERE CodigoSS = @p0", coop)
             TestDb.Exec("DELETE FROM Cooperativa WHERE CodigoSS = @p0", coop)
             TestDb.Exec("DELETE FROM Cooperativa_Grupo WHERE CodigoSS = @p0", coop)
         Next
-        TestDb.Exec("DELETE FROM User_Session WHERE Token = @p0", token)
-        TestDb.Exec("DELETE FROM `User` WHERE UserID = @p0", userId)
+        RemoveAccount(userId)
     End Sub
 
     Private Shared Function NewCoop(Optional active As Integer = 1) As String
         Dim coop = UniqueCode("RQ")
         TestDb.Exec("INSERT INTO Cooperativa (CodigoSS, NomeFantasia, Active, DisableMessage) VALUES (@p0, 'Coop Pedido', @p1, 'Coop fora do ar')", coop, active)
         Return coop
-    End Function
-
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using cn As New MySqlConnector.MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlConnector.MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Private Shared Function Json(text As String) As Newtonsoft.Json.Linq.JToken
-        Return Newtonsoft.Json.Linq.JToken.Parse(text)
     End Function
 
     Private Shared ReadOnly Property WebKey As String
@@ -91,7 +66,7 @@ Public Class RideRequestTests
     <Fact>
     Public Sub RequestTaxi_SavesTheRideAndDispatchesIt()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride Request", userId, "11999990000")
         Dim coop = NewCoop()
         Try
             Dim r = TaxiPost("sPassenger=Ana", "sAddress=Rua A", "sAddress_Number=10", "sCity=Campinas", "sCellphone=(11) 98888-7777",
@@ -104,7 +79,7 @@ Public Class RideRequestTests
             ' the dispatch server's ride number, read back from its answer
             Assert.True(CInt(Scalar("SELECT IFNULL(Numcham, 0) FROM Corrida WHERE CorridaID = @p0", ride)) > 0)
         Finally
-            Drop(token, userId, coop)
+            Drop(userId, coop)
         End Try
     End Sub
 
@@ -133,7 +108,7 @@ Public Class RideRequestTests
     <Fact>
     Public Sub RequestTaxi_RefusesBeforeSaving_BadTokenNoPositionBlockedCoop()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride Request", userId, "11999990000")
         Dim coop = NewCoop()
         Dim blocked = NewCoop(0)
         Try
@@ -150,14 +125,14 @@ Public Class RideRequestTests
 
             Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Corrida WHERE UsuarioID = @p0", userId)))
         Finally
-            Drop(token, userId, coop, blocked)
+            Drop(userId, coop, blocked)
         End Try
     End Sub
 
     <Fact>
     Public Sub RequestTaxi_OpenRideRefusesOrIsReplacedAndFailedDispatchCancels()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride Request", userId, "11999990000")
         Dim coop = NewCoop()
         Try
             Dim first = CInt(TaxiPost("sPassenger=Ana", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token)("V"))
@@ -177,14 +152,14 @@ Public Class RideRequestTests
             Assert.Contains("Coordenadas de partida inválidas", CStr(r("D")))
             Assert.Equal("C", CStr(Scalar("SELECT FlgStatus FROM Corrida WHERE Latitude = '-222.9' AND UsuarioID = @p0", userId)))
         Finally
-            Drop(token, userId, coop)
+            Drop(userId, coop)
         End Try
     End Sub
 
     <Fact>
     Public Sub RequestTaxi_GroupCoopGoesToThePoolWithItsCompany()
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride Request", userId, "11999990000")
         Dim group = UniqueCode("GR")
         TestDb.Exec("INSERT INTO Cooperativa_Grupo (CodigoSS) VALUES (@p0)", group)
         Dim company = TestDb.Exec("INSERT INTO Empresa (Nome) VALUES ('Empresa Pedido')")
@@ -197,7 +172,7 @@ Public Class RideRequestTests
             Assert.Equal(CInt(company), CInt(Scalar("SELECT EmpresaID FROM Corrida WHERE CorridaID = @p0", ride)))
         Finally
             TestDb.Exec("DELETE FROM Empresa WHERE EmpresaID = @p0", company)
-            Drop(token, userId, group)
+            Drop(userId, group)
         End Try
     End Sub
 
@@ -207,7 +182,7 @@ Public Class RideRequestTests
         Assert.Equal("false", GetText("/Service.svc/Programada?sDatePrev=&sQTRsolic="))
 
         Dim userId As Long
-        Dim token = NewSession(userId)
+        Dim token = NewSession("Ride Request", userId, "11999990000")
         Dim coop = NewCoop()
         Try
             Dim r = TaxiPost("sPassenger=Caio", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token, "sLang=pt-br",
@@ -215,7 +190,7 @@ Public Class RideRequestTests
             Assert.Equal(1, CInt(r("C")))
             Assert.Equal("2099-01-20 10:30:00", CDate(Scalar("SELECT DataPrev FROM Corrida WHERE CorridaID = @p0", CInt(r("V")))).ToString("yyyy-MM-dd HH:mm:ss"))
         Finally
-            Drop(token, userId, coop)
+            Drop(userId, coop)
         End Try
     End Sub
 

@@ -1,4 +1,3 @@
-Imports MySqlConnector
 Imports Newtonsoft.Json.Linq
 
 ''' <summary>
@@ -18,10 +17,6 @@ Public Class SessionTests
         Return (id, login, cellphone)
     End Function
 
-    Private Shared Function NewCellphone() As String
-        Return "119" & (New Random(Guid.NewGuid.GetHashCode)).Next(10000000, 99999999).ToString
-    End Function
-
     ''' <summary>App settings of a new cooperative (versions 4.0.0); its code.</summary>
     Private Shared Function NewCoop(Optional obrigaAtualizacao As Integer = 0, Optional versao As String = "4.0.0") As String
         Dim code = UniqueCode("S")
@@ -31,43 +26,21 @@ Public Class SessionTests
     End Function
 
     Private Shared Sub RemoveAccount(id As Long, coop As String)
-        TestDb.Exec("DELETE FROM User_Device WHERE UserID = @p0", id)
-        TestDb.Exec("DELETE FROM User_Session WHERE UserID = @p0", id)
-        TestDb.Exec("DELETE FROM `User` WHERE UserID = @p0", id)
+        TestData.RemoveAccount(id)
         If coop IsNot Nothing Then TestDb.Exec("DELETE FROM Cooperativa_App WHERE CodigoSS = @p0", coop)
     End Sub
 
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using cn As New MySqlConnection(TestDb.ConnectionString)
-            cn.Open()
-            Using cmd As New MySqlCommand(sql, cn)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Private Shared Function Call_(operation As String) As JToken
-        Return JToken.Parse(GetText(Svc & operation))
-    End Function
-
     ''' <summary>A new session token from getToken.</summary>
     Private Shared Function NewToken() As String
-        Return CStr(Call_("getToken")("V"))
-    End Function
-
-    Private Shared Function Q(value As String) As String
-        Return Uri.EscapeDataString(value)
+        Return CStr(GetOperation("getToken")("V"))
     End Function
 
     Private Shared Function LoginAndroid(login As String, token As String, password As String, coop As String, Optional versao As String = "5.0.0") As JObject
-        Return Call_($"loginWithName?strLogin={Q(login & "\" & token & "\" & password)}&sCodigoSS={coop}&sVersao={versao}&sDeviceToken=")
+        Return GetOperation($"loginWithName?strLogin={Q(login & "\" & token & "\" & password)}&sCodigoSS={coop}&sVersao={versao}&sDeviceToken=")
     End Function
 
     Private Shared Function ChangePassword(email As String, password As String, token As String) As JObject
-        Return Call_($"updatePasswordPost?sEmail={Q(email)}&sNewPws={Q(password)}&sToken={Q(token)}")
+        Return GetOperation($"updatePasswordPost?sEmail={Q(email)}&sNewPws={Q(password)}&sToken={Q(token)}")
     End Function
 
     Private Shared Sub AssertSessionClosed(token As String)
@@ -99,7 +72,7 @@ Public Class SessionTests
             Assert.Equal(acc.Id, CLng(Scalar("SELECT UserID FROM User_Session WHERE Token = @p0", token)))
 
             Dim iosToken = NewToken()
-            Dim ios = Call_($"loginWithNameIOS?strLogin={Q(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes(acc.Login & "|" & iosToken & "|" & password)))}&sCodigoSS={coop}&sVersao=5.0.0")
+            Dim ios = GetOperation($"loginWithNameIOS?strLogin={Q(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes(acc.Login & "|" & iosToken & "|" & password)))}&sCodigoSS={coop}&sVersao=5.0.0")
             Assert.Equal("0", CStr(ios("C")))
             Assert.Equal("Sucesso", CStr(ios("D")))
             Assert.Equal(acc.Id, CLng(Scalar("SELECT UserID FROM User_Session WHERE Token = @p0", iosToken)))
@@ -140,10 +113,10 @@ Public Class SessionTests
             Assert.Equal("1", CStr(LoginAndroid(acc.Login, token, "pw1", coop)("C")))
             Assert.Equal(1, CInt(ChangePassword(acc.Login, "pw1", token)("C")))
 
-            Assert.Equal(1, CInt(Call_("logoutSessionPost?sToken=" & token)("C")))
+            Assert.Equal(1, CInt(GetOperation("logoutSessionPost?sToken=" & token)("C")))
             AssertSessionClosed(token)
-            Assert.Equal(0, CInt(Call_("logoutSessionPostTask?sToken=" & token)("C")))
-            Assert.Equal(0, CInt(Call_("logoutSessionPostTask?sToken=")("C")))
+            Assert.Equal(0, CInt(GetOperation("logoutSessionPostTask?sToken=" & token)("C")))
+            Assert.Equal(0, CInt(GetOperation("logoutSessionPostTask?sToken=")("C")))
         Finally
             RemoveAccount(acc.Id, coop)
         End Try
@@ -157,12 +130,12 @@ Public Class SessionTests
         Dim mailId = TestDb.Exec("INSERT INTO User_Temp (Name, Login, Email, Verification_Code) VALUES ('Caio', @p0, @p0, 'old')", email)
         Try
             ' A phone login may carry +55.
-            Assert.Equal(1, CInt(Call_("getNewAccessCode?sEmail=" & Q("+55" & cellphone))("C")))
+            Assert.Equal(1, CInt(GetOperation("getNewAccessCode?sEmail=" & Q("+55" & cellphone))("C")))
             Assert.Matches("^[0-9]{4}$", CStr(Scalar("SELECT Verification_Code FROM User_Temp WHERE User_TempID = @p0", phoneId)))
-            Assert.Equal(1, CInt(Call_("getNewAcessCodeTask?sEmail=" & Q(email))("C")))
+            Assert.Equal(1, CInt(GetOperation("getNewAcessCodeTask?sEmail=" & Q(email))("C")))
             Assert.Matches("^[0-9]{4}$", CStr(Scalar("SELECT Verification_Code FROM User_Temp WHERE User_TempID = @p0", mailId)))
 
-            Dim unknown = Call_("getNewAcessCodeTask?sEmail=" & Q(UniqueCode("no") & "@x.test"))
+            Dim unknown = GetOperation("getNewAcessCodeTask?sEmail=" & Q(UniqueCode("no") & "@x.test"))
             Assert.Equal(-1, CInt(unknown("C")))
             Assert.Equal("Erro ao buscar no código de liberação", CStr(unknown("D")))
         Finally
@@ -178,7 +151,7 @@ Public Class SessionTests
             Dim linkCode = CStr(Scalar("SELECT RecoverCode FROM `User` WHERE UserID = @p0", acc.Id))
             Assert.Matches("^[0-9a-f]{32}$", linkCode)
 
-            Dim post = Call_("recoveryUserPasswordPost?email=" & Q("+55" & acc.Cellphone))
+            Dim post = GetOperation("recoveryUserPasswordPost?email=" & Q("+55" & acc.Cellphone))
             Assert.Equal(1, CInt(post("C")))
             Assert.NotEqual(linkCode, CStr(Scalar("SELECT RecoverCode FROM `User` WHERE UserID = @p0", acc.Id)))
 
@@ -225,7 +198,7 @@ Public Class SessionTests
             Assert.Equal("2", CStr(LoginAndroid(acc.Login, NewToken(), "old", coop)("C")))
 
             ' Another account's e-mail is not found on this session.
-            Dim other = Call_($"updatePasswordPostTask?sEmail={Q(UniqueCode("no") & "@x.test")}&sNewPws=x&sToken={token}")
+            Dim other = GetOperation($"updatePasswordPostTask?sEmail={Q(UniqueCode("no") & "@x.test")}&sNewPws=x&sToken={token}")
             Assert.Equal(2, CInt(other("C")))
             Assert.Equal("Email não encontrado", CStr(other("D")))
             AssertSessionClosed(UniqueCode("unknown"))
@@ -269,9 +242,9 @@ Public Class SessionTests
     Public Sub AccessCode_IsResentOnlyAfterTheMinimumInterval()
         Dim acc = NewAccount("pw1")
         Try
-            Assert.Equal(1, CInt(Call_("getNewAcessCode_LastSendIntevalTask?sEmail=" & Q(acc.Login))("C")))
+            Assert.Equal(1, CInt(GetOperation("getNewAcessCode_LastSendIntevalTask?sEmail=" & Q(acc.Login))("C")))
             Dim code = CStr(Scalar("SELECT ActivateCode FROM `User` WHERE UserID = @p0", acc.Id))
-            Dim again = Call_("getNewAcessCode_LastSendIntevalTask?sEmail=" & Q(acc.Login))
+            Dim again = GetOperation("getNewAcessCode_LastSendIntevalTask?sEmail=" & Q(acc.Login))
             Assert.Equal(-1, CInt(again("C")))
             Assert.StartsWith("Favor aguardar ", CStr(again("D")))
             Assert.Equal(code, CStr(Scalar("SELECT ActivateCode FROM `User` WHERE UserID = @p0", acc.Id)))

@@ -1,9 +1,13 @@
 Imports System.Net.Http
 Imports System.Text
+Imports Newtonsoft.Json.Linq
 
 ''' <summary>Calls the started service (scripts/start.sh) over HTTP, as its users do.</summary>
 Public Module TestHttp
     Private ReadOnly Http As New HttpClient() With {.Timeout = TimeSpan.FromSeconds(120)}
+
+    ''' <summary>The test switches of the stand-in servers (stubs/Servers/Program.vb, fixed port).</summary>
+    Private Const StandIns As String = "http://127.0.0.1:8706"
 
     Private ReadOnly Property BaseUrl As String
         Get
@@ -21,5 +25,48 @@ Public Module TestHttp
         Using content As New StringContent(json, Encoding.UTF8, "application/json")
             Return Http.PostAsync(BaseUrl & path, content).Result.Content.ReadAsStringAsync().Result
         End Using
+    End Function
+
+    Public Function Json(text As String) As JToken
+        Return JToken.Parse(text)
+    End Function
+
+    ''' <summary>GET of a Service.svc operation with its query (e.g. "getToken"); the answer parsed.</summary>
+    Public Function GetOperation(operationAndQuery As String) As JToken
+        Return Json(GetText("/Service.svc/" & operationAndQuery))
+    End Function
+
+    ''' <summary>POST of body (an object, written as JSON) to a Service.svc operation; the answer parsed.</summary>
+    Public Function PostOperation(operation As String, body As Object) As JObject
+        Return JObject.Parse(PostJson("/Service.svc/" & operation, JObject.FromObject(body).ToString(Newtonsoft.Json.Formatting.None)))
+    End Function
+
+    Public Function Q(value As String) As String
+        Return Uri.EscapeDataString(value)
+    End Function
+
+    ''' <summary>POST of a JSON body to a test switch of the stand-ins.</summary>
+    Public Function TellStandIn(path As String, body As String) As String
+        Using web As New Net.WebClient With {.Encoding = Encoding.UTF8}
+            web.Headers(Net.HttpRequestHeader.ContentType) = "application/json"
+            Return web.UploadString(StandIns & path, body)
+        End Using
+    End Function
+
+    ''' <summary>Tells the dispatch stand-in a coop (its companies, areas, fares, payment types...).</summary>
+    Public Sub TellDispatchCoop(json As String)
+        TellStandIn("/_test/dispatch/coop", json)
+    End Sub
+
+    ''' <summary>What a stand-in was sent (journal "sms", "fcm", "stone", ...), oldest first.</summary>
+    Public Function Journal(kind As String) As List(Of JToken)
+        Using web As New Net.WebClient With {.Encoding = Encoding.UTF8}
+            Return JArray.Parse(web.DownloadString(StandIns & "/_test/journal/" & kind)).ToList
+        End Using
+    End Function
+
+    ''' <summary>The texts the SMS relay stand-in took for this cellphone, oldest first.</summary>
+    Public Function SmsTo(cellphone As String) As List(Of String)
+        Return Journal("sms").Where(Function(i) CStr(i("cellPhone")) = cellphone).Select(Function(i) CStr(i("message"))).ToList
     End Function
 End Module

@@ -3,8 +3,8 @@ Imports System.Net.Sockets
 
 ''' <summary>
 ''' Shared helpers of the service: the application info (App), the error handler (FixErrors) and
-''' the log writer. The members are Shared; instances exist only because callers create one to
-''' reach them.
+''' the log writer. Most members are Shared; callers also create an instance for ConvertStateToSmall
+''' and GetEmailFromTemp.
 ''' </summary>
 Public Class Common
 
@@ -21,8 +21,8 @@ Public Class Common
     End Function
 
     ''' <summary>
-    ''' Error handler. TrataErroAsync hands the report to one shared cFixErrors, which writes the
-    ''' log under App.Path and mails Modulo.SendEmailsDebug through the mail settings of Modulo.
+    ''' Error handler. TrataErroAsync hands the report to one shared cFixErrors, which writes its
+    ''' log and mails Modulo.SendEmailsDebug through the mail settings of Modulo.
     ''' </summary>
     Public Class FixErrors
 

@@ -5,7 +5,7 @@ Imports System.Text
 ''' <summary>
 ''' Settings, service endpoints and small helpers shared by the service and the business classes.
 ''' Every setting is read once from the appSettings of the configuration file; a missing key gives
-''' "" (or False, or the number shown).
+''' "" (or False, or the number shown), except where a member says otherwise.
 ''' </summary>
 Public Module Modulo
 

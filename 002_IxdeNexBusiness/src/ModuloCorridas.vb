@@ -4,7 +4,7 @@ Imports DVO.Core.DataAccess
 ''' <summary>
 ''' Ride request helpers used by the service part: reverse geocoding, the areas of a trip, the
 ''' open-ride check, e-tickets, the dispatch ride number, transmit data, coop and company
-''' lookups (see db/despacho.sql).
+''' lookups (see db/despacho.sql, db/corridas.sql and db/lugares.sql).
 ''' </summary>
 Partial Public Module Modulo
 

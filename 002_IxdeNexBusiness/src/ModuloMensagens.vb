@@ -23,9 +23,6 @@ Partial Public Module Modulo
     Private ChatAPI_Instance As String = GetAppSetting("ChatAPI_Instance")
     Private ChatAPI_Token As String = GetAppSetting("ChatAPI_Token")
 
-    ''' <summary>Address of the web site (links of the activation and password mails).</summary>
-    Private MailSite_Address As String = GetAppSetting("SiteLandaVio")
-
 #End Region
 
 #Region " SMS "
@@ -214,9 +211,9 @@ Partial Public Module Modulo
             "Seu cadastro foi recebido. Para ativar sua conta, informe no app o código abaixo.",
             "Código de ativação: <b>" & Html(User.ActivateCode) & "</b>"
         }
-        If Not String.IsNullOrEmpty(MailSite_Address) Then
+        If Not String.IsNullOrEmpty(SiteLandaVio) Then
             Dim vCode As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(vLogin & "|" & User.ActivateCode))
-            Dim vLink As String = MailSite_Address.TrimEnd("/"c) & "/manager/activeuser?code=" & Uri.EscapeDataString(vCode)
+            Dim vLink As String = SiteLandaVio.TrimEnd("/"c) & "/manager/activeuser?code=" & Uri.EscapeDataString(vCode)
             body.Add("Ou ative pelo link: <a href=""" & Html(vLink) & """>" & Html(vLink) & "</a>")
         End If
         body.Add("Login: " & Html(vLogin))
@@ -230,8 +227,8 @@ Partial Public Module Modulo
     ''' </summary>
     Public Function GetMessage_RecoveryPassword(Text As String, Email As String, Token As String) As String
         Dim body As New List(Of String) From {Html(Text)}
-        If Not String.IsNullOrEmpty(MailSite_Address) Then
-            Dim vLink As String = MailSite_Address.TrimEnd("/"c) & "/manager/resetpassword?code=" & Uri.EscapeDataString(If(Token, ""))
+        If Not String.IsNullOrEmpty(SiteLandaVio) Then
+            Dim vLink As String = SiteLandaVio.TrimEnd("/"c) & "/manager/resetpassword?code=" & Uri.EscapeDataString(If(Token, ""))
             body.Add("Para criar uma nova senha, acesse: <a href=""" & Html(vLink) & """>" & Html(vLink) & "</a>")
         Else
             body.Add("Código para criar uma nova senha: <b>" & Html(Token) & "</b>")
@@ -330,14 +327,6 @@ Partial Public Module Modulo
             dbc.Dispose()
         End Try
         Return vSent
-    End Function
-
-    ''' <summary>
-    ''' Test push: DataValues (as given) to the registration token or topic sendTo, with
-    ''' FCM_ServerKey. Returns cFCMGoogle's result.
-    ''' </summary>
-    Public Function fDEBUG_SendFCMGoogle(sendTo As String, dataValues As String) As cFCMGoogleResult
-        Return New cFCMGoogle(FCM_ServerKey).SendPushNotification(sendTo, "", "", "", dataValues, False)
     End Function
 
 #End Region

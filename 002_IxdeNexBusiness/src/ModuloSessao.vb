@@ -222,10 +222,7 @@ Partial Public Module Modulo
             Dim iStatus As Integer = CInt(row(0))
             If iStatus <> 1 Then Return Tuple.Create(iStatus, sCodigoSS, "")
 
-            Dim sHash As String
-            Using sha As SHA256 = SHA256.Create()
-                sHash = ToHex(sha.ComputeHash(Encoding.UTF8.GetBytes(row(3).ToString & If(sPassword, ""))))
-            End Using
+            Dim sHash As String = cUser.HashPassword(row(3).ToString, If(sPassword, ""))
             Dim sStored As String = row(2).ToString
             If sStored = "" OrElse sPassword = "" OrElse Not String.Equals(sStored, sHash, StringComparison.OrdinalIgnoreCase) Then
                 Return Tuple.Create(2, sCodigoSS, "")

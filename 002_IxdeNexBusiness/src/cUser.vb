@@ -173,7 +173,7 @@ Public Class cUser
         Return (1000 + CInt(BitConverter.ToUInt32(rndBytes, 0) Mod 9000UI)).ToString
     End Function
 
-    Private Shared Function HashPassword(sSalt As String, sPassword As String) As String
+    Friend Shared Function HashPassword(sSalt As String, sPassword As String) As String
         Using sha As SHA256 = SHA256.Create()
             Dim hash = sha.ComputeHash(System.Text.Encoding.UTF8.GetBytes(sSalt & sPassword))
             Return BitConverter.ToString(hash).Replace("-", "").ToLowerInvariant

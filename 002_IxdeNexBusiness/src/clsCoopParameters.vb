@@ -6,20 +6,6 @@ Public Class clsCoopParameters
     Public Property Id As Integer
 
     Public Sub New(codeSS As String)
-        Dim db As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
-        Dim params As New List(Of IDbDataParameter)
-        Dim rows As New List(Of Object)
-        Try
-            params.Add(db.CreateInParam("@CodGarnevio", SqlDbType.VarChar, If(codeSS, "").Trim))
-            If db.ExecReaderProcedure("usp_IxdeNex_GetCooperativaID", params, rows, False) Then
-                For Each row In rows
-                    Id = row(0)
-                Next
-            End If
-        Catch ex As Exception
-            Common.FixErrors.TrataErroAsync("clsCoopParameters", "New", ex, True, "CodGarnevio: " & codeSS, False, "XX")
-        Finally
-            db.Dispose()
-        End Try
+        Id = Modulo.findCoopID(codeSS)
     End Sub
 End Class
