@@ -1,4 +1,3 @@
-Imports System.Security.Cryptography
 Imports System.Text
 Imports DVO.Core.DataAccess
 
