@@ -15,7 +15,9 @@ if [ -f stubs/start.sh ]; then bash stubs/start.sh "$run"; fi
 export MONO_IOMAP=all
 # The code reads and writes numbers and dates the Brazilian way, as on the servers it was written for.
 export LANG=pt_BR.UTF-8
-nohup fastcgi-mono-server4 /applications=/:"$webroot" /socket=tcp:127.0.0.1:$fcgiport > "$run/fastcgi.log" 2>&1 &
+# Mono's ASP.NET host holds a pool thread for each request in flight, and Mono's pool starts with one thread per
+# CPU and adds about two a second: many callers at once right after a start would wait for threads.
+MONO_THREADS_PER_CPU=50 nohup fastcgi-mono-server4 /applications=/:"$webroot" /socket=tcp:127.0.0.1:$fcgiport > "$run/fastcgi.log" 2>&1 &
 echo $! > "$run/fastcgi.pid"
 sed -e "s#__RUN__#$run#g" -e "s#__PORT__#$port#g" -e "s#__FCGIPORT__#$fcgiport#g" -e "s#__WEBROOT__#$webroot#g" \
   scripts/nginx.conf > "$run/nginx.conf"

@@ -1,3 +1,4 @@
+Imports System.Net.Http
 Imports Newtonsoft.Json.Linq
 
 Public Class ServiceHostTests
@@ -29,5 +30,26 @@ Public Class ServiceHostTests
         Finally
             TestDb.Exec("DELETE FROM MotoristaExterno WHERE CodigoSS = @p0", coop)
         End Try
+    End Sub
+
+    ' A body that cannot be read and a query value that does not convert, on a Task operation and on its plain door,
+    ' are answered at once with the JSON error (status 500) that an operation's own exception gets.
+    <Fact>
+    Public Sub Mistakes_AreAnsweredWithTheJsonError()
+        Using http As New HttpClient() With {.Timeout = TimeSpan.FromSeconds(20)}
+            Dim answers As New List(Of HttpResponseMessage)
+            Using body As New StringContent("{bad json", Text.Encoding.UTF8, "application/json")
+                answers.Add(http.PostAsync(BaseUrl & "/Service.svc/getRadioList", body).Result)
+            End Using
+            For Each door In {"setPayment", "setPaymentTask"}
+                answers.Add(http.GetAsync($"{BaseUrl}/Service.svc/{door}?sCorridaID=abc").Result)
+            Next
+            answers.Add(http.GetAsync(BaseUrl & "/Service.svc/GetUserTempInfo?StartMinuteInterval=abc&EndMinuteInterval=5").Result)
+            Dim errors = answers.Select(Function(a) CStr(JToken.Parse(a.Content.ReadAsStringAsync().Result))).ToList
+            Assert.All(answers, Sub(a) Assert.Equal(Net.HttpStatusCode.InternalServerError, a.StatusCode))
+            Assert.Contains("expected", errors(0))
+            Assert.Equal(errors(2), errors(1))
+            Assert.Contains("format", errors(3))
+        End Using
     End Sub
 End Class

@@ -9,7 +9,7 @@ Public Module TestHttp
     ''' <summary>The test switches of the stand-in servers (stubs/Servers/Program.vb, fixed port).</summary>
     Private Const StandIns As String = "http://127.0.0.1:8706"
 
-    Private ReadOnly Property BaseUrl As String
+    Public ReadOnly Property BaseUrl As String
         Get
             Return If(Configuration.ConfigurationManager.AppSettings("ServiceUrl"), "http://127.0.0.1:8080")
         End Get

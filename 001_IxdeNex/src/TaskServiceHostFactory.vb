@@ -6,10 +6,13 @@ Imports System.ServiceModel.Dispatcher
 
 ''' <summary>
 ''' Creates the hosts named by the .svc files. Mono's WCF writes an operation that returns Task(Of T) as the Task
-''' object itself, so before the host opens each such operation is set to reply with T, and its invoker returns
-''' the Task's Result. An exception that an operation lets through is answered as a JSON error with HTTP status 500:
-''' Mono's own fault writer fails on webHttp endpoints and ends the whole host. Mono's UriTemplate also cuts a query
-''' value at its first "=" (even sent as %3D), so string parameters are read again from the request's query.
+''' object itself, so before the host opens each such operation is set to reply with T, and its invoker runs the
+''' operation's work on the calling thread and answers with the Task's Result. An exception that an operation lets
+''' through, a request body that cannot be read and a query value that does not convert are answered as a JSON error
+''' with HTTP status 500: Mono's own fault writer fails on webHttp endpoints and ends the whole host, Mono answers
+''' an error outside the operation with an empty 200 and leaves a body it cannot read unanswered. Mono's UriTemplate
+''' also cuts a query value at its first "=" (even sent as %3D), so string parameters are read again from the
+''' request's query.
 ''' </summary>
 Public Class TaskServiceHostFactory
     Inherits ServiceHostFactory
@@ -22,6 +25,10 @@ Public Class TaskServiceHostFactory
     Protected Overrides Function CreateServiceHost(serviceType As Type, baseAddresses() As Uri) As ServiceHost
         Dim host = MyBase.CreateServiceHost(serviceType, baseAddresses)
         For Each endpoint In host.Description.Endpoints
+            Dim elements = endpoint.Binding.CreateBindingElements()
+            Dim encoding = elements.Find(Of MessageEncodingBindingElement)()
+            elements(elements.IndexOf(encoding)) = New BodyErrorEncodingElement(encoding)
+            endpoint.Binding = New CustomBinding(endpoint.Binding.Name, endpoint.Binding.Namespace, elements.ToArray())
             For Each operation In endpoint.Contract.Operations
                 operation.Behaviors.Add(New QueryStringBehavior())
                 If operation.Messages.Count < 2 Then Continue For
@@ -93,9 +100,16 @@ Public Class TaskServiceHostFactory
             Me.parts = parts
         End Sub
 
+        ' Mono answers the JSON error (JsonErrorBehavior.ProvideFault) only for a TargetInvocationException.
         Public Sub DeserializeRequest(message As Message, parameters() As Object) Implements IDispatchMessageFormatter.DeserializeRequest
             Dim query = If(message.Headers.To Is Nothing, Nothing, System.Web.HttpUtility.ParseQueryString(message.Headers.To.Query))
-            inner.DeserializeRequest(message, parameters)
+            Dim bodyError As Object = Nothing
+            If message.Properties.TryGetValue(BodyErrorEncoder.PropertyName, bodyError) Then Throw New Reflection.TargetInvocationException(CType(bodyError, Exception))
+            Try
+                inner.DeserializeRequest(message, parameters)
+            Catch ex As Exception
+                Throw New Reflection.TargetInvocationException(ex)
+            End Try
             If query Is Nothing Then Return
             For Each part As MessagePartDescription In parts
                 If part.Type Is GetType(String) AndAlso part.Index < parameters.Length AndAlso query(part.Name) IsNot Nothing Then parameters(part.Index) = query(part.Name)
@@ -143,14 +157,21 @@ Public Class TaskServiceHostFactory
             Return inner.AllocateInputs()
         End Function
 
+        ' The operation runs under CallerThreadScheduler, so the work it starts (Task.Factory.StartNew) runs on this
+        ' thread, which waits for the reply anyway, instead of waiting for another pool thread.
         Public Function Invoke(instance As Object, inputs() As Object, ByRef outputs() As Object) As Object Implements IOperationInvoker.Invoke
-            Dim task = inner.Invoke(instance, inputs, outputs)
+            Dim results() As Object = Nothing
+            Dim started = Threading.Tasks.Task.Factory.StartNew(Function() inner.Invoke(instance, inputs, results), Threading.CancellationToken.None, TaskCreationOptions.None, CallerThreadScheduler.Instance)
+            If started.IsFaulted Then Throw started.Exception.InnerException
+            outputs = results
+            Dim task = CType(started.Result, Threading.Tasks.Task)
             If task Is Nothing Then Return Nothing
             Try
-                Return task.GetType().GetProperty("Result").GetValue(task)
-            Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is AggregateException
-                Throw CType(ex.InnerException, AggregateException).InnerException
+                task.Wait()
+            Catch ex As AggregateException
+                Throw New Reflection.TargetInvocationException(ex.InnerException)
             End Try
+            Return task.GetType().GetProperty("Result").GetValue(task)
         End Function
 
         Public Function InvokeBegin(instance As Object, inputs() As Object, callback As AsyncCallback, state As Object) As IAsyncResult Implements IOperationInvoker.InvokeBegin
@@ -159,6 +180,135 @@ Public Class TaskServiceHostFactory
 
         Public Function InvokeEnd(instance As Object, ByRef outputs() As Object, result As IAsyncResult) As Object Implements IOperationInvoker.InvokeEnd
             Throw New NotSupportedException()
+        End Function
+    End Class
+
+    ' Runs each task at once on the thread that starts or continues it.
+    Private Class CallerThreadScheduler
+        Inherits TaskScheduler
+
+        Public Shared ReadOnly Instance As New CallerThreadScheduler()
+
+        Protected Overrides Sub QueueTask(task As Task)
+            TryExecuteTask(task)
+        End Sub
+
+        Protected Overrides Function TryExecuteTaskInline(task As Task, taskWasPreviouslyQueued As Boolean) As Boolean
+            Return TryExecuteTask(task)
+        End Function
+
+        Protected Overrides Function GetScheduledTasks() As IEnumerable(Of Task)
+            Return Enumerable.Empty(Of Task)()
+        End Function
+    End Class
+
+    ' Reads request bodies with the binding's own encoder; a body it cannot read becomes an empty message that
+    ' carries the error (property PropertyName), which QueryStringFormatter answers as the operation's error.
+    Private Class BodyErrorEncodingElement
+        Inherits MessageEncodingBindingElement
+
+        Private ReadOnly inner As MessageEncodingBindingElement
+
+        Public Sub New(inner As MessageEncodingBindingElement)
+            Me.inner = inner
+        End Sub
+
+        Public Overrides Property MessageVersion As MessageVersion
+            Get
+                Return inner.MessageVersion
+            End Get
+            Set(value As MessageVersion)
+                inner.MessageVersion = value
+            End Set
+        End Property
+
+        Public Overrides Function CreateMessageEncoderFactory() As MessageEncoderFactory
+            Return New BodyErrorEncoderFactory(inner.CreateMessageEncoderFactory().Encoder)
+        End Function
+
+        Public Overrides Function Clone() As BindingElement
+            Return New BodyErrorEncodingElement(CType(inner.Clone(), MessageEncodingBindingElement))
+        End Function
+
+        Public Overrides Function GetProperty(Of T As Class)(context As BindingContext) As T
+            Return inner.GetProperty(Of T)(context)
+        End Function
+    End Class
+
+    Private Class BodyErrorEncoderFactory
+        Inherits MessageEncoderFactory
+
+        Private ReadOnly bodyEncoder As MessageEncoder
+
+        Public Sub New(inner As MessageEncoder)
+            bodyEncoder = New BodyErrorEncoder(inner)
+        End Sub
+
+        Public Overrides ReadOnly Property Encoder As MessageEncoder
+            Get
+                Return bodyEncoder
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property MessageVersion As MessageVersion
+            Get
+                Return bodyEncoder.MessageVersion
+            End Get
+        End Property
+    End Class
+
+    Private Class BodyErrorEncoder
+        Inherits MessageEncoder
+
+        Public Const PropertyName As String = "IxdeNex.BodyError"
+        Private ReadOnly inner As MessageEncoder
+
+        Public Sub New(inner As MessageEncoder)
+            Me.inner = inner
+        End Sub
+
+        Public Overrides ReadOnly Property ContentType As String
+            Get
+                Return inner.ContentType
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property MediaType As String
+            Get
+                Return inner.MediaType
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property MessageVersion As MessageVersion
+            Get
+                Return inner.MessageVersion
+            End Get
+        End Property
+
+        Public Overrides Function IsContentTypeSupported(contentType As String) As Boolean
+            Return inner.IsContentTypeSupported(contentType)
+        End Function
+
+        Public Overrides Function ReadMessage(buffer As ArraySegment(Of Byte), bufferManager As BufferManager, contentType As String) As Message
+            Return inner.ReadMessage(buffer, bufferManager, contentType)
+        End Function
+
+        Public Overrides Function ReadMessage(stream As IO.Stream, maxSizeOfHeaders As Integer, contentType As String) As Message
+            Try
+                Return inner.ReadMessage(stream, maxSizeOfHeaders, contentType)
+            Catch ex As Exception
+                Dim unread = Message.CreateMessage(inner.MessageVersion, Nothing)
+                unread.Properties.Add(PropertyName, ex)
+                Return unread
+            End Try
+        End Function
+
+        Public Overrides Sub WriteMessage(message As Message, stream As IO.Stream)
+            inner.WriteMessage(message, stream)
+        End Sub
+
+        Public Overrides Function WriteMessage(message As Message, maxMessageSize As Integer, bufferManager As BufferManager, messageOffset As Integer) As ArraySegment(Of Byte)
+            Return inner.WriteMessage(message, maxMessageSize, bufferManager, messageOffset)
         End Function
     End Class
 End Class
