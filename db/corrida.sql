@@ -62,3 +62,17 @@ CREATE TABLE IF NOT EXISTS Corrida (
   -- Company the ride is billed to (voucher rides; pedidos.sql), 0 none.
   EmpresaID INT NOT NULL DEFAULT 0
 );
+
+DELIMITER $$
+
+-- A random identifier (version 4), as SQL Server's NEWID() gives: MariaDB's UUID() is time-based, so identifiers made
+-- minutes apart share their middle groups.
+DROP FUNCTION IF EXISTS NEWID$$
+CREATE FUNCTION NEWID() RETURNS CHAR(36) NOT DETERMINISTIC NO SQL
+BEGIN
+  DECLARE h CHAR(32) DEFAULT LOWER(HEX(RANDOM_BYTES(16)));
+  RETURN CONCAT(SUBSTR(h, 1, 8), '-', SUBSTR(h, 9, 4), '-4', SUBSTR(h, 14, 3), '-',
+                SUBSTR('89ab', 1 + CONV(SUBSTR(h, 17, 1), 16, 10) % 4, 1), SUBSTR(h, 18, 3), '-', SUBSTR(h, 21, 12));
+END$$
+
+DELIMITER ;

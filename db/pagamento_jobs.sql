@@ -136,7 +136,9 @@ END$$
 
 -- cEstoneSYROLOR.AddCard: stores the user's card. UserCardIDentifierUpdate (a card removed before) is
 -- reactivated with the new data: Return 4. A card already active with the same masked number: Return 2.
--- Otherwise a new card on the coop's gateway (the coop-wide row first): Return 1. UserCardIDentifier: the card.
+-- Otherwise a new card on the coop's gateway for the area of the card's Latitude/Longitude (the first active area
+-- whose polygon holds the point, as cSSPAList.GetPaIDFromLatLng finds it; the coop-wide row, PaID 0, otherwise),
+-- the gateway usp_IxdeNex_GetUser_CardIDentifier gave for the card: Return 1. UserCardIDentifier: the card.
 DROP PROCEDURE IF EXISTS usp_IxdeNex_SetUser_Card$$
 CREATE PROCEDURE usp_IxdeNex_SetUser_Card(OUT `Return` INT, OUT UserCardIDentifier CHAR(36), IN UserID INT,
   IN CreditCardBrand INT, IN InstantBuyKey CHAR(36), IN MaskedCreditCardNumber VARCHAR(30), IN SecureCode VARCHAR(10),
@@ -144,6 +146,7 @@ CREATE PROCEDURE usp_IxdeNex_SetUser_Card(OUT `Return` INT, OUT UserCardIDentifi
   IN CardNumber VARCHAR(30), IN Latitude DOUBLE, IN Longitude DOUBLE, IN Birthday DATETIME,
   IN UserCardIDentifierUpdate CHAR(36))
 BEGIN
+  DECLARE vPaID INT;
   SET UserCardIDentifier = NULL;
   IF UserCardIDentifierUpdate IS NOT NULL THEN
     SET UserCardIDentifier = (SELECT c.UserCardIDentifier FROM User_Card c
@@ -163,13 +166,20 @@ BEGIN
     IF UserCardIDentifier IS NOT NULL THEN
       SET `Return` = 2;
     ELSE
+      SET SESSION group_concat_max_len = 1000000;
+      SET vPaID = IFNULL((SELECT x.PaID FROM (
+          SELECT p.PaID, GROUP_CONCAT(CONCAT(p.Latitude, ' ', p.Longitude) ORDER BY p.PontoID, p.PoliID) AS Pontos
+          FROM Poligono p JOIN Area a ON a.PaID = p.PaID AND a.Active = 1 GROUP BY p.PaID HAVING COUNT(*) >= 3) x
+        WHERE ST_Contains(ST_PolygonFromText(CONCAT('POLYGON((', x.Pontos, ',', SUBSTRING_INDEX(x.Pontos, ',', 1), '))')),
+                          POINT(IFNULL(Latitude, 0), IFNULL(Longitude, 0)))
+        ORDER BY x.PaID LIMIT 1), 0);
       SET UserCardIDentifier = UUID();
       INSERT INTO User_Card (UserCardIDentifier, UserID, CodGarnevio, CreditCardBrand, InstantBuyKey, MaskedCreditCardNumber,
         SecureCode, ExpirationDate, Name, CPF, CardNumber, Latitude, Longitude, Birthday, PaymentAPIId)
       VALUES (UserCardIDentifier, UserID, IFNULL(CodGarnevio, ''), CreditCardBrand, InstantBuyKey, MaskedCreditCardNumber,
         SecureCode, ExpirationDate, Name, CPF, CardNumber, IFNULL(Latitude, 0), IFNULL(Longitude, 0), Birthday,
-        IFNULL((SELECT g.PaymentAPIId FROM Cooperativa_PaymentAPI g WHERE g.CodGarnevio = CodGarnevio
-                ORDER BY g.PaID LIMIT 1), 0));
+        IFNULL((SELECT g.PaymentAPIId FROM Cooperativa_PaymentAPI g
+                WHERE g.CodGarnevio = CodGarnevio AND (g.PaID = 0 OR g.PaID = vPaID) ORDER BY g.PaID DESC LIMIT 1), 0));
       SET `Return` = 1;
     END IF;
   END IF;

@@ -42,7 +42,7 @@ BEGIN
                          Numero, Complemento, Bairro, Cidade, Estado, Referencia, Latitude, Longitude, Destino,
                          LatitudeDestino, LongitudeDestino, FormaPgto, FlgStatus, DataSolic, DataPrev,
                          UserCardIDentifier, EStoneOrderKey, EStoneCreditCardTransactionStatus, EmpresaID)
-    VALUES (UUID(), vUserID, AppCompany, Passenger, Cellphone, Phone_1, Phone_2, Address,
+    VALUES (NEWID(), vUserID, AppCompany, Passenger, Cellphone, Phone_1, Phone_2, Address,
             Address_Number, Address_Complement, Neighborhood, City, State, Address_Reference, Lat, Lng, Destiny,
             CAST(IFNULL(LatDestiny, 0) AS CHAR), CAST(IFNULL(LngDestiny, 0) AS CHAR), Payment, 'A', vSolic,
             IF(DatePrevision > vSolic, DatePrevision, NULL),
@@ -86,7 +86,7 @@ BEGIN
                          Numero, Complemento, Bairro, Cidade, Estado, Referencia, Latitude, Longitude, Destino,
                          LatitudeDestino, LongitudeDestino, FormaPgto, FlgStatus, DataSolic, DataPrev, Numcham, Origem,
                          UserCardIDentifier, EStoneOrderKey, EStoneCreditCardTransactionStatus, EmpresaID)
-    VALUES (UUID(), vUserID, GrupoCod, Passenger, Cellphone, Phone_1, Phone_2, Address,
+    VALUES (NEWID(), vUserID, GrupoCod, Passenger, Cellphone, Phone_1, Phone_2, Address,
             Address_Number, Address_Complement, Neighborhood, City, State, Address_Reference,
             CAST(IFNULL(Lat, 0) AS CHAR), CAST(IFNULL(Lng, 0) AS CHAR), Destiny,
             CAST(IFNULL(LatDestiny, 0) AS CHAR), CAST(IFNULL(LngDestiny, 0) AS CHAR), Payment, 'A', vSolic,

@@ -360,7 +360,7 @@ BEGIN
 END$$
 
 -- cUser.Save(token) / Update(): profile of the session's account (Token), or with Token '' of the
--- account with both UserID and LoginTokenSID; NULL keeps a field. Ret 1 saved, 0 no account.
+-- account with both UserID and LoginTokenSID; NULL or '' keeps a field. Ret 1 saved, 0 no account.
 DROP PROCEDURE IF EXISTS usp_IxdeNex_SetUser_Update$$
 CREATE PROCEDURE usp_IxdeNex_SetUser_Update(IN Token VARCHAR(100), IN UserID INT, IN LoginTokenSID VARCHAR(36), IN Name VARCHAR(200), IN Email VARCHAR(200),
   IN Cellphone VARCHAR(50), IN Address VARCHAR(200), IN Number VARCHAR(50), IN Province VARCHAR(100), IN City VARCHAR(100),
@@ -380,12 +380,12 @@ BEGIN
     SELECT 0;
   ELSE
     UPDATE `User` u SET
-      u.Name = IFNULL(Name, u.Name), u.Email = IFNULL(Email, u.Email), u.Cellphone = IFNULL(Cellphone, u.Cellphone),
-      u.Address = IFNULL(Address, u.Address), u.Number = IFNULL(Number, u.Number), u.Province = IFNULL(Province, u.Province),
-      u.City = IFNULL(City, u.City), u.UF = IFNULL(UF, u.UF), u.PostalCode = IFNULL(PostalCode, u.PostalCode),
-      u.Country = IFNULL(Country, u.Country), u.Phone_1 = IFNULL(Phone_1, u.Phone_1), u.Phone_2 = IFNULL(Phone_2, u.Phone_2),
-      u.Birthday = IFNULL(Birthday, u.Birthday), u.CPF = IFNULL(CPF, u.CPF), u.RG = IFNULL(RG, u.RG), u.CNH = IFNULL(CNH, u.CNH),
-      u.Married = IFNULL(Married, u.Married), u.Sex = IFNULL(Sex, u.Sex),
+      u.Name = COALESCE(NULLIF(Name, ''), u.Name), u.Email = COALESCE(NULLIF(Email, ''), u.Email), u.Cellphone = COALESCE(NULLIF(Cellphone, ''), u.Cellphone),
+      u.Address = COALESCE(NULLIF(Address, ''), u.Address), u.Number = COALESCE(NULLIF(Number, ''), u.Number), u.Province = COALESCE(NULLIF(Province, ''), u.Province),
+      u.City = COALESCE(NULLIF(City, ''), u.City), u.UF = COALESCE(NULLIF(UF, ''), u.UF), u.PostalCode = COALESCE(NULLIF(PostalCode, ''), u.PostalCode),
+      u.Country = COALESCE(NULLIF(Country, ''), u.Country), u.Phone_1 = COALESCE(NULLIF(Phone_1, ''), u.Phone_1), u.Phone_2 = COALESCE(NULLIF(Phone_2, ''), u.Phone_2),
+      u.Birthday = COALESCE(NULLIF(Birthday, ''), u.Birthday), u.CPF = COALESCE(NULLIF(CPF, ''), u.CPF), u.RG = COALESCE(NULLIF(RG, ''), u.RG), u.CNH = COALESCE(NULLIF(CNH, ''), u.CNH),
+      u.Married = COALESCE(NULLIF(Married, ''), u.Married), u.Sex = COALESCE(NULLIF(Sex, ''), u.Sex),
       u.Company_code = IF(IFNULL(Company_code, 0) = 0, u.Company_code, Company_code)
     WHERE u.UserID = vUserID;
     SELECT 1;
@@ -467,7 +467,8 @@ BEGIN
   END IF;
 END$$
 
--- cUser.DeleteData(token): erases the personal data of the session's account and closes it. Ret 1 done, 0 not found.
+-- cUser.DeleteData(token): erases the personal data of the session's account (its cards and devices too) and closes it.
+-- Ret 1 done, 0 not found.
 DROP PROCEDURE IF EXISTS usp_IxdeNex_SetUserData_Delete$$
 CREATE PROCEDURE usp_IxdeNex_SetUserData_Delete(IN Token VARCHAR(100))
 BEGIN
@@ -487,6 +488,8 @@ BEGIN
       u.ChangeCellphone = NULL, u.ChangeEmail = NULL, u.LoginTokenSID = NULL, u.Deleted = 1
     WHERE u.UserID = vUserID;
     UPDATE User_Session s SET s.Active = 0 WHERE s.UserID = vUserID;
+    DELETE c FROM User_Card c WHERE c.UserID = vUserID;
+    DELETE d FROM User_Device d WHERE d.UserID = vUserID;
     SELECT 1;
   END IF;
 END$$
@@ -593,7 +596,8 @@ END$$
 
 -- GetStatisticApp: per month (newest first): periodo, codGarnevio, usuariosCadastrados,
 -- usuariosAtivos, corridasSolicitadas, corridasAtendidas (Z), corridasCanceladas (C, Q),
--- corridasNaoAtendidas (the rest). Retorno 1 ok, -1 unknown cooperative (no rows).
+-- corridasNaoAtendidas (the rest); a month with sign-ups and no rides has a row too, and rides without an account
+-- (UsuarioID 0) are no active user. Retorno 1 ok, -1 unknown cooperative (no rows).
 DROP PROCEDURE IF EXISTS usp_IxdeNex_GetStatisticApp$$
 CREATE PROCEDURE usp_IxdeNex_GetStatisticApp(IN Token VARCHAR(100), IN CodGarnevio VARCHAR(50), OUT Retorno INT)
 BEGIN
@@ -604,14 +608,16 @@ BEGIN
     SELECT p.Periodo, CodGarnevio,
            (SELECT COUNT(*) FROM `User` u WHERE u.CodigoSS = CodGarnevio AND u.Deleted = 0
               AND DATE_FORMAT(u.Date_Inclusion, '%Y-%m') = p.Periodo),
-           p.Ativos, p.Solicitadas, p.Atendidas, p.Canceladas, p.Solicitadas - p.Atendidas - p.Canceladas
-    FROM (SELECT DATE_FORMAT(c.DataSolic, '%Y-%m') AS Periodo,
-                 COUNT(DISTINCT c.UsuarioID) AS Ativos,
+           r.Ativos, r.Solicitadas, r.Atendidas, r.Canceladas, r.Solicitadas - r.Atendidas - r.Canceladas
+    FROM (SELECT DATE_FORMAT(c.DataSolic, '%Y-%m') AS Periodo FROM Corrida c WHERE c.CodigoSS = CodGarnevio
+          UNION SELECT DATE_FORMAT(u.Date_Inclusion, '%Y-%m') FROM `User` u WHERE u.CodigoSS = CodGarnevio AND u.Deleted = 0) p
+    LEFT JOIN (SELECT DATE_FORMAT(c.DataSolic, '%Y-%m') AS Periodo,
+                 COUNT(DISTINCT NULLIF(c.UsuarioID, 0)) AS Ativos,
                  COUNT(*) AS Solicitadas,
                  SUM(c.FlgStatus = 'Z') AS Atendidas,
                  SUM(c.FlgStatus IN ('C', 'Q')) AS Canceladas
           FROM Corrida c WHERE c.CodigoSS = CodGarnevio
-          GROUP BY DATE_FORMAT(c.DataSolic, '%Y-%m')) p
+          GROUP BY DATE_FORMAT(c.DataSolic, '%Y-%m')) r ON r.Periodo = p.Periodo
     ORDER BY p.Periodo DESC;
   END IF;
 END$$

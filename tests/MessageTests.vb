@@ -48,6 +48,8 @@ Public Class MessageTests
             Dim push = PushesTo(device).Single
             Assert.Equal("77", CStr(push("message")("data")("corrida")))
             Assert.Equal("Seu carro", CStr(push("message")("notification")("body")))
+            ' To a topic, which FCM answers with its message_id.
+            Assert.Equal(1, CInt(Json(PostJson("/Service.svc/sendFCMGoogle", FcmBody("""sendTo"":""/topics/" & device & """")))("code")))
 
             ' To the devices of a ride's passenger.
             Dim device2 = UniqueCode("dev")

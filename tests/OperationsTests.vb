@@ -55,8 +55,12 @@ Public Class OperationsTests
         Dim coop = NewCoop("O", "Coop Operacoes")
         Try
             Dim user = TestDb.Exec("INSERT INTO `User` (Name, Login, CodigoSS, Date_Inclusion) VALUES ('Ana', @p1, @p0, '2026-02-10')", coop, coop & "@x.test")
-            For Each ride In {"2026-01-05 Z", "2026-01-06 C", "2026-02-11 Z", "2026-02-12 A", "2026-02-13 Q"}
-                TestDb.Exec("INSERT INTO Corrida (UsuarioID, CodigoSS, DataSolic, FlgStatus) VALUES (@p0, @p1, @p2, @p3)", user, coop, ride.Split(" "c)(0), ride.Split(" "c)(1))
+            ' Bia signed up in a month without rides; a ride without an account is no active user.
+            Dim other = TestDb.Exec("INSERT INTO `User` (Name, Login, CodigoSS, Date_Inclusion) VALUES ('Bia', @p1, @p0, '2025-12-20')", coop, coop & "@y.test")
+            For Each ride In {"2026-01-05 Z", "2026-01-06 C", "2026-02-11 Z", "2026-02-12 A", "2026-02-13 Q", "2026-02-14 Z B", "2026-02-15 A 0"}
+                Dim parts = ride.Split(" "c)
+                Dim rider = If(parts.Length < 3, user, If(parts(2) = "B", other, 0))
+                TestDb.Exec("INSERT INTO Corrida (UsuarioID, CodigoSS, DataSolic, FlgStatus) VALUES (@p0, @p1, @p2, @p3)", rider, coop, parts(0), parts(1))
             Next
 
             For Each op In {"GetStatisticApp", "GetStatisticAppTask"}
@@ -64,7 +68,7 @@ Public Class OperationsTests
                 Assert.Equal(1, CInt(stats("c")))
                 Dim months = stats("v").Select(Function(m) String.Join(",", m("periodo"), m("usuariosCadastrados"), m("usuariosAtivos"), m("corridasSolicitadas"),
                                                                       m("corridasAtendidas"), m("corridasCanceladas"), m("corridasNaoAtendidas"))).ToArray()
-                Assert.Equal({"2026-02,1,1,3,1,1,1", "2026-01,0,1,2,1,1,0"}, months)
+                Assert.Equal({"2026-02,1,2,5,2,1,2", "2026-01,0,1,2,1,1,0", "2025-12,1,0,0,0,0,0"}, months)
             Next
         Finally
             RemoveCoop(coop)
@@ -84,6 +88,7 @@ Public Class OperationsTests
         Assert.True(CBool(GetOperation("Online")))
         Assert.Equal("OK", CStr(GetOperation("DoWork?value=7")))
         Assert.True(IO.Directory.Exists(CStr(GetOperation("AppPath"))))
+        Assert.True(IO.File.Exists(IO.Path.Combine(CStr(GetOperation("GetServicePath?Token=local-service-path-code")), "Web.config")))
         Assert.StartsWith("TLS OK", CStr(GetOperation("Homolog?ResourceKey=YOUR-HOMOLOG-RESOURCE-KEY")))
     End Sub
 

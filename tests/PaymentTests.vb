@@ -77,13 +77,14 @@ Public Class PaymentTests
         Dim coop = NewCoop(Stone), userId As Long
         Try
             Dim token = NewSession(coop, "12345678901", userId)
-            Dim ride = NewRide(coop, userId, "E", 25D)
+            Dim ride = NewRide(coop, userId, "E", 1234.5D)
             Dim other = NewRide(coop, userId, "PP", 18D)
 
+            ' The ride's price ("1.234,50") is paid whole.
             Dim r = GetOperation("setPayment?sCorridaID=" & ride & "&sType=E&sValue=0&sAuthentication=AUT-1&sToken=" & token & "&sCPF=")
             Assert.Equal(1, CInt(r("C")))
             Assert.Equal("Pagamento confirmado.", CStr(r("D")))
-            Assert.Equal("1|E|25|AUT-1", ScalarText("SELECT CONCAT(PaidStatus, '|', PaymentType, '|', PaymentValue, '|', Authentication) FROM Corrida WHERE CorridaID = @p0", ride))
+            Assert.Equal("1|E|1234.5|AUT-1", ScalarText("SELECT CONCAT(PaidStatus, '|', PaymentType, '|', PaymentValue, '|', Authentication) FROM Corrida WHERE CorridaID = @p0", ride))
 
             r = GetOperation("setPaymentTask?sCorridaID=" & other & "&sType=PP&sValue=0&sAuthentication=AUT-2&sToken=unknown-token&sCPF=")
             Assert.Equal(-1, CInt(r("C")))
@@ -418,6 +419,13 @@ Public Class PaymentTests
             Assert.Equal(4, CInt(r("code")))
             Assert.Equal(id, CStr(r("eStoneCard")("UserCardIDentifier")))
             Assert.Equal("1", ScalarText("SELECT Active + 0 FROM User_Card WHERE UserCardIDentifier = @p0", id))
+
+            ' Registered inside an area with a gateway of its own (Stone in the sample area CENTRO), the card keeps it.
+            TestDb.Exec("INSERT INTO Cooperativa_PaymentAPI (CodGarnevio, PaID, PaymentAPIId, EStoneMessage, EStoneMerchantKey) " &
+                        "SELECT CodGarnevio, 9001, 1, EStoneMessage, EStoneMerchantKey FROM Cooperativa_PaymentAPI WHERE CodGarnevio = @p0", coop)
+            r = PostOperation("setCredicard", New With {token, card.creditCardBrand, .creditCardNumber = "4000000000000002", card.expMonth, card.expYear, card.holderName, card.securityCode, .latitude = -23.55, .longitude = -46.63})
+            Assert.Equal(1, CInt(r("code")))
+            Assert.Equal("1", ScalarText("SELECT PaymentAPIId FROM User_Card WHERE UserCardIDentifier = @p0", CStr(r("eStoneCard")("UserCardIDentifier"))))
 
             ' A Pagar.me coop tokenizes the card at its gateway first.
             Dim otherToken = NewSession(pagarMeCoop, "98765432100", otherId)

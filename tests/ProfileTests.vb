@@ -54,6 +54,11 @@ Public Class ProfileTests
             Assert.Equal("Recife", CStr(full("City")))
             Assert.Equal("PE", CStr(full("UF")))
             Assert.Equal("12345678900", CStr(full("CPF")))
+            ' Blank e-mail and cellphone keep the stored ones; a given e-mail replaces it.
+            Assert.Equal(acc.Token.ToLower & "@x.test", CStr(full("Email")))
+            Assert.Equal(11, CStr(full("Cellphone")).Length)
+            GetText("/Service.svc/updateUserPost?Name=&Email=bia.nova%40x.test&Cellphone=&CompanyID=0&sToken=" & acc.Token)
+            Assert.Equal("bia.nova@x.test", CStr(Complete(acc.Token)("Email")))
 
             ' An expired session is told so and changes nothing.
             r = JObject.Parse(GetText("/Service.svc/updateUserPostTask?Name=Outra&City=Natal&CompanyID=0&sToken=" & acc.Token & "X"))
@@ -114,11 +119,14 @@ Public Class ProfileTests
             Assert.Equal(500, CInt(refused("code")))
             Assert.Equal("Eva", CStr(Complete(acc.Token)("Name")))
 
+            TestDb.Exec("INSERT INTO User_Card (UserCardIDentifier, UserID, ExpirationDate, Name, CPF, CardNumber, SecureCode) VALUES (UUID(), @p0, '2030-01-01', 'Eva', '12345678900', '4111111111111111', '123')", acc.Id)
+            TestDb.Exec("INSERT INTO User_Device (DeviceToken, UserID) VALUES (@p0, @p1)", acc.Token & "-dev", acc.Id)
             Dim deleteToken = "88FCB447-498B-4F6E-" & acc.Token.Substring(5, 10) & "-9276-7CFBA6C09C32"
             Dim done = JObject.Parse(PostJson("/Service.svc/RemoveUserData", String.Format(body, deleteToken)))
             Assert.Equal(200, CInt(done("code")))
             Assert.True(CBool(done("success")))
             Assert.Equal("", CStr(Scalar("SELECT Name FROM `User` WHERE UserID = @p0", acc.Id)))
+            Assert.Equal(0L, CLng(Scalar("SELECT (SELECT COUNT(*) FROM User_Card WHERE UserID = @p0) + (SELECT COUNT(*) FROM User_Device WHERE UserID = @p0)", acc.Id)))
             ' The session is closed with the account.
             Assert.Equal(0, CInt(Complete(acc.Token)("id")))
         Finally
@@ -174,8 +182,11 @@ Public Class ProfileTests
             Dim bad = JObject.Parse(PostJson("/Service.svc/setUserProfileUpdateTask", "{""token"":""" & acc.Token & "X"",""name"":""Outro""}"))
             Assert.Equal(-1, CInt(bad("C")))
 
-            Dim asked = JObject.Parse(PostJson("/Service.svc/setUserProfileUpdate", "{""token"":""" & acc.Token & """,""city"":""Natal"",""email"":""" & email & """}"))
+            ' The app sends the account's own cellphone with the new e-mail: the code goes to the e-mail (C 2), not by SMS.
+            Dim cellphone = CStr(Scalar("SELECT Cellphone FROM `User` WHERE UserID = @p0", acc.Id))
+            Dim asked = JObject.Parse(PostJson("/Service.svc/setUserProfileUpdate", "{""token"":""" & acc.Token & """,""city"":""Natal"",""cellphone"":""" & cellphone & """,""email"":""" & email & """}"))
             Assert.Equal(2, CInt(asked("C")))
+            Assert.Empty(SmsTo(cellphone))
             Dim full = Complete(acc.Token)
             Assert.Equal("Natal", CStr(full("City")))
             Assert.NotEqual(email, CStr(full("Email")))

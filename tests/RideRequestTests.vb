@@ -135,16 +135,23 @@ Public Class RideRequestTests
         Dim token = NewSession("Ride Request", userId, "11999990000")
         Dim coop = NewCoop()
         Try
-            Dim first = CInt(TaxiPost("sPassenger=Ana", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token)("V"))
+            Dim first = CInt(TaxiPost("sPassenger=Ana", "sCellphone=11988887777", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token)("V"))
 
             ' sForceRequest 0: the open ride refuses the new one
             Dim r = TaxiPost("sPassenger=Ana", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token)
             Assert.Equal(-8, CInt(r("C")))
 
             ' sForceRequest 1: the open ride is cancelled and the new one dispatched
-            r = TaxiPost("sPassenger=Ana", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token, "sForceRequest=1")
+            r = TaxiPost("sPassenger=Ana", "sCellphone=11988887777", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token, "sForceRequest=1")
             Assert.Equal(1, CInt(r("C")))
             Assert.Equal("C", CStr(Scalar("SELECT FlgStatus FROM Corrida WHERE CorridaID = @p0", first)))
+
+            ' Each ride has its own code (the second group of its identifier): the other ride's code cancels nothing.
+            Dim code = Function(ride As Integer) ScalarText("SELECT CorridaIDentifier FROM Corrida WHERE CorridaID = @p0", ride).Split("-"c)(1)
+            Assert.NotEqual(code(first), code(CInt(r("V"))))
+            Dim refused = Json(GetText("/Service.svc/setCancelCorridaTask?sCorridaID=" & CInt(r("V")) & "&sToken=" & token &
+                                       "&isError=false&sMotivoCancelamentoId=0&sLang=pt-br&sTelephone=11988887777&sIdentifier=" & code(first)))
+            Assert.Equal("Unable to cancel. Unidentified race!", CStr(refused("D1")))
 
             ' the dispatch server refuses a position it cannot use: the saved ride is cancelled
             r = TaxiPost("sPassenger=Ana", "sLat=-222.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token, "sForceRequest=2")

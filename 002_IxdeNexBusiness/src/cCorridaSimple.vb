@@ -93,7 +93,8 @@ Public Class cCorridaSimple
     End Function
 
     ''' <summary>
-    ''' The cooperative's rides of one pendency type (sTipo, see JsonUserInfo.pendencia).
+    ''' The cooperative's rides waiting for a car, by sTipo: 1 due now (no forecast or forecast
+    ''' reached), 2 scheduled for later, any other value both.
     ''' </summary>
     Public Function GetListPendencia(sCodCoopSS As String, sTipo As Integer) As List(Of cCorridaSimple)
         Return LoadList("usp_IxdeNex_GetListPendencia_Select", sCodCoopSS, sTipo)

@@ -43,7 +43,8 @@ Public Class cFCMGoogle
     ''' Sends one message to sendTo (a registration token or a /topics/ name). The data block
     ''' carries title, text and action plus the pairs of dataValues (a JSON object, or its inside
     ''' such as "data":"123"); notification True adds a notification block the device shows
-    ''' itself. success only when FCM accepts the message (success count above 0).
+    ''' itself. success only when FCM accepts the message (success count above 0; a topic message
+''' is answered with its message_id instead).
     ''' </summary>
     Public Function SendPushNotification(sendTo As String, title As String, text As String, action As String, dataValues As String, notification As Boolean) As cFCMGoogleResult
         Dim vRet As New cFCMGoogleResult With {.success = False, .code = 0, .d = "", .d1 = "", .d2 = "", .message = "ERROR"}
@@ -91,7 +92,7 @@ Public Class cFCMGoogle
                     If vResponse.IsSuccessStatusCode AndAlso vText.TrimStart().StartsWith("{") Then
                         Dim vAnswer As JObject = JObject.Parse(vText)
                         Dim vSuccess As JToken = vAnswer("success")
-                        If vSuccess IsNot Nothing AndAlso vSuccess.Type = JTokenType.Integer AndAlso CInt(vSuccess) > 0 Then
+                        If (vSuccess IsNot Nothing AndAlso vSuccess.Type = JTokenType.Integer AndAlso CInt(vSuccess) > 0) OrElse vAnswer("message_id") IsNot Nothing Then
                             vRet.success = True
                             vRet.code = 1
                             vRet.message = "OK"

@@ -122,8 +122,9 @@ Public Class cStringToDouble
             ' Empty or Nothing input leaves Value at 0 and IsValid False, but Loaded is still set.
             If Not String.IsNullOrEmpty(vValue) Then
                 ' The dot becomes a comma before parsing, which assumes the current culture uses a
-                ' comma as decimal separator: "3.75" becomes "3,75" and reads as 3.75.
-                If vValue.Contains(".") Then vValue = vValue.Replace(".", ",")
+                ' comma as decimal separator: "3.75" becomes "3,75" and reads as 3.75. Beside a comma
+                ' the dots group thousands ("1.234,50", a price of cCorrida) and are dropped.
+                If vValue.Contains(".") Then vValue = If(vValue.Contains(","), vValue.Replace(".", ""), vValue.Replace(".", ","))
                 If IsNumeric(vValue) Then
                     Value = CDbl(vValue)
                     IsValid = True

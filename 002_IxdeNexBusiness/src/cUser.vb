@@ -579,11 +579,13 @@ Public Class cUser
 
     ''' <summary>
     ''' Profile fields from the app. Empty fields keep the stored value. Returns the code to
-    ''' confirm a new cellphone or e-mail, "0" or "-1".
+    ''' confirm a new cellphone or e-mail, "0" or "-1". A cellphone equal to the account's is no
+    ''' change and is cleared from the request, so the code for a new e-mail goes to that e-mail.
     ''' </summary>
     Public Function UpdateLandavioProfile(oRequest As UserProfileUpdateRequest) As String
         If oRequest Is Nothing Then Return "-1"
         With oRequest
+            If .Cellphone = Me.Cellphone Then .Cellphone = ""
             Return UpdateProfile(.Name, .Cellphone, .Email, .Address, .AddressNumber, .Neighborhood, .City, .State, .ZipCode, .Country)
         End With
     End Function
