@@ -20,12 +20,13 @@ DELIMITER $$
 
 -- New cCorrida(CorridaID) (cCorrida.mount_corrida) and cCorridaIdInfo: 49 columns, in the order mount_corrida reads
 -- them. CooperativaID is the ride's coop; OriginCoop the coop of the ride it was passed on from (its own otherwise).
+-- A ride not passed on has itself as CorridaIDTarget, as the code reads it (corridaId <> corridaIDTarget: linked).
 DROP PROCEDURE IF EXISTS usp_IxdeNex_GetInfoCorridaSMS_Select$$
 CREATE PROCEDURE usp_IxdeNex_GetInfoCorridaSMS_Select(IN CorridaID INT)
 BEGIN
   SELECT c.CorridaID, IFNULL(c.Celular, ''), IFNULL(c.Titulo, ''), IFNULL(co.NomeFantasia, ''), IFNULL(c.Placa, ''),
          DATE_FORMAT(c.DataSolic, '%Y-%m-%d %H:%i:%s'), c.FlgStatus, c.Origem, IFNULL(c.CodigoSS, ''), '',
-         IFNULL(co.CooperativaID, 0), c.MotoristaID, IFNULL(c.CorridaIDTarget, 0), c.OriginOS,
+         IFNULL(co.CooperativaID, 0), c.MotoristaID, IFNULL(c.CorridaIDTarget, c.CorridaID), c.OriginOS,
          IFNULL(so.CooperativaID, IFNULL(co.CooperativaID, 0)), '', c.PaidStatus, IFNULL(c.Authentication, ''), '',
          EXISTS (SELECT 1 FROM Corrida_Avaliacao a WHERE a.CorridaID = c.CorridaID AND a.Avaliador = 1),
          IFNULL(c.FormaPgto, ''), '', IFNULL(c.Valor, 0), IFNULL(c.ValorCheio, 0), IFNULL(c.Desconto, 0),
@@ -62,7 +63,7 @@ BEGIN
          c.MotoristaID, c.Origem, IFNULL(c.CodigoSS, ''), IFNULL(co.CooperativaID, 0),
          NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
          NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
-         IFNULL(m.Telefone, ''), '', '', IFNULL(c.CorridaIDTarget, 0), c.OriginOS,
+         IFNULL(m.Telefone, ''), '', '', IFNULL(c.CorridaIDTarget, c.CorridaID), c.OriginOS,
          IFNULL(so.CooperativaID, IFNULL(co.CooperativaID, 0)), '', c.PaidStatus, IFNULL(c.Authentication, ''), '',
          EXISTS (SELECT 1 FROM Corrida_Avaliacao a WHERE a.CorridaID = c.CorridaID AND a.Avaliador = 1),
          IFNULL(c.FormaPgto, ''), '', IFNULL(c.Valor, 0), IFNULL(c.ValorCheio, 0), IFNULL(c.Desconto, 0),

@@ -65,15 +65,16 @@ END$$
 DELIMITER ;
 
 -- setTransmitDispatch: car Titulo of cooperative Coop (its code, or its CooperativaID) took ride
--- CorridaID and was last seen at Latitude/Longitude. The ride gets the car and, unless it only
--- reports a changed car, status T when it was still waiting (A) or pending (P).
--- Ret 1 done, 0 no such ride or no car given.
+-- CorridaID and was last seen at Latitude/Longitude. The ride gets the car with its driver (MotoristaID, name) and
+-- plate from Motorista / Motorista_Veiculo and, unless it only reports a changed car, status T when it was still
+-- waiting (A); a ride already on board (P) stays P. Ret 1 done, 0 no such ride or no car given.
 DROP PROCEDURE IF EXISTS usp_IxdeNex_SetTransmitDispatch_Update;
 DELIMITER $$
 CREATE PROCEDURE usp_IxdeNex_SetTransmitDispatch_Update(OUT Ret INT, IN CorridaID INT, IN Coop VARCHAR(50),
   IN Titulo VARCHAR(50), IN Latitude VARCHAR(30), IN Longitude VARCHAR(30), IN DriverChanged TINYINT)
 BEGIN
   DECLARE vCodigoSS VARCHAR(50) DEFAULT IFNULL(Coop, '');
+  DECLARE vMotoristaID INT;
   SET Ret = 0;
   IF IFNULL(Titulo, '') <> '' AND EXISTS (SELECT 1 FROM Corrida c WHERE c.CorridaID = CorridaID) THEN
     IF NOT EXISTS (SELECT 1 FROM Cooperativa co WHERE co.CodigoSS = vCodigoSS) AND vCodigoSS REGEXP '^[0-9]+$' THEN
@@ -88,12 +89,13 @@ BEGIN
       INSERT INTO Corrida_Transmissao (CorridaID, CodigoSS, Titulo, Latitude, Longitude, DriverChanged)
         VALUES (CorridaID, vCodigoSS, Titulo, IFNULL(Latitude, ''), IFNULL(Longitude, ''), IFNULL(DriverChanged, 0));
     END IF;
-    IF IFNULL(DriverChanged, 0) = 0 THEN
-      UPDATE Corrida c SET c.Titulo = Titulo, c.FlgStatus = IF(c.FlgStatus IN ('A', 'P'), 'T', c.FlgStatus)
-        WHERE c.CorridaID = CorridaID;
-    ELSE
-      UPDATE Corrida c SET c.Titulo = Titulo WHERE c.CorridaID = CorridaID;
-    END IF;
+    SET vMotoristaID = (SELECT m.MotoristaID FROM Motorista m WHERE m.CodigoSS = vCodigoSS AND m.Titulo = Titulo
+                        ORDER BY m.MotoristaID DESC LIMIT 1);
+    UPDATE Corrida c SET c.Titulo = Titulo, c.MotoristaID = IFNULL(vMotoristaID, 0),
+        c.NomeMotorista = (SELECT m.Nome FROM Motorista m WHERE m.MotoristaID = vMotoristaID),
+        c.Placa = (SELECT v.Placa FROM Motorista_Veiculo v WHERE v.MotoristaID = vMotoristaID),
+        c.FlgStatus = IF(IFNULL(DriverChanged, 0) = 0 AND c.FlgStatus = 'A', 'T', c.FlgStatus)
+      WHERE c.CorridaID = CorridaID;
     SET Ret = 1;
   END IF;
 END$$

@@ -7,7 +7,7 @@
 -- CorridaIDTarget, UsuarioID), defined by their owners.
 
 -- Push registration tokens of the apps: one row per device, owned by the account last logged
--- in on it. SistemaOP: 0 Android, 1 iOS.
+-- in on it. SistemaOP as the logins give it (SistemaOP, DeviceType): 1 Android, 2 iOS; 0 unknown.
 CREATE TABLE IF NOT EXISTS User_Device (
   DeviceToken VARCHAR(300) NOT NULL PRIMARY KEY,
   UserID INT NOT NULL,

@@ -6,7 +6,9 @@
 
 DELIMITER $$
 
--- A ride of the account logged in with session Token, for cooperative AppCompany, waiting for a car (FlgStatus 'A').
+-- A ride of the account logged in with session Token, for cooperative AppCompany, waiting for a car (FlgStatus 'A'),
+-- with the origin (Origem, ServicoOrigem) of the app the account last logged in from (User.SistemaOP: 1 Android -> 2,
+-- 2 iOS -> 3; 0 when unknown).
 -- Ret 1 saved (RetID the new CorridaID, RetMsg the text shown until the cooperative answers), -1 no open session.
 -- RestExtraValue: no extra restriction (''); OFFTypeValue: the OFFType given, which the caller then sends on.
 -- DatePrevision/QTRSolic are 1900-01-01 when not given: the request time is then now, and a forecast only later
@@ -41,12 +43,13 @@ BEGIN
     INSERT INTO Corrida (CorridaIDentifier, UsuarioID, CodigoSS, Passageiro, Celular, Telefone1, Telefone2, Endereco,
                          Numero, Complemento, Bairro, Cidade, Estado, Referencia, Latitude, Longitude, Destino,
                          LatitudeDestino, LongitudeDestino, FormaPgto, FlgStatus, DataSolic, DataPrev,
-                         UserCardIDentifier, EStoneOrderKey, EStoneCreditCardTransactionStatus, EmpresaID)
+                         UserCardIDentifier, EStoneOrderKey, EStoneCreditCardTransactionStatus, EmpresaID, Origem)
     VALUES (NEWID(), vUserID, AppCompany, Passenger, Cellphone, Phone_1, Phone_2, Address,
             Address_Number, Address_Complement, Neighborhood, City, State, Address_Reference, Lat, Lng, Destiny,
             CAST(IFNULL(LatDestiny, 0) AS CHAR), CAST(IFNULL(LngDestiny, 0) AS CHAR), Payment, 'A', vSolic,
             IF(DatePrevision > vSolic, DatePrevision, NULL),
-            UserCardIDentifier, EStoneOrderKey, IFNULL(EStoneCreditCardTransactionStatus, 0), IFNULL(CompanyID, 0));
+            UserCardIDentifier, EStoneOrderKey, IFNULL(EStoneCreditCardTransactionStatus, 0), IFNULL(CompanyID, 0),
+            (SELECT CASE u.SistemaOP WHEN 1 THEN 2 WHEN 2 THEN 3 ELSE 0 END FROM `User` u WHERE u.UserID = vUserID));
     SET RetID = LAST_INSERT_ID(), Ret = 1, RetMsg = 'Solicitação enviada com sucesso';
   END IF;
 END$$

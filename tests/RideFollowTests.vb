@@ -22,9 +22,18 @@ Public Class RideFollowTests
             Token = NewSession("Ana Teste", UserId, coop:=Coop)
             TestDb.Exec("INSERT INTO Motorista (MotoristaID, CodigoSS, Titulo, Nome, Telefone) VALUES (@p0, @p1, '123', 'Joao Motorista', '11888887777')", DriverId, Coop)
             TestDb.Exec("INSERT INTO Motorista_Veiculo (MotoristaID, Placa, Marca, Modelo) VALUES (@p0, 'ABC1D23', 'Fiat', 'Siena')", DriverId)
-            TellStandIn("/_test/dispatch/driver", "{""DriverID"":""" & DriverId & """,""CodGarnevio"":""" & Coop & """,""Titulo"":""123"",""Lat"":" &
+            TellStandIn("/_test/dispatch/driver", "{""DriverID"":""" & DriverId & """,""CodGarnevio"":""" & Coop & """,""Titulo"":""123"",""Plate"":""ABC1D23"",""Lat"":" &
                      lat.ToString(Globalization.CultureInfo.InvariantCulture) & ",""Lng"":" & lng.ToString(Globalization.CultureInfo.InvariantCulture) & "}")
         End Sub
+
+        ''' <summary>A ride the account asks for through the service, from the app of system (SistemaOP: 1 Android,
+        ''' 2 iOS) as its login records it; the dispatch stand-in gives it the scene's car.</summary>
+        Public Function Requested(system As Integer) As Integer
+            TestDb.Exec("UPDATE `User` SET SistemaOP = @p0 WHERE UserID = @p1", system, UserId)
+            Dim id = CInt(TaxiPost("sPassenger=Ana Teste", "sAddress=Rua A", "sLat=-23.55", "sLng=-46.63", "sCodCoopSS=" & Coop, "sToken=" & Token, "sForceRequest=1")("V"))
+            Rides.Add(id)
+            Return id
+        End Function
 
         ''' <summary>A ride of the account; with a driver, car 123 of this scene is on it.</summary>
         Public Function Ride(status As String, Optional withDriver As Boolean = False, Optional minutesAgo As Integer = 0) As Integer
@@ -74,15 +83,20 @@ Public Class RideFollowTests
     Public Sub R3_RideStatus_ReadsTheRideAndWhereItsCarIs()
         Dim s As New Scene
         Try
-            ' A ride with its car: the driver's position comes from the dispatch server.
-            Dim ride = s.Ride("T", withDriver:=True)
+            ' A ride asked for from the iOS app: the dispatch gives it car 123, which the first read learns; the driver
+            ' and plate come with the car, its position from the dispatch server.
+            Dim ride = s.Requested(2)
+            InfoDispatch(ride, s.Token)
             Dim info = InfoDispatch(ride, s.Token)
             Assert.Equal(1, CInt(info("errorNumber")))
             Assert.Equal("T", CStr(info("flgStatus")))
-            Assert.Equal("123", CStr(info("titulo")))
-            Assert.Equal("ABC1D23", CStr(info("placa")))
-            Assert.Equal("Coop Follow", CStr(info("coopName")))
+            Assert.Equal({"123", "ABC1D23", "Joao Motorista", "Coop Follow"}, {CStr(info("titulo")), CStr(info("placa")), CStr(info("driversName")), CStr(info("coopName"))})
             Assert.Equal(-23.551, Number(CStr(info("latVtr"))), 6)
+            ' The chat of the ride lists its messages; on board it stays on board.
+            Assert.Equal("Oi", CStr(Json(GetText("/Service.svc/setDispatchMessageTask?sCorridaID=" & ride & "&sMessage=Oi&sToken=" & s.Token & "&sMensagemId=0"))("M").Single()("_m")))
+            Assert.Equal(1, CInt(Json(GetText("/Service.svc/setDispatchTripulado?sCorridaID=" & ride & "&sToken=" & s.Token))("C")))
+            InfoDispatch(ride, s.Token)
+            Assert.Equal("P", CStr(InfoDispatch(ride, s.Token)("flgStatus")))
 
             ' A request still waiting for a car, and the last ride of the account (getInfoLastDispatch).
             Dim waiting = s.Ride("N")
@@ -100,6 +114,9 @@ Public Class RideFollowTests
             ' An unknown session, an unknown ride.
             Assert.Equal(-1, CInt(InfoDispatch(ride, "no-such-token")("errorNumber")))
             Assert.Equal(-2, CInt(InfoDispatch(Integer.MaxValue, s.Token)("errorNumber")))
+
+            ' A ride asked for from the Android app keeps that origin.
+            Assert.Equal(2, CInt(InfoDispatch(s.Requested(1), s.Token)("origin")))
         Finally
             s.Drop()
         End Try

@@ -9,27 +9,6 @@ Public Class RideRequestTests
 
     ' ---------------------------------------------------------------- helpers
 
-    ''' <summary>The query variables of getTaxiPostTask's UriTemplate, in order (Mono needs every one of them).</summary>
-    Private Shared ReadOnly TaxiPostNames As String() = {
-        "sPassenger", "sAddress", "sAddress_Number", "sAddress_Complement", "sNeighborhood", "sCity", "sState",
-        "sAddress_Reference", "sPhone_1", "sPhone_2", "sCellphone", "sDestiny", "sVoucher", "sCodClienteVoucher",
-        "sPayment", "sCC", "sRegistration", "sDatePrev", "sQTRsolic", "sLat", "sLng", "sCodCoop", "sCompanyID",
-        "sCodCoopSS", "sToken", "sPwsETicket", "sPromoCode", "slatDestiny", "slngDestiny", "scarType", "soffType",
-        "restrictionsSGC", "sRestrictions", "sRequiredFields", "sUserCardIDentifier", "sAmountInCents", "sForceRequest",
-        "sMinCarYear", "sMinDriverEvaluation", "sEstimatedTime", "sEstimatedDistance", "sDatePrevUTC", "sQTRsolicUTC",
-        "sLang", "sFixedPrice", "sCasoContrato", "sMotivo", "sEstimateValueApp"}
-
-    Private Shared ReadOnly NumberNames As String() = {"scarType", "sAmountInCents", "sForceRequest", "sMinCarYear", "sMinDriverEvaluation", "sEstimatedTime", "sEstimatedDistance"}
-
-    ''' <summary>POSTs getTaxiPostTask with the values given ("name=value"), the others empty (0 / false); the body is
-    ''' the list of stops.</summary>
-    Private Shared Function TaxiPost(ParamArray values() As String) As Newtonsoft.Json.Linq.JToken
-        Dim given = values.ToDictionary(Function(v) v.Substring(0, v.IndexOf("="c)), Function(v) v.Substring(v.IndexOf("="c) + 1))
-        Dim query = String.Join("&", TaxiPostNames.Select(Function(n) n & "=" & Uri.EscapeDataString(
-            If(given.ContainsKey(n), given(n), If(NumberNames.Contains(n), "0", If(n = "sFixedPrice", "false", ""))))))
-        Return Json(PostJson("/Service.svc/getTaxiPostTask?" & query, "[]"))
-    End Function
-
     Private Shared Sub Drop(userId As Long, ParamArray coops() As String)
         For Each coop In coops
             TestDb.Exec("DELETE FROM Corrida WHERE CodigoSS = @p0", coop)

@@ -69,4 +69,25 @@ Public Module TestHttp
     Public Function SmsTo(cellphone As String) As List(Of String)
         Return Journal("sms").Where(Function(i) CStr(i("cellPhone")) = cellphone).Select(Function(i) CStr(i("message"))).ToList
     End Function
+
+    ''' <summary>The query variables of getTaxiPostTask's UriTemplate, in order (Mono needs every one of them).</summary>
+    Private ReadOnly TaxiPostNames As String() = {
+        "sPassenger", "sAddress", "sAddress_Number", "sAddress_Complement", "sNeighborhood", "sCity", "sState",
+        "sAddress_Reference", "sPhone_1", "sPhone_2", "sCellphone", "sDestiny", "sVoucher", "sCodClienteVoucher",
+        "sPayment", "sCC", "sRegistration", "sDatePrev", "sQTRsolic", "sLat", "sLng", "sCodCoop", "sCompanyID",
+        "sCodCoopSS", "sToken", "sPwsETicket", "sPromoCode", "slatDestiny", "slngDestiny", "scarType", "soffType",
+        "restrictionsSGC", "sRestrictions", "sRequiredFields", "sUserCardIDentifier", "sAmountInCents", "sForceRequest",
+        "sMinCarYear", "sMinDriverEvaluation", "sEstimatedTime", "sEstimatedDistance", "sDatePrevUTC", "sQTRsolicUTC",
+        "sLang", "sFixedPrice", "sCasoContrato", "sMotivo", "sEstimateValueApp"}
+
+    Private ReadOnly NumberNames As String() = {"scarType", "sAmountInCents", "sForceRequest", "sMinCarYear", "sMinDriverEvaluation", "sEstimatedTime", "sEstimatedDistance"}
+
+    ''' <summary>POSTs getTaxiPostTask with the values given ("name=value"), the others empty (0 / false); the body is
+    ''' the list of stops.</summary>
+    Public Function TaxiPost(ParamArray values() As String) As Newtonsoft.Json.Linq.JToken
+        Dim given = values.ToDictionary(Function(v) v.Substring(0, v.IndexOf("="c)), Function(v) v.Substring(v.IndexOf("="c) + 1))
+        Dim query = String.Join("&", TaxiPostNames.Select(Function(n) n & "=" & Uri.EscapeDataString(
+            If(given.ContainsKey(n), given(n), If(NumberNames.Contains(n), "0", If(n = "sFixedPrice", "false", ""))))))
+        Return Json(PostJson("/Service.svc/getTaxiPostTask?" & query, "[]"))
+    End Function
 End Module
