@@ -44,7 +44,7 @@ Public Class cFCMGoogle
     ''' carries title, text and action plus the pairs of dataValues (a JSON object, or its inside
     ''' such as "data":"123"); notification True adds a notification block the device shows
     ''' itself. success only when FCM accepts the message (success count above 0; a topic message
-''' is answered with its message_id instead).
+    ''' is answered with its message_id instead).
     ''' </summary>
     Public Function SendPushNotification(sendTo As String, title As String, text As String, action As String, dataValues As String, notification As Boolean) As cFCMGoogleResult
         Dim vRet As New cFCMGoogleResult With {.success = False, .code = 0, .d = "", .d1 = "", .d2 = "", .message = "ERROR"}
