@@ -270,7 +270,7 @@ Partial Public Class Service
                         Dim stts As String = ""
                         Dim testVersionOK As Boolean = False
                         If cView.paidStatus <> 1 Then
-                            If formaPgto = "CS" OrElse formaPgto = "PP" OrElse (formaPgto = "E" AndAlso (svApp >= "5.6.4" OrElse APPpda >= "1.7.6")) Then
+                            If formaPgto = "CS" OrElse formaPgto = "PP" OrElse (formaPgto = "E" AndAlso (RSModule.CompareVersions(svApp, "5.6.4") >= 0 OrElse RSModule.CompareVersions(APPpda, "1.7.6") >= 0)) Then
                                 If cView.flgStatus <> "Q" AndAlso cView.flgStatus <> "C" Then
                                     testVersionOK = True
                                 End If
@@ -284,16 +284,16 @@ Partial Public Class Service
                                 If Not String.IsNullOrEmpty(coopCode) Then
 
                                     sCallBack = GetCallback(coopCode, cView.corridaId, cView.origin)
-                                    If Not String.IsNullOrEmpty(sCallBack) AndAlso sCallBack.Split("+").Length >= 3 Then
+                                    If Not String.IsNullOrEmpty(sCallBack) AndAlso sCallBack.Split("+").Length >= 4 Then
 
                                         sCallBackArray = sCallBack.Split("+")
                                         stts = sCallBackArray(3)
                                         Dim boolVi As Boolean = False
-                                        If sCallBackArray.Length > 4 Then boolVi = Not (cView.price = String.Format("{0:N2}", sCallBackArray(4)) And cView.priceFull = String.Format("{0:N2}", sCallBackArray(10)) And cView.discount = String.Format("{0:N2}", (sCallBackArray(11).Replace("|", ""))))
+                                        If sCallBackArray.Length > 4 Then boolVi = Not (cView.price = String.Format("{0:N2}", sCallBackArray(4)) AndAlso (sCallBackArray.Length <= 11 OrElse (cView.priceFull = String.Format("{0:N2}", sCallBackArray(10)) AndAlso cView.discount = String.Format("{0:N2}", (sCallBackArray(11).Replace("|", ""))))))
                                         If boolVi Then
 
                                             cView.price = String.Format("{0:N2}", sCallBackArray(4))
-                                            If sCallBackArray.Length > 10 Then
+                                            If sCallBackArray.Length > 11 Then
                                                 cView.priceFull = String.Format("{0:N2}", sCallBackArray(10))
                                                 cView.discount = String.Format("{0:N2}", sCallBackArray(11).Replace("|", ""))
                                             End If
@@ -353,16 +353,16 @@ Partial Public Class Service
                                 If Not String.IsNullOrEmpty(coopCode) Then
 
                                     sCallBack = GetCallback(coopCode, cView.corridaId, cView.origin)
-                                    If Not String.IsNullOrEmpty(sCallBack) AndAlso sCallBack.Split("+").Length >= 3 Then
+                                    If Not String.IsNullOrEmpty(sCallBack) AndAlso sCallBack.Split("+").Length >= 4 Then
 
                                         sCallBackArray = sCallBack.Split("+")
                                         stts = sCallBackArray(3)
                                         Dim boolVi As Boolean = False
-                                        If sCallBackArray.Length > 4 Then boolVi = Not (cView.price = String.Format("{0:N2}", sCallBackArray(4)) And cView.priceFull = String.Format("{0:N2}", sCallBackArray(10)) And cView.discount = String.Format("{0:N2}", (sCallBackArray(11).Replace("|", ""))))
+                                        If sCallBackArray.Length > 4 Then boolVi = Not (cView.price = String.Format("{0:N2}", sCallBackArray(4)) AndAlso (sCallBackArray.Length <= 11 OrElse (cView.priceFull = String.Format("{0:N2}", sCallBackArray(10)) AndAlso cView.discount = String.Format("{0:N2}", (sCallBackArray(11).Replace("|", ""))))))
 
                                         If boolVi Then
                                             cView.price = String.Format("{0:N2}", sCallBackArray(4))
-                                            If sCallBackArray.Length > 10 Then
+                                            If sCallBackArray.Length > 11 Then
                                                 cView.priceFull = String.Format("{0:N2}", sCallBackArray(10))
                                                 cView.discount = String.Format("{0:N2}", (sCallBackArray(11).Replace("|", "")))
                                             End If
@@ -463,7 +463,7 @@ Partial Public Class Service
                                         End Select
                                     End If
                                 Else
-                                    cView.time = IIf(sCallBackArray.Length > 8, sCallBackArray(8), "")
+                                    cView.time = If(sCallBackArray.Length > 8, sCallBackArray(8), "")
                                 End If
                                 cView.dataGPS = Now
                                 cView.placa = sCallBackArray(7)
@@ -486,7 +486,7 @@ Partial Public Class Service
                         Else
 
                             If (cView.flgStatus = "Z" OrElse cView.flgStatus = "C") AndAlso cView.numCham > 0 AndAlso Not cView.evaluated Then
-                                If svApp >= "5.3.6" OrElse APPpda >= "1.7.2" Then
+                                If RSModule.CompareVersions(svApp, "5.3.6") >= 0 OrElse RSModule.CompareVersions(APPpda, "1.7.2") >= 0 Then
                                     cView.flgStatus = "ZA"
                                 End If
                             End If

@@ -337,6 +337,22 @@ Public Module RSModule
         End Try
     End Function
 
+    ''' <summary>
+    ''' Compares two app versions part by part as numbers, so "10.0.0" comes after "5.6.4"; a lone
+    ''' number counts as its major version. When either is no version number, they are compared as text.
+    ''' </summary>
+    Public Function CompareVersions(ByVal value As String, ByVal other As String) As Integer
+        Dim vValue As Version = Nothing
+        Dim vOther As Version = Nothing
+        If Version.TryParse(VersionText(value), vValue) AndAlso Version.TryParse(VersionText(other), vOther) Then Return vValue.CompareTo(vOther)
+        Return String.CompareOrdinal(If(value, ""), If(other, ""))
+    End Function
+
+    Private Function VersionText(ByVal value As String) As String
+        VersionText = If(value, "").Trim
+        If Not VersionText.Contains(".") Then VersionText &= ".0"
+    End Function
+
     Public Function GetOnlyNumbers(ByVal value As String) As String
         Dim sb As New StringBuilder
         Try
