@@ -30,7 +30,7 @@ Partial Public Class Service
                             If resp(2).ToString.Contains("@") Then
                                 User.Email = resp(2)
                             Else
-                                User.Email = resp(2).Replace("+55", "")
+                                User.Email = ""
                             End If
                             User.Login = resp(2)
                             User.Cellphone = resp(3)
