@@ -39,7 +39,11 @@ Partial Public Class Service
             End If
 
         Catch ex As Exception
-
+            Common.FixErrors.TrataErroAsync("Service", "RemoveUserDataTask", ex, True, "", False, "XX")
+            oRemoveUserDataResult.D = "Erro não tratado no método RemoveUserDataTask."
+            oRemoveUserDataResult.D1 = "Error not handled in RemoveUserDataTask method."
+            oRemoveUserDataResult.D2 = "Error no tratado en el método RemoveUserDataTask."
+            oRemoveUserDataResult.Message = "Erro não tratado no método RemoveUserDataTask."
         End Try
 
         Return oRemoveUserDataResult
