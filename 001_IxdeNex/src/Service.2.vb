@@ -8,7 +8,7 @@ Partial Public Class Service
 
         Try
 
-            If sToken <> "MASTER_TOKEN_DISPATCH_PLACEHOLDER" AndAlso
+            If sToken <> Modulo.MasterTokenDispatch AndAlso
                   Modulo.ValidToken(sToken) <> 1 Then
 
                 result.C = -1
@@ -141,7 +141,7 @@ Partial Public Class Service
         result.D2 = "No se pudo cancelar. Compruebe su conexión e inténtelo de nuevo."
 
         If ValidToken(sToken) <> 1 AndAlso
-             sToken <> "MASTER_TOKEN_CANCEL_PLACEHOLDER" AndAlso
+             sToken <> Modulo.MasterTokenCancel AndAlso
              sToken <> Modulo.AUTH_WEB Then
             Return result
         End If
@@ -240,6 +240,8 @@ Partial Public Class Service
                                 SS.SetMotivoCancelamentoSyroLor(requestSS)
                             Catch ex As Exception
                                 'do nothing here.
+                            Finally
+                                DirectCast(SS, IDisposable).Dispose()
                             End Try
                         End If
                     End If

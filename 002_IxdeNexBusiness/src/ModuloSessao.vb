@@ -19,6 +19,9 @@ Partial Public Module Modulo
     Public APP_UID_Web As List(Of String) = ListSetting("APP_UID_Web")
     ''' <summary>Code that GetServicePath answers to (setting ServicePathCode; random when missing).</summary>
     Public ServicePathCode As String = SecretSetting("ServicePathCode")
+    ''' <summary>Tokens with which the dispatch finishes or cancels any ride (settings MasterTokenDispatch, MasterTokenCancel; random when missing).</summary>
+    Public MasterTokenDispatch As String = SecretSetting("MasterTokenDispatch")
+    Public MasterTokenCancel As String = SecretSetting("MasterTokenCancel")
 
     ''' <summary>Account validation: an e-mail is required.</summary>
     Public MbsEmailRequired As Boolean = ConvertToBool(GetAppSetting("MbsEmailRequired"))
