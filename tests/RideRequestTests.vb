@@ -120,6 +120,11 @@ Public Class RideRequestTests
             Dim r = TaxiPost("sPassenger=Ana", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token)
             Assert.Equal(-8, CInt(r("C")))
 
+            ' sForceRequest 1 with a promo code that is not valid: refused, and the open ride stays open
+            r = TaxiPost("sPassenger=Ana", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token, "sForceRequest=1", "sPromoCode=NOPE")
+            Assert.Equal("Código promocional inválido.", CStr(r("D")))
+            Assert.NotEqual("C", CStr(Scalar("SELECT FlgStatus FROM Corrida WHERE CorridaID = @p0", first)))
+
             ' sForceRequest 1: the open ride is cancelled and the new one dispatched
             r = TaxiPost("sPassenger=Ana", "sCellphone=11988887777", "sLat=-22.9", "sLng=-47.06", "sCodCoopSS=" & coop, "sToken=" & token, "sForceRequest=1")
             Assert.Equal(1, CInt(r("C")))

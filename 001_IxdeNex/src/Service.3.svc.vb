@@ -89,10 +89,11 @@ Partial Public Class Service
             End If
 
             ' Only 0 and 1 run the open-ride check. With 0, an open ride rejects the request. With
-            ' 1, that ride is cancelled and the request continues, and ret keeps the open-ride
-            ' response unless a dispatch call below replaces it.
+            ' 1, that ride is cancelled once the promo code check passes and the request continues,
+            ' and ret keeps the open-ride response unless a dispatch call below replaces it.
+            Dim validaCorrida As cResponseDefault = Nothing
             If sForceRequest = 0 OrElse sForceRequest = 1 Then
-                Dim validaCorrida As cResponseDefault = Modulo.validaCorridaEmAberto(sToken, sCodCoopSS)
+                validaCorrida = Modulo.validaCorridaEmAberto(sToken, sCodCoopSS)
 
                 If validaCorrida.C Then
                     ret.C = validaCorrida.C
@@ -103,7 +104,6 @@ Partial Public Class Service
                         Return ret
                     End If
 
-                    setCancelCorridaTask(validaCorrida.V, sToken, True, 0, "", "", "")
                 End If
             End If
 
@@ -129,6 +129,10 @@ Partial Public Class Service
                 End If
 
 
+            End If
+
+            If validaCorrida IsNot Nothing AndAlso validaCorrida.C Then
+                setCancelCorridaTask(validaCorrida.V, sToken, True, 0, "", "", "")
             End If
 
             ' With no cooperative code nothing is dispatched, and ret is returned as it stands.
