@@ -108,6 +108,12 @@ Public Class PaymentTests
             Assert.Equal("Pagamento não autorizado.", CStr(r("D")))
             Assert.Equal("0|2", ScalarText("SELECT CONCAT(PaidStatus, '|', EStoneCreditCardTransactionStatus) FROM Corrida WHERE CorridaID = @p0", ride))
 
+            ' While another payment holds the ride (Locked), the call is refused and leaves that lock alone.
+            TestDb.Exec("UPDATE Corrida SET Locked = 1 WHERE CorridaID = @p0", ride)
+            Assert.Equal(-1, CInt(PostOperation("setCredicardPayment", PayRequest(token, ride))("C")))
+            Assert.Equal("True", ScalarText("SELECT Locked FROM Corrida WHERE CorridaID = @p0", ride))
+            TestDb.Exec("UPDATE Corrida SET Locked = 0 WHERE CorridaID = @p0", ride)
+
             Approve("stone", 1)
             r = GetOperation("setCredicardPaymentTask?sToken=" & token & "&sCorridaID=" & ride & "&sUserCardIDentifier=" & card & "&sValue=0&sForcePayment=0&sLatitude=0&sLongitude=0&sCPF=")
             Assert.Equal(1, CInt(r("C")))

@@ -26,6 +26,7 @@ Partial Public Class Service
             Dim eStoneCreditCardTransactionStatus As Integer = Corrida.eStoneCreditCardTransactionStatus
             Dim eStoneUniqueSequentialNumber As Long = Corrida.eStoneUniqueSequentialNumber
             Dim vResponseParcial As cEStoneResponse = Nothing
+            Dim _Locked As Boolean = False
             Try
                 If Corrida.corridaId > 0 Then
                     If ValidToken(sToken) = 1 OrElse (sForcePayment = 1 AndAlso String.IsNullOrEmpty(sCPF)) OrElse (sForcePayment = 1 AndAlso Not String.IsNullOrEmpty(sCPF) AndAlso sCPF = Corrida.usuarioCPF4) Then
@@ -33,6 +34,7 @@ Partial Public Class Service
                             Dim ResultStatus As Integer = Corrida.SetLock()
                             Dim CardType As cEstoneCard.PaymentAPIIdEnum = 0
                             If ResultStatus = 0 Then
+                                _Locked = True
                                 If vCorridaTarget.corridaId <> Corrida.corridaId Then
                                     vCorridaTarget.SetLock()
                                 End If
@@ -220,10 +222,10 @@ Partial Public Class Service
                 vReturn.V = "Ocorreu um erro ao confirmar o pagamento"
             Finally
                 LockCorridaIDList.Remove(sCorridaID)
-                If Corrida IsNot Nothing Then
+                If _Locked AndAlso Corrida IsNot Nothing Then
                     Corrida.SetUnlock()
                 End If
-                If vCorridaTarget IsNot Nothing AndAlso vCorridaTarget.corridaId <> Corrida.corridaId Then
+                If _Locked AndAlso vCorridaTarget IsNot Nothing AndAlso vCorridaTarget.corridaId <> Corrida.corridaId Then
                     vCorridaTarget.SetUnlock()
                 End If
             End Try
@@ -346,6 +348,11 @@ Partial Public Class Service
                     vReturn.message = "Ocorreu um erro ao realizar o cadastro"
             End Select
         Catch ex As Exception
+            FixErrors.TrataErroAsync("Service", "setCredicardTask", ex, True, "", False, "XX")
+            vReturn.d = "Ocorreu um erro ao realizar o cadastro"
+            vReturn.d1 = "There was an error while registering"
+            vReturn.d2 = "Se produjo un error al realizar el registro"
+            vReturn.message = "Ocorreu um erro ao realizar o cadastro"
         End Try
         Return vReturn
     End Function
