@@ -206,7 +206,7 @@ Partial Public Class Service
                     objResult.D1 = "Company not found!"
                     objResult.D2 = "¡Empresa no encontrada!"
                     objResult.V = "Empresa não encontrada!"
-                    Return objResult
+                    Exit Try
                 End If
             End If
 
@@ -483,6 +483,13 @@ Partial Public Class Service
             End If
         Catch ex As Exception
             TrataErroAsync("Service", "getTaxiPostWithSSCode", ex, True, "Passenger: " & sPassenger & " / CodCoop: " & sCodCoopSS, False, "XX")
+            If Not BooPagarmeTransactionCanceledByHours Then
+                objResult.C = -2
+                objResult.D = ""
+                objResult.D1 = ""
+                objResult.D2 = ""
+                objResult.V = "Erro na inclusão do despacho"
+            End If
 
             ' When an exception interrupts an e-ticket request, its status is set back to "A".
             If sPayment = "E" Then
