@@ -241,7 +241,7 @@ Partial Public Class Service
                             Catch ex As Exception
                                 'do nothing here.
                             Finally
-                                DirectCast(SS, IDisposable).Dispose()
+                                CloseClient(SS)
                             End Try
                         End If
                     End If

@@ -41,6 +41,9 @@ Partial Public Class Service
                 End If
             End With
         Catch ex As Exception
+            list.code = 500
+            list.success = False
+            list.message = "ERROR"
         End Try
         Return list
     End Function
@@ -146,6 +149,10 @@ Partial Public Class Service
                 retorno.d = "Invalid access token"
             End If
         Catch ex As Exception
+            retorno.code = 500
+            retorno.success = False
+            retorno.message = ""
+            retorno.d = "Internal error"
         End Try
 
         Return retorno
@@ -195,6 +202,8 @@ Partial Public Class Service
             svcKey = rnd.Next(10000)
             result = oLandavio.GetListCompanyCC(Modulo.GenerateServiceKey(svcKey, 2), svcKey, CodGarnevio, Code, NameCC)
         Catch ex As Exception
+        Finally
+            CloseClient(oLandavio)
         End Try
         Return result
     End Function
@@ -207,6 +216,8 @@ Partial Public Class Service
             svcKey = rnd.Next(10000)
             result = oLandavio.GetListCompanyCCContract(Modulo.GenerateServiceKey(svcKey, 2), svcKey, CodGarnevio, Code, NameCC, NameCCContract)
         Catch ex As Exception
+        Finally
+            CloseClient(oLandavio)
         End Try
         Return result
     End Function
@@ -235,6 +246,8 @@ Partial Public Class Service
                         serviceResponse = oLandavio.SetDispatchWeb(Request)
                         response.CopyPropertiesFrom(serviceResponse, False)
                     Catch ex As Exception
+                    Finally
+                        CloseClient(oLandavio)
                     End Try
                 Else
                     response.ReturnCode = 403
@@ -258,8 +271,9 @@ Partial Public Class Service
                 Dim tempoChegada As String = ""
                 'Se for coop Garnevio
                 If Not String.IsNullOrEmpty(LocalCode) Then
+                    Dim oLandavio As syroLor.Service.ServiceClient = Nothing
                     Try
-                        Dim oLandavio As syroLor.Service.ServiceClient = Modulo.SetEndPoint_Landavio(LandavioSVC_Address, False, 12)
+                        oLandavio = Modulo.SetEndPoint_Landavio(LandavioSVC_Address, False, 12)
 
                         Dim LandavioResult As syroLor.Service.GetCorridaInfoWebResult = oLandavio.GetCorridaInfoWeb(GenerateServiceKey(CorridaId, 2), CorridaId, CorridaId, Identifier, LocalCode)
                         If LandavioResult IsNot Nothing Then
@@ -297,6 +311,8 @@ Partial Public Class Service
                             End With
                         End If
                     Catch ex As Exception
+                    Finally
+                        CloseClient(oLandavio)
                     End Try
                 Else
                     corrida = getInfoDispatchTask(CorridaId, "", 0, 0, 0, True, True)
@@ -304,6 +320,7 @@ Partial Public Class Service
 
                 If corrida IsNot Nothing AndAlso
                 corrida.corridaId = CorridaId AndAlso
+                Identifier IsNot Nothing AndAlso corrida.corridaIDentifier IsNot Nothing AndAlso corrida.corridaIDentifier.Contains("-") AndAlso
                 corrida.corridaIDentifier.Split("-")(1).ToUpper = Identifier.ToUpper Then
                     If corrida IsNot Nothing Then
                         tempoChegada = corrida.time
@@ -346,11 +363,14 @@ Partial Public Class Service
                 If Not String.IsNullOrEmpty(telephone) AndAlso Not String.IsNullOrEmpty(identifier) Then
                     Dim LandavioResult = New Object()
                     If Not String.IsNullOrEmpty(localCode) Then
+                        Dim oLandavio As syroLor.Service.ServiceClient = Nothing
                         Try
-                            Dim oLandavio As syroLor.Service.ServiceClient = Modulo.SetEndPoint_Landavio(LandavioSVC_Address, False, 12)
+                            oLandavio = Modulo.SetEndPoint_Landavio(LandavioSVC_Address, False, 12)
 
                             LandavioResult = oLandavio.CancelCorridaWeb(GenerateServiceKey(corridaID, 2), corridaID, corridaID, "Cancelamento Web", "", "", identifier, localCode)
                         Catch ex As Exception
+                        Finally
+                            CloseClient(oLandavio)
                         End Try
                     Else
                         LandavioResult = setCancelCorridaTask(corridaID, token, isError, motivoCancelamentoId, lang, telephone, identifier)
@@ -394,6 +414,8 @@ Partial Public Class Service
             serviceResponse = oLandavio.GetSyroLorDiscountAllowed(Request, Modulo.Conv.StringToHex(discountAllowedRequest.CodGarnevio))
             response.CopyPropertiesFrom(serviceResponse, False)
         Catch ex As Exception
+        Finally
+            CloseClient(oLandavio)
         End Try
 
         Return response
@@ -426,9 +448,24 @@ Partial Public Class Service
                 response.returnCode = 403
             End If
         Catch ex As Exception
+        Finally
+            CloseClient(oLandavio)
         End Try
 
         Return response
     End Function
+
+    Private Shared Sub CloseClient(client As syroLor.Service.ServiceClient)
+        If client Is Nothing Then Return
+        Try
+            If client.State = CommunicationState.Faulted Then
+                client.Abort()
+            Else
+                client.Close()
+            End If
+        Catch ex As Exception
+            client.Abort()
+        End Try
+    End Sub
 
 End Class
