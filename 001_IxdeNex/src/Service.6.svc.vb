@@ -34,7 +34,7 @@ Partial Public Class Service
             If String.IsNullOrEmpty(DateString) OrElse Not IsDate(DateString) Then
                 DateOutput = DataAccess.MinValueDateTime
             Else
-                DateOutput = CDate(Microsoft.VisualBasic.Strings.Format(CDate(DateString), "dd/MM/yyyy HH:mm:ss"))
+                DateOutput = DateTime.ParseExact(Microsoft.VisualBasic.Strings.Format(CDate(DateString), "dd/MM/yyyy HH:mm:ss"), "dd/MM/yyyy HH:mm:ss", CultureInfo.CurrentCulture)
 
             End If
         Catch ex As Exception
@@ -52,14 +52,14 @@ Partial Public Class Service
                 dtPrev = CDate(Microsoft.VisualBasic.Strings.Format(CDate("01/01/1900 00:00:00"), "dd/MM/yyyy HH:mm:ss"))
                 sDatePrev = CStr(dtPrev)
             Else
-                dtPrev = CDate(Microsoft.VisualBasic.Strings.Format(CDate(sDatePrev), "dd/MM/yyyy HH:mm:ss"))
+                dtPrev = DateTime.ParseExact(Microsoft.VisualBasic.Strings.Format(CDate(sDatePrev), "dd/MM/yyyy HH:mm:ss"), "dd/MM/yyyy HH:mm:ss", CultureInfo.CurrentCulture)
             End If
 
             If sQTRsolic Is Nothing OrElse String.IsNullOrEmpty(sQTRsolic) Then
-                dtSolic = CDate(Microsoft.VisualBasic.Strings.Format(DateTime.Now, "dd/MM/yyyy HH:mm:ss"))
+                dtSolic = DateTime.ParseExact(Microsoft.VisualBasic.Strings.Format(DateTime.Now, "dd/MM/yyyy HH:mm:ss"), "dd/MM/yyyy HH:mm:ss", CultureInfo.CurrentCulture)
                 sQTRsolic = CStr(dtSolic)
             Else
-                dtSolic = CDate(Microsoft.VisualBasic.Strings.Format(CDate(sQTRsolic), "dd/MM/yyyy HH:mm:ss"))
+                dtSolic = DateTime.ParseExact(Microsoft.VisualBasic.Strings.Format(CDate(sQTRsolic), "dd/MM/yyyy HH:mm:ss"), "dd/MM/yyyy HH:mm:ss", CultureInfo.CurrentCulture)
             End If
 
             Return CBool(IIf(dtPrev > dtSolic, True, False))
@@ -163,13 +163,23 @@ Partial Public Class Service
                     If oUser.Cellphone = "" And oUser.Email <> "" Then
                         EnviarEmail("Login Identidade Digital", GetMessage_CodeAccessEmail(oUser, "Dados para acesso da conta", "Digite o código na tela de acesso para efetuar o Login."), oUser.Email, True, SendEmailsTo, Nothing, Nothing)
                     End If
-                Catch
+                Catch ex As Exception
+                    Call TrataErroAsync("Service", "getNewAcessCodeTask", ex, True, "Email: " & sEmail, False, "XX")
+                    oResponse.C = -1
+                    oResponse.D = "Erro ao enviar o código de liberação"
+                    oResponse.D1 = "Error sending release code"
+                    oResponse.D2 = "Error al enviar el código de liberación"
                 End Try
 
             End If
 
             Return oResponse
-        Catch
+        Catch ex As Exception
+            Call TrataErroAsync("Service", "getNewAcessCodeTask", ex, True, "Email: " & sEmail, False, "XX")
+            oResponse.C = -1
+            oResponse.D = "Erro ao buscar no código de liberação"
+            oResponse.D1 = "Error fetching release code"
+            oResponse.D2 = "Error al buscar en el código de liberación"
         End Try
 
         Return oResponse
@@ -226,7 +236,12 @@ Partial Public Class Service
                                 EnviarEmail("Login Identidade Digital", GetMessage_CodeAccessEmail(oUser, "Dados para acesso da conta", "Digite o código na tela de acesso para efetuar o Login."), oUser.Email, True, SendEmailsTo, Nothing, Nothing)
                             End If
 
-                        Catch
+                        Catch ex As Exception
+                            Call TrataErroAsync("Service", "getNewAcessCode_LastSendIntevalTask", ex, True, "Email: " & sEmail, False, "XX")
+                            oResponse.C = -1
+                            oResponse.D = "Erro ao enviar o código de liberação"
+                            oResponse.D1 = "Error sending release code"
+                            oResponse.D2 = "Error al enviar el código de liberación"
                         End Try
                 End Select
             Else
@@ -237,7 +252,12 @@ Partial Public Class Service
             End If
 
             Return oResponse
-        Catch
+        Catch ex As Exception
+            Call TrataErroAsync("Service", "getNewAcessCode_LastSendIntevalTask", ex, True, "Email: " & sEmail, False, "XX")
+            oResponse.C = -1
+            oResponse.D = "Erro ao buscar no código de liberação"
+            oResponse.D1 = "Error fetching release code"
+            oResponse.D2 = "Error al buscar en el código de liberación"
         End Try
 
         Return oResponse
@@ -306,7 +326,12 @@ Partial Public Class Service
                     oResponse.D2 = "Error"
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            Call TrataErroAsync("Service", "setTripuladoTask", ex, True, "CorridaID: " & sCorridaID, False, "XX")
+            oResponse.C = -1
+            oResponse.D = "Erro"
+            oResponse.D1 = "Error"
+            oResponse.D2 = "Error"
         End Try
 
         Return oResponse
@@ -341,7 +366,9 @@ Partial Public Class Service
             Else
                 oMotorista = New cCorrida With {.errorNumber = -1, .erro = "Cliente não cadastrado."}
             End If
-        Catch
+        Catch ex As Exception
+            Call TrataErroAsync("Service", "getInfoLastDispatchTask", ex, True, "CodCoopSS: " & sCodCoopSS, False, "XX")
+            oMotorista = New cCorrida With {.errorNumber = -3, .erro = "Problemas ao buscar ultima OS."}
         End Try
 
         Return oMotorista
