@@ -13,6 +13,7 @@ Partial Public Class Service
             ReturnData = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 12).GetCallBack(Modulo.GenerateServiceKey(CorridaID, 2), CorridaID, CodGarnevio, CorridaID, Origin)
         Catch ex As Exception
             ReturnData = ""
+            Common.FixErrors.TrataErroAsync("Service", "GetCallback", ex, True, "CorridaID: " & CorridaID, False, "XX")
         End Try
 
         Return ReturnData
@@ -30,7 +31,7 @@ Partial Public Class Service
             ReturnData = svc.GetNameCompany(Modulo.GenerateServiceKey(rndNumber, 2), rndNumber, CodGarnevio, CodEmpresa)
 
         Catch ex As Exception
-
+            Common.FixErrors.TrataErroAsync("Service", "GetNameCompany", ex, True, "CodEmpresa: " & CodEmpresa, False, "XX")
 
         End Try
 
@@ -276,7 +277,7 @@ Partial Public Class Service
         Try
             cUsr.LoadInfo(sToken, Modulo.DeviceType.Android, "", Nothing)
         Catch ex As Exception
-
+            Common.FixErrors.TrataErroAsync("Service", "getUserInfoSimpleTask", ex, True, "", False, "XX")
         End Try
 
         Return IIf(cUsr.Loaded, cUsr, Nothing)
