@@ -184,18 +184,18 @@ Partial Public Class Service
             If oCorrida.corridaId > 0 Then
                 Dim sMsgSMS As String = "Seu táxi será o " & oCorrida.titulo & " da Cooperativa " & oCorrida.coopName & " de placa " & oCorrida.placa & ". Previsao de chegada: " & oCorrida.time & ". A RodaCerta agradece a preferência."
                 Dim oJson As svcssGarnevio.JSONString = Modulo.SVCSS_Garnevio_SendSMS("<SMS_SERVICE_KEY>", Modulo.TipoEnvioSMS_Normal, oCorrida.cellphone, sMsgSMS, "", Nothing, oCorrida.codigoSS)
-                'Disparo do ZAPI
-                Modulo.SendZAPIMessage(0, oCorrida.cellphone, sMsgSMS)
                 If oJson.v = "OK" Then
                     oResponse.C = 1
                     oResponse.D = "Sucesso"
                     oResponse.D1 = "Success"
                     oResponse.D2 = "Éxito"
                 End If
+                'Disparo do ZAPI
+                Modulo.SendZAPIMessage(0, oCorrida.cellphone, sMsgSMS)
 
             End If
         Catch ex As Exception
-
+            Common.GravaLog("setSendSMSDispatch", "Erro na função. Erro: " & ex.Message)
         End Try
 
         Return oResponse
