@@ -228,7 +228,7 @@ Public Class LandaVio
             RS.C = -2
             RS.D = ""
             RS.V = "Erro na inclusão do despacho"
-            Business.Common.GravaLog("getTaxiPost", RS.D)
+            Business.Common.GravaLog("setAddCar", RS.V)
         End If
 
         Return RS
