@@ -99,7 +99,7 @@ Partial Public Class Service
                     For i1 As Integer = 0 To sListFavorits.cFavoritosList.Count - 1
                         Select Case listValues(i1)(0).Value
                             Case 1
-                                sRet.C = 1
+                                If i1 = 0 Then sRet.C = 1
                                 sRet.V = sRet.V & sListFavorits.cFavoritosList(i1).favoritoID & "|" & listValues(i1)(1).Value & ","
                                 sRet.D = "Sucesso"
                                 sRet.D1 = "Success"
@@ -111,7 +111,7 @@ Partial Public Class Service
                         End Select
                     Next
 
-                    sRet.V = sRet.V.Remove(sRet.V.Length - 1, 1)
+                    If Not String.IsNullOrEmpty(sRet.V) Then sRet.V = sRet.V.Remove(sRet.V.Length - 1, 1)
                 Else
                     sRet.C = -1
                     sRet.V = "Erro na execução da procedure"
