@@ -24,8 +24,8 @@ Public Class CPagarMeTests
     Property PublicApiKey As String = "pk_test_YOUR_PUBLIC_KEY"
     ''' <summary>
     ''' This secret key becomes the basic-auth user name for every controller, with an empty
-    ''' password. It must be set before the object is constructed, because the value is copied
-    ''' at that point.
+    ''' password. It is read each time a controller is requested, so it may be set after the
+    ''' object is constructed.
     ''' </summary>
     Property PrivateApiKey As String = "sk_test_YOUR_SECRET_KEY"
 
@@ -33,36 +33,24 @@ Public Class CPagarMeTests
     ' The base Uri for API calls
     Private ReadOnly endpointAddress As String = "https://api.pagar.me/core/v5"
 
-    ' The username to use with basic authentication
-    Private ReadOnly testBasicAuthUserName As String = PrivateApiKey
-
     ' The password to use with basic authentication
     Private ReadOnly testBasicAuthPassword As String = ""
 
-    ''' <summary>
-    ''' Field initializers and auto-property initializers run in declaration order when the
-    ''' object is built, so this field, and the basic-auth user name above it, copy
-    ''' ServiceRefererName and PrivateApiKey once at construction. Assigning either property
-    ''' later does not reach the controllers. Moving these fields above the properties would
-    ''' capture Nothing instead.
-    ''' </summary>
-    Private ReadOnly testServiceRefererName As String = ServiceRefererName
-
 
     ''' <summary>
-    ''' A controller is requested on every call, always with the credentials captured at
-    ''' construction.
+    ''' A controller is requested on every call, always with the current values of
+    ''' PrivateApiKey and ServiceRefererName.
     ''' </summary>
     Function GetOrdersController_Test() As PagarmeApiSDK.Standard.Controllers.IOrdersController
-        Return PagarMeOrders.GetController(testBasicAuthUserName, testBasicAuthPassword, testServiceRefererName)
+        Return PagarMeOrders.GetController(PrivateApiKey, testBasicAuthPassword, ServiceRefererName)
     End Function
 
     Function GetTokensController_Test() As PagarmeApiSDK.Standard.Controllers.ITokensController
-        Return PagarMeTokens.GetController(testBasicAuthUserName, testBasicAuthPassword, testServiceRefererName)
+        Return PagarMeTokens.GetController(PrivateApiKey, testBasicAuthPassword, ServiceRefererName)
     End Function
 
     Function GetCustomersController_Test() As PagarmeApiSDK.Standard.Controllers.ICustomersController
-        Return PagarMeCustomers.GetController(testBasicAuthUserName, testBasicAuthPassword, testServiceRefererName)
+        Return PagarMeCustomers.GetController(PrivateApiKey, testBasicAuthPassword, ServiceRefererName)
     End Function
 
 #Region "Pedidos"
