@@ -183,6 +183,9 @@ Public Class RSKeyBalance
 
         End Try
 
+        If key Is Nothing Then
+            Return Nothing
+        End If
         Return key.KeyValues
     End Function
 
@@ -349,7 +352,7 @@ Public Class RSKeyBalance
 
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
