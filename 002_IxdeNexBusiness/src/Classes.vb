@@ -172,36 +172,40 @@ Public Class cBusiness
 			" from Pessoa_Juridica pj inner join Empresa e on e.pessoajuridicaID = pj.pessoajuridicaID " &
 			" where e.empresaID = " & sID
 
-		Call DAO.SetConnection(TXONSQLConnection, "IxdeNex_cBusiness")
+		Try
+			Call DAO.SetConnection(TXONSQLConnection, "IxdeNex_cBusiness")
 
-		If DAO.ExecReaderSQLCommand(StrSQL, objBusinnes, Nothing) Then
-			' Only the first row is used. No row raises the "not found" exception instead of
-			' returning an empty object.
-			If (objBusinnes.Tables(0).Rows.Count > 0) Then
-				With objBusinnes.Tables(0).Rows(0)
-					Me._id = CInt(.Item("empresaID"))
-					' CStr throws on a NULL column, so every selected column must be non-null.
-					Me.socialName = CStr(.Item("razaosocial"))
-					Me.fakeName = CStr(.Item("nomefantasia"))
-					Me.inscEstadual = CStr(.Item("inscestadual"))
-					Me.inscMunicipal = CStr(.Item("inscmunicipal"))
-					Me.cnpj = CStr(.Item("cnpj"))
-					Me.address = CStr(.Item("endereco"))
-					Me.number = CStr(.Item("numero"))
-					Me.complement = CStr(.Item("complemento"))
-					Me.province = CStr(.Item("bairro"))
-					Me.city = CStr(.Item("cidade"))
-					Me.state = CStr(.Item("estado"))
-					Me.cep = CStr(.Item("cep"))
-					Me.email = CStr(.Item("email"))
-				End With
+			If DAO.ExecReaderSQLCommand(StrSQL, objBusinnes, Nothing) Then
+				' Only the first row is used. No row raises the "not found" exception instead of
+				' returning an empty object.
+				If (objBusinnes.Tables(0).Rows.Count > 0) Then
+					With objBusinnes.Tables(0).Rows(0)
+						Me._id = CInt(.Item("empresaID"))
+						' CStr throws on a NULL column, so every selected column must be non-null.
+						Me.socialName = CStr(.Item("razaosocial"))
+						Me.fakeName = CStr(.Item("nomefantasia"))
+						Me.inscEstadual = CStr(.Item("inscestadual"))
+						Me.inscMunicipal = CStr(.Item("inscmunicipal"))
+						Me.cnpj = CStr(.Item("cnpj"))
+						Me.address = CStr(.Item("endereco"))
+						Me.number = CStr(.Item("numero"))
+						Me.complement = CStr(.Item("complemento"))
+						Me.province = CStr(.Item("bairro"))
+						Me.city = CStr(.Item("cidade"))
+						Me.state = CStr(.Item("estado"))
+						Me.cep = CStr(.Item("cep"))
+						Me.email = CStr(.Item("email"))
+					End With
+				Else
+					Throw New Exception("Empresa não encontrada para o código enviado")
+				End If
 			Else
-				Throw New Exception("Empresa não encontrada para o código enviado")
+				' This constructor throws on failure rather than logging.
+				Throw New Exception("Erro no acesso")
 			End If
-		Else
-			' This constructor throws on failure rather than logging.
-			Throw New Exception("Erro no acesso")
-		End If
+		Finally
+			DAO.Dispose()
+		End Try
 
 	End Sub
 
@@ -284,6 +288,8 @@ End Class
 
 		Catch ex As Exception
 
+		Finally
+			Dao.Dispose()
 		End Try
 
 	End Sub
