@@ -124,7 +124,7 @@ Public Class JsonUserInfo
             If Not String.IsNullOrEmpty(CodCoopSS) AndAlso CodCoopSS <> "TXO" Then prmList.Add(oDa.CreateInParam("@Coop", SqlDbType.VarChar, CodCoopSS))
 
             ' Failure values are set before the query. They remain when no row comes back or when
-            ' any exception is swallowed below, and Loaded then stays False.
+            ' any exception is caught below, and Loaded then stays False.
             C = -1
             D = "Erro ao efetuar login"
 
@@ -180,7 +180,7 @@ Public Class JsonUserInfo
 
 
         Catch ex As Exception
-
+            Common.FixErrors.TrataErroAsync("JsonUserInfo", "LoadInfo", ex, True, "", False, "XX")
         End Try
     End Sub
 
