@@ -15,14 +15,14 @@ Public Module ObjectExtensionMethods
         For Each parentProperty In parentProperties
             For Each currentProperty In currentProperties
                 If caseSensitive Then
-                    If parentProperty.Name = currentProperty.Name AndAlso parentProperty.PropertyType = currentProperty.PropertyType Then
+                    If parentProperty.Name = currentProperty.Name AndAlso parentProperty.PropertyType = currentProperty.PropertyType AndAlso parentProperty.CanRead AndAlso currentProperty.CanWrite AndAlso parentProperty.GetIndexParameters().Length = 0 AndAlso currentProperty.GetIndexParameters().Length = 0 Then
                         currentProperty.SetValue(self, parentProperty.GetValue(parent))
                         Exit For
                     End If
                 Else
                     ' Names are compared after ToLower, so "Code" and "code" match when
                     ' caseSensitive is False.
-                    If parentProperty.Name.ToLower = currentProperty.Name.ToLower AndAlso parentProperty.PropertyType = currentProperty.PropertyType Then
+                    If parentProperty.Name.ToLower = currentProperty.Name.ToLower AndAlso parentProperty.PropertyType = currentProperty.PropertyType AndAlso parentProperty.CanRead AndAlso currentProperty.CanWrite AndAlso parentProperty.GetIndexParameters().Length = 0 AndAlso currentProperty.GetIndexParameters().Length = 0 Then
                         currentProperty.SetValue(self, parentProperty.GetValue(parent))
                         Exit For
                     End If
