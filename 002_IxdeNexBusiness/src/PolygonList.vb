@@ -4,6 +4,8 @@ Public Class PolygonList
     Inherits List(Of Polygon)
 
     Public Sub LoadInfoDirect(ByVal Reload As Boolean)
+        If Not Reload AndAlso Me.Count > 0 Then Exit Sub
+
         Dim da As New DVO.Core.DataAccess.DataAccess(IxdeNex.Business.Modulo.TXONSQLConnection)
 
         Dim lPolygons As New List(Of Object)
@@ -17,6 +19,7 @@ Public Class PolygonList
         ' polygon is added.
         If da.ExecReaderProcedure("usp_IxdeNex_GetRegionActiveInfo_Select", lPolygons, False, Nothing) Then
             If da.ExecReaderProcedure("usp_IxdeNex_GetRegionActivePolygon_Select", lPoints, False, Nothing) Then
+                Me.Clear()
                 For Each row In lPolygons
                     Dim plist As New PointList
                     For Each row2 In lPoints
