@@ -1,6 +1,8 @@
 Imports System.Runtime.Serialization
 
+<DataContract>
 Public Class ProductPagarme
+    <DataMember(Name:="id")>
     Public Property id As String
 
     ''' <summary>
