@@ -170,11 +170,14 @@ Public Class RSEndpoint(Of T As New)
         Try
 
             GetRSEndpoint = New RSEndpoint(Of T)(serviceAddress) With {.IsHttpsConnection = serviceAddress.ContainsInsensitive("https", StringComparison.CurrentCultureIgnoreCase)}
-            If GetRSEndpoint.IsHttpsConnection Then
+            If GetRSEndpoint.service IsNot Nothing Then
+                ' O construtor já criou o serviço e o InnerChannel
+            ElseIf GetRSEndpoint.IsHttpsConnection Then
                 GetRSEndpoint.service = Activator.CreateInstance(GetType(T), GetRSEndpoint.BindingHttps, GetRSEndpoint.Endpoint)
             Else
                 GetRSEndpoint.service = Activator.CreateInstance(GetType(T), GetRSEndpoint.Binding, GetRSEndpoint.Endpoint)
             End If
+            GetRSEndpoint.InnerChannel = GetRSEndpoint.GetInnerChannel(GetRSEndpoint.service)
 
         Catch ex As Exception
 
