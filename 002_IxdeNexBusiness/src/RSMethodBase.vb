@@ -62,8 +62,8 @@ Public Class RSMethodBase
         Try
             With method
 
-                If .ReflectedType.DeclaringType IsNot Nothing Then
-                    ' For a nested type, the method name is the last "_"-separated piece of the
+                If .ReflectedType.DeclaringType IsNot Nothing AndAlso .DeclaringType.Name.Contains("_") Then
+                    ' For a nested type whose name holds "_", the method name is the last "_"-separated piece of the
                     ' type name. For example, "Closure_12_Salvar" gives "Salvar".
                     GetMethodName = .DeclaringType.Name.Split("_")(.DeclaringType.Name.Split("_").Count - 1)
                 Else
