@@ -175,7 +175,7 @@ Public Module RSModule
         Dim intRealLength As Integer = value.Length
         ' A single trailing line feed or carriage return is skipped when checking and is kept, so
         ' "ab,\n" with "," becomes "ab\n".
-        If strValue.EndsWith(vbLf) AndAlso intRealLength > 1 Then intRealLength -= 1
+        If strValue.EndsWith(vbLf) AndAlso Not strValue.EndsWith(vbCrLf) AndAlso intRealLength > 1 Then intRealLength -= 1
         If strValue.EndsWith(vbCrLf) AndAlso intRealLength > 2 Then
             intRealLength -= 2
         ElseIf strValue.EndsWith(vbCr) AndAlso intRealLength > 1 Then
