@@ -171,7 +171,7 @@ Public Class cAPP
 		Try
 			Dim ValueAux() As String
 
-			ValueAux = _Version.Split(".")
+			ValueAux = Version.Split(".")
 			If ValueAux.Count = 4 AndAlso IsNumeric(ValueAux(0)) AndAlso IsNumeric(ValueAux(1)) AndAlso IsNumeric(ValueAux(2)) Then
 				Return CInt(Right("00" & ValueAux(0), 2) & Right("00" & ValueAux(1), 2) & Right("00" & ValueAux(2), 2))
 			End If
@@ -185,7 +185,7 @@ Public Class cAPP
 		Try
 			Dim ValueAux() As String
 
-			ValueAux = _Version.Split(".")
+			ValueAux = Version.Split(".")
 			If ValueAux.Count = 4 AndAlso IsNumeric(ValueAux(3)) Then
 				Return CInt(ValueAux(3))
 			End If
