@@ -103,7 +103,8 @@ Imports System.ServiceModel.Web
             End If
         Catch oEx As Exception
 
-            Call Modulo.EnviarEmail("LandaVio Service ® - LOG de Erros - [" & Date.Now & "]", "Erro na função GetPendencia da classe cCorrida", Modulo.SendEmailsDebug, True, Nothing, Nothing, Nothing)
+            Call Modulo.EnviarEmail("LandaVio Service ® - LOG de Erros - [" & Date.Now & "]", "Erro na função GetCarInfoWithDriverInfo da classe cCarsInfo: " & oEx.ToString(), Modulo.SendEmailsDebug, True, Nothing, Nothing, Nothing)
+            Throw
 
         End Try
 
@@ -134,7 +135,8 @@ Imports System.ServiceModel.Web
             End If
         Catch oEx As Exception
 
-            Call Modulo.EnviarEmail("LandaVio Service ® - LOG de Erros - [" & Date.Now & "]", "Erro na função GetPendencia da classe cCorrida", Modulo.SendEmailsDebug, True, Nothing, Nothing, Nothing)
+            Call Modulo.EnviarEmail("LandaVio Service ® - LOG de Erros - [" & Date.Now & "]", "Erro na função GetCarInfoWithDriverInfo (CorridaID) da classe cCarsInfo: " & oEx.ToString(), Modulo.SendEmailsDebug, True, Nothing, Nothing, Nothing)
+            Throw
 
         End Try
 
