@@ -166,7 +166,7 @@ Public Class cCorrida
             ' address must not be Nothing; Trim would throw and the Catch would leave the
             ' object incomplete.
             Me.address = address.Trim
-            Me.addressNumber = IIf(String.IsNullOrEmpty(addressNumber), "", addressNumber.Trim)
+            Me.addressNumber = If(String.IsNullOrEmpty(addressNumber), "", addressNumber.Trim)
             Me.addressComplement = addressComplement
             Me.neighborhood = neighborhood
             Me.city = city
@@ -222,9 +222,8 @@ Public Class cCorrida
                     End If
                 Case Else
                     If Me.prog = "S" AndAlso CDate(previsionDate) < Now Then
-                        ' App versions are compared as text, character by character, not as
-                        ' version numbers.
-                        If versionAndroid > "4.0.6" OrElse versionIOS > "1.1.5" Then
+                        ' App versions are compared as version numbers, part by part.
+                        If RSModule.CompareVersions(versionAndroid, "4.0.6") > 0 OrElse RSModule.CompareVersions(versionIOS, "1.1.5") > 0 Then
                             Me.flgStatus = "S"
                         Else
                             Me.flgStatus = "A"
@@ -477,13 +476,12 @@ Public Class cCorrida
                     End If
 
                     If Me.flgStatus <> "P" AndAlso Me.flgStatus <> "Z" AndAlso Me.flgStatus <> "C" AndAlso Me.flgStatus <> "Q" Then
-                        ' The arrival text is measured from item(5), the same column as
-                        ' solicityDate, not from previsionDate. Statuses P, Z, C and Q always
-                        ' show "-".
-                        If item(5) = "1900-01-01 00:00:00.000" Or IsDBNull(item(5)) Then
+                        ' The arrival text is measured from item(26), the same column as
+                        ' previsionDate. Statuses P, Z, C and Q always show "-".
+                        If item(26) = "1900-01-01 00:00:00.000" Or IsDBNull(item(26)) Then
                             Me.time = "-"
                         Else
-                            sTime = DateDiff(DateInterval.Minute, Date.Now, CDate(item(5)))
+                            sTime = DateDiff(DateInterval.Minute, Date.Now, CDate(item(26)))
                             If sTime <= 0 Then
                                 If Me.grupoCod.ToUpper = "GP" OrElse Me.grupoCod.ToUpper = "RX" OrElse Me.coopSS.ToUpper = "PY" Then
                                     If prog = "N" Then
@@ -689,7 +687,7 @@ Public Class cCorrida
             result = 0
 
             ' Returns 0 when there is no row, the call fails, or an exception occurs. Errors
-            ' here are swallowed without being logged.
+            ' here are logged.
             If dbc.ExecReaderProcedure("usp_IxdeNex_GetCorridaIdSource", params, dataResult) Then
                 If dataResult IsNot Nothing Then
                     For Each item In dataResult
@@ -698,6 +696,7 @@ Public Class cCorrida
                 End If
             End If
         Catch ex As Exception
+            FixErrors.TrataErroAsync("cCorrida", "GetCorridaIdSource", ex, True, "CorridaID: " & sCorridaId, False, "XX")
         End Try
 
         Return result
@@ -747,15 +746,15 @@ Public Class cCorrida
 #End Region
 
     ''' <summary>
-    ''' Compares the new values as text against the stored strings and overwrites them only on a
-    ''' difference. Pipe characters are removed from the discount first. The caller reads
+    ''' Compares the new values, numbers given two decimals, as text against the stored strings and
+    ''' overwrites them only on a difference. Pipe characters are removed from the discount first. The caller reads
     ''' PriceChanged afterwards.
     ''' </summary>
     Public Sub SetPriceChange(ByVal NewPrice As String, ByVal NewPriceFull As String, ByVal NewDiscount As String)
         Try
-            NewPrice = String.Format("{0:N2}", NewPrice)
-            NewPriceFull = String.Format("{0:N2}", NewPriceFull)
-            NewDiscount = String.Format("{0:N2}", NewDiscount.Replace("|", ""))
+            NewPrice = FormatPrice(NewPrice)
+            NewPriceFull = FormatPrice(NewPriceFull)
+            NewDiscount = FormatPrice(NewDiscount.Replace("|", ""))
 
             PriceChanged = Me.price <> NewPrice OrElse Me.priceFull <> NewPriceFull OrElse Me.discount <> NewDiscount
 
@@ -768,6 +767,13 @@ Public Class cCorrida
 
         End Try
     End Sub
+
+    Private Shared Function FormatPrice(ByVal value As String) As String
+        Dim parsed As Double
+        If Double.TryParse(value, parsed) Then Return String.Format("{0:N2}", parsed)
+        Return value
+    End Function
+
     Public Function GetCallback() As String
         Dim result As String = ""
 
@@ -871,7 +877,7 @@ Public Class cCorrida
                     End Select
                 End If
             Else
-                Me.time = IIf(data.Length > 8, data(8), "")
+                Me.time = If(data.Length > 8, data(8), "")
             End If
 
 
