@@ -128,11 +128,10 @@ Public Class cDistanceMatrixService
 
     Public Function GetDistance() As Double
         Dim Result As Double = -1
-        ' With a negative TravelMode the first request runs, and if it did not set Loaded the
-        ' second block sends the same request again. With OnlyFree set, no request is made and
-        ' -1 is returned.
-        If TravelMode < 0 AndAlso OnlyFree = False Then
-            Result = GetDistanceResponse(False)
+        ' Once Loaded is set, the stored distance is returned without a new request. With
+        ' OnlyFree set, no request is made and -1 is returned.
+        If Loaded = True AndAlso OnlyFree = False Then
+            Result = Response.Distance_Value
         End If
         If Loaded = False AndAlso OnlyFree = False Then
             Result = GetDistanceResponse(False)
@@ -143,16 +142,15 @@ Public Class cDistanceMatrixService
     Public Function GetDistanceResponse(ByVal Free As Boolean) As Double
         Try
             ' When Free is True, the key and departure_time are left out of the query. Origin
-            ' and Destination are appended to the URL exactly as they are.
-            Dim ReqResp As WebResponse = CType(WebRequest.Create(URLService & Origin & "&destinations=" & Destination & "&mode=" & GetModeSTR() & "&sensor=false&language=pt-BR&units=" & GetUnitSystemSTR() & IIf(Free = True, "", "&departure_time=now&key=" & Modulo.Get_GMatrix_Key())), HttpWebRequest).GetResponse
+            ' and Destination are escaped before being appended to the URL.
+            Dim ReqResp As WebResponse = CType(WebRequest.Create(URLService & Uri.EscapeDataString(Origin) & "&destinations=" & Uri.EscapeDataString(Destination) & "&mode=" & GetModeSTR() & "&sensor=false&language=pt-BR&units=" & GetUnitSystemSTR() & IIf(Free = True, "", "&departure_time=now&key=" & Modulo.Get_GMatrix_Key())), HttpWebRequest).GetResponse
             Dim ReqStream As Stream = ReqResp.GetResponseStream
             Dim reqSR As String = New StreamReader(ReqStream).ReadToEnd
             ReqResp.Close()
             Dim xmlDoc As New System.Xml.XmlDocument
             xmlDoc.LoadXml(reqSR)
             ' Only the first "status" element in document order is checked. When it is not
-            ' "OK", Response keeps its earlier values and the method returns the old
-            ' Distance_Value, which is 0 on a fresh instance.
+            ' "OK", Distance_Value is set to -1 and returned.
             If xmlDoc.GetElementsByTagName("status")(0).ChildNodes(0).InnerText = "OK" Then
                 ' Child positions are fixed: index 1 is taken as the origin address and index
                 ' 2 as the destination address.
@@ -182,6 +180,8 @@ Public Class cDistanceMatrixService
                 End If
 
                 Loaded = True
+            Else
+                Response.Distance_Value = -1
             End If
         Catch ex As Exception
             ' Any failure, whether network, XML or index, is reported to callers only through
