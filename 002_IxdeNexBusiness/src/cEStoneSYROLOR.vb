@@ -66,6 +66,7 @@ Public Class cEstoneSYROLOR
             End If
 
         Catch ex As Exception
+            cEStone.message = ex.Message
         End Try
         Return cEStone
     End Function
@@ -123,6 +124,8 @@ Public Class cEstoneSYROLOR
             End If
 
         Catch ex As Exception
+            If cEStone.eStoneCard IsNot Nothing Then cEStone.eStoneCard.Loaded = False
+            cEStone.message = ex.Message
         End Try
         Return cEStone
     End Function
