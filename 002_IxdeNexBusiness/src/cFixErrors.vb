@@ -372,9 +372,9 @@ Public Class cFixErrors
                     nArq = Arquivo
                 End If
                 ' Append mode creates the file when it does not exist yet.
-                Dim strm As StreamWriter = New StreamWriter(nArq, True)
-                strm.WriteLine(sTxt)
-                strm.Close()
+                Using strm As StreamWriter = New StreamWriter(nArq, True)
+                    strm.WriteLine(sTxt)
+                End Using
                 If DebugMode Then
                     RaiseEvent DebuggingLog(sTxt, 19)
                 End If
