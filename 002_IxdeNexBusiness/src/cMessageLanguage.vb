@@ -101,7 +101,7 @@ Public Class cMessageLanguageList
 
         Try
             ' Class names are compared case-insensitively.
-            Return Me.ToArray.Where(Function(i) i.SourceClass.ToString.ToLower = SourceClass.ToString.ToLower AndAlso i.SourceCode = SourceCode AndAlso i.SourceCodeId = SourceCodeId AndAlso i.Language = Language).Select(Function(i) i.Message).FirstOrDefault
+            Return Me.ToArray.Where(Function(i) String.Equals(i.SourceClass, SourceClass, StringComparison.CurrentCultureIgnoreCase) AndAlso i.SourceCode = SourceCode AndAlso i.SourceCodeId = SourceCodeId AndAlso i.Language = Language).Select(Function(i) i.Message).FirstOrDefault
         Catch ex As Exception
         End Try
         Return ""
