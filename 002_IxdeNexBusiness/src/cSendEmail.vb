@@ -138,21 +138,24 @@ Public Class cSendEmail
 
         Try
 
-            Dim mySmtpClient As New System.Net.Mail.SmtpClient(Host, Port)
+            Using mySmtpClient As New System.Net.Mail.SmtpClient(Host, Port)
 
-            mySmtpClient.EnableSsl = SSL
-            mySmtpClient.UseDefaultCredentials = UseDefaultCredentials
-            ' Credentials are assigned after UseDefaultCredentials, so they replace the default
-            ' credentials that setting selects.
-            mySmtpClient.Credentials = New System.Net.NetworkCredential(Username, Password)
-            ' The value is in milliseconds and is read at send time. The default 100000000 ms is
-            ' about 27.8 hours.
-            mySmtpClient.Timeout = Timeout
+                mySmtpClient.EnableSsl = SSL
+                mySmtpClient.UseDefaultCredentials = UseDefaultCredentials
+                ' Credentials are assigned after UseDefaultCredentials, so they replace the default
+                ' credentials that setting selects.
+                mySmtpClient.Credentials = New System.Net.NetworkCredential(Username, Password)
+                ' The value is in milliseconds and is read at send time. The default 100000000 ms is
+                ' about 27.8 hours.
+                mySmtpClient.Timeout = Timeout
 
-            mySmtpClient.Send(oEmail)
+                mySmtpClient.Send(oEmail)
+            End Using
 
         Catch ex As Exception
 
+        Finally
+            oEmail.Dispose()
         End Try
 
     End Sub
