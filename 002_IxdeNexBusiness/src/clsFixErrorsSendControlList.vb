@@ -49,8 +49,8 @@ Public Class FixErrorsSendControlList
             Try
 
                 ' Uses the same trim and upper-case as the constructor so repeats match. A Nothing
-                ' Classe throws here and ends in Nothing.
-                obj = (From e As FixErrorsSendControl In Me Where e.Classe = Classe.Trim.ToUpper AndAlso e.Procedimento = Procedimento.Trim.ToUpper Select e).FirstOrDefault
+                ' Classe matches an entry whose Classe was left unset.
+                obj = (From e As FixErrorsSendControl In Me Where e.Classe = If(Classe, "").Trim.ToUpper AndAlso e.Procedimento = Procedimento.Trim.ToUpper Select e).FirstOrDefault
 
                 If obj Is Nothing Then
 
