@@ -13,7 +13,7 @@ Imports DVO.Core.DataAccess
     ''' <param name="EndMinuteInterval"></param>
     Public Function LoadInfo(ByVal StartMinuteInterval As Integer, EndMinuteInterval As Integer) As clsUserTempList
 
-        ' Every exception is swallowed. The method still returns Me, possibly partly filled.
+        ' Any exception is passed on to the caller.
         Try
             Dim DA As New DataAccess(False)
             Dim Params As New List(Of IDbDataParameter)
@@ -33,6 +33,7 @@ Imports DVO.Core.DataAccess
                 End If
             End If
         Catch ex As Exception
+            Throw
         End Try
         ' Returns this same instance, not a new list.
         Return Me
