@@ -240,10 +240,13 @@ Partial Public Class Service
 
                         If current.flgStatus.ToUpper() = "T" OrElse cView.flgStatus.ToUpper() = "T" OrElse current.flgStatus.ToUpper() = "P" OrElse cView.flgStatus.ToUpper() = "P" Then
                             Dim lastpos As Object = Nothing
+                            Dim ServicePoint As syroLor.Service.ServiceClient = Nothing
                             Try
-                                Dim ServicePoint As syroLor.Service.IService = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 12)
+                                ServicePoint = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 12)
                                 lastpos = ServicePoint.GetDriverPosition(cView.MotoristaID)
                             Catch ex As Exception
+                            Finally
+                                CloseClient(ServicePoint)
                             End Try
                             If lastpos IsNot Nothing Then
                                 Dim _Position As New Position(lastpos._lat, lastpos._lng, lastpos._datetime)

@@ -312,6 +312,8 @@ Partial Public Class Service
 
                             oService.SetAvaliacaoSyroLor(request)
                         Catch ex As Exception
+                        Finally
+                            CloseClient(oService)
                         End Try
                     End If
 

@@ -104,6 +104,8 @@ Partial Public Class Service
                     retorno = objLandavio.GetValidateWappa(Modulo.GenerateServiceKey(key, 2), key, sCodCoopSS, sCellphone)
                 Catch ex As Exception
                     ' Não fazer nada
+                Finally
+                    CloseClient(objLandavio)
                 End Try
                 If retorno Is Nothing OrElse retorno._c <> 1 Then
                     objResult.C = -6
@@ -439,6 +441,8 @@ Partial Public Class Service
                     Catch ex As Exception
                         TrataErroAsync("Service", "getTaxiPostWithSSCode - objDispatch.DispatchSyroLor", ex, True, "CorridaID: " & objCorrida.corridaId & " - DispatchSVC_Address: " & Modulo.DispatchSVC_Address, False, "XX")
                         ' Erro no WebService de Despacho
+                    Finally
+                        CloseClient(objLandavio)
                     End Try
                 End If
                 ' Only Details equal to "OK" counts as accepted. A Nothing result covers several

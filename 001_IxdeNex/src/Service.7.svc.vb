@@ -8,12 +8,16 @@ Partial Public Class Service
 
     Public Function GetCallback(CodGarnevio As String, CorridaID As Integer, Origin As Integer) As String Implements IService_API.GetCallback
         Dim ReturnData As String = ""
+        Dim svc As syroLor.Service.ServiceClient = Nothing
 
         Try
-            ReturnData = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 12).GetCallBack(Modulo.GenerateServiceKey(CorridaID, 2), CorridaID, CodGarnevio, CorridaID, Origin)
+            svc = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 12)
+            ReturnData = svc.GetCallBack(Modulo.GenerateServiceKey(CorridaID, 2), CorridaID, CodGarnevio, CorridaID, Origin)
         Catch ex As Exception
             ReturnData = ""
             Common.FixErrors.TrataErroAsync("Service", "GetCallback", ex, True, "CorridaID: " & CorridaID, False, "XX")
+        Finally
+            CloseClient(svc)
         End Try
 
         Return ReturnData
@@ -21,10 +25,11 @@ Partial Public Class Service
 
     Public Function GetNameCompany(CodGarnevio As String, CodEmpresa As String) As String Implements IService_API.GetNameCompany
         Dim ReturnData = ""
+        Dim svc As syroLor.Service.ServiceClient = Nothing
 
         Try
 
-            Dim svc As syroLor.Service.ServiceClient = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 10)
+            svc = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 10)
             Dim rnd = New Random
             Dim rndNumber As Integer = rnd.Next(10000)
 
@@ -33,6 +38,8 @@ Partial Public Class Service
         Catch ex As Exception
             Common.FixErrors.TrataErroAsync("Service", "GetNameCompany", ex, True, "CodEmpresa: " & CodEmpresa, False, "XX")
 
+        Finally
+            CloseClient(svc)
         End Try
 
         Return ReturnData
@@ -40,16 +47,19 @@ Partial Public Class Service
 
     Public Function GetListNameCompany(CodGarnevio As String, Filter As String) As syroLor.Service.ListCompany Implements IService_API.GetListNameCompany
         Dim ReturnData As syroLor.Service.ListCompany = Nothing
+        Dim svc As syroLor.Service.ServiceClient = Nothing
 
         Try
 
-            Dim svc As syroLor.Service.ServiceClient = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 30)
+            svc = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 30)
             Dim rnd = New Random
             Dim rndNumber As Integer = rnd.Next(10000)
             ReturnData = svc.GetListCompany(Modulo.GenerateServiceKey(rndNumber, 2), rndNumber, CodGarnevio, Filter)
 
         Catch ex As Exception
 
+        Finally
+            CloseClient(svc)
         End Try
 
         Return ReturnData
@@ -88,6 +98,8 @@ Partial Public Class Service
             callBackPosition = client.GetDriverPosition(cCars.MotoristaID)
         Catch ex As Exception
 
+        Finally
+            CloseClient(client)
         End Try
 
         If Not callBackPosition Is Nothing Then

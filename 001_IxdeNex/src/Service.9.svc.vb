@@ -355,11 +355,15 @@ Partial Public Class Service
             End If
 
             Dim ListPositionAux As syroLor.Service.Position() = Nothing
+            Dim svc As syroLor.Service.ServiceClient = Nothing
 
             Try
-                ListPositionAux = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 30).GetDrivePositionAll(oPosLimit.Latitude, oPosLimit.Longitude, sCodCoopSS, sCarType, sMaxCars)
+                svc = Modulo.SetEndPoint_Landavio(Modulo.LandavioSVC_Address, False, 30)
+                ListPositionAux = svc.GetDrivePositionAll(oPosLimit.Latitude, oPosLimit.Longitude, sCodCoopSS, sCarType, sMaxCars)
             Catch ex As Exception
 
+            Finally
+                CloseClient(svc)
             End Try
 
             If ListPositionAux IsNot Nothing Then
