@@ -229,6 +229,8 @@ Public Class SessionTests
             Dim old = LoginAndroid(email, NewToken(), "x", forced, "5.0.0")
             Assert.Equal("10", CStr(old("C")))
             Assert.Equal("1|AB|CD", CStr(old("E")))
+            ' Versions are compared as numbers: 10.0.0 is newer than 9.0.0, so no update is asked for.
+            Assert.Equal("7", CStr(LoginAndroid(email, NewToken(), "x", forced, "10.0.0")("C")))
 
             ' No settings for the coop: authentication error.
             Assert.Equal("-3", CStr(LoginAndroid(email, NewToken(), "x", UniqueCode("none"))("C")))

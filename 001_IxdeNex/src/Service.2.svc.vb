@@ -192,10 +192,10 @@ Partial Public Class Service
             If String.IsNullOrEmpty(sCodigoSS) Then sCodigoSS = "TXO"
             Dim objCoopP As New cCoopSimple(sCodigoSS, "")
             If objCoopP.Loaded Then
-                If DeviceType = DeviceType.Android AndAlso sVersao < "4.0.6" Then
+                If DeviceType = DeviceType.Android AndAlso RSModule.CompareVersions(sVersao, "4.0.6") < 0 Then
                     objCoopP.parametros = objCoopP.parametros.Substring(0, 2)
                 End If
-                If (DeviceType = DeviceType.Android AndAlso objCoopP.versaoAndroid > sVersao) OrElse (DeviceType = DeviceType.IOS AndAlso objCoopP.versaoIOS > sVersao) Then
+                If (DeviceType = DeviceType.Android AndAlso RSModule.CompareVersions(objCoopP.versaoAndroid, sVersao) > 0) OrElse (DeviceType = DeviceType.IOS AndAlso RSModule.CompareVersions(objCoopP.versaoIOS, sVersao) > 0) Then
                     '9 - Atualização necessária para continuar a usar o apliativo 
                     If objCoopP.obrigaAtualizacao <> 0 Then
                         objInfo.C = 10
@@ -229,10 +229,10 @@ Partial Public Class Service
                         sCodigoSS = objLoginT.Item2
                         objCoopP = New cCoopSimple(sCodigoSS, objLoginT.Item3)
                         If objCoopP.Loaded Then
-                            If DeviceType = DeviceType.Android AndAlso sVersao < "4.0.6" Then
+                            If DeviceType = DeviceType.Android AndAlso RSModule.CompareVersions(sVersao, "4.0.6") < 0 Then
                                 objCoopP.parametros = objCoopP.parametros.Substring(0, 2)
                             End If
-                            If (DeviceType = DeviceType.Android AndAlso objCoopP.versaoAndroid > sVersao) OrElse (DeviceType = DeviceType.IOS AndAlso objCoopP.versaoIOS > sVersao) Then
+                            If (DeviceType = DeviceType.Android AndAlso RSModule.CompareVersions(objCoopP.versaoAndroid, sVersao) > 0) OrElse (DeviceType = DeviceType.IOS AndAlso RSModule.CompareVersions(objCoopP.versaoIOS, sVersao) > 0) Then
                                 '9 - Atualização necessária para continuar a usar o apliativo 
                                 If objCoopP.obrigaAtualizacao <> 0 Then
                                     objInfo.C = 10

@@ -14,15 +14,15 @@ Partial Public Class Service
                     Case 1 ' android
                         ' vInclude decides whether an exactly equal version passes.
                         If vInclude Then
-                            bRet = u.APPVersion >= vAndroid
+                            bRet = RSModule.CompareVersions(u.APPVersion, vAndroid) >= 0
                         Else
-                            bRet = u.APPVersion > vAndroid
+                            bRet = RSModule.CompareVersions(u.APPVersion, vAndroid) > 0
                         End If
                     Case 2 ' iphone
                         If vInclude Then
-                            bRet = u.APPVersion >= vIphone
+                            bRet = RSModule.CompareVersions(u.APPVersion, vIphone) >= 0
                         Else
-                            bRet = u.APPVersion > vIphone
+                            bRet = RSModule.CompareVersions(u.APPVersion, vIphone) > 0
                         End If
                 End Select
             End If
