@@ -10,72 +10,72 @@ Imports IxdeNex.Business
 Partial Public Class Service
     Implements IService_API
 
-    Partial Friend NotInheritable Class ha
+    Partial Friend NotInheritable Class AccessCodeCall
 
-        Public bhb As String
+        Public Email As String
 
-        Public bhc As Service
+        Public Owner As Service
 
-        Friend Function bhd() As cResponse
-            Return Me.bhc.getNewAcessCode_LastSendIntevalTask(Me.bhb)
+        Friend Function GetNewAccessCodeAfterInterval() As cResponse
+            Return Me.Owner.getNewAcessCode_LastSendIntevalTask(Me.Email)
         End Function
-        Friend Function bhe() As cResponse
-            Return Me.bhc.getNewAcessCodeTask(Me.bhb)
-        End Function
-    End Class
-
-    Friend NotInheritable Class hb
-
-        Public bhf As String
-
-        Public bhg As Service
-
-        Friend Function bhh() As String
-
-            Return Me.bhg.HomologTask(Me.bhf)
-        End Function
-    End Class
-    Friend NotInheritable Class hc
-
-        Public bhi As Integer
-        Public bhj As String
-
-        Public bhk As Service
-
-        Friend Function bhl() As cResponse
-
-            Return Me.bhk.setTripuladoTask(Me.bhi, Me.bhj)
-        End Function
-    End Class
-    Friend NotInheritable Class hd
-
-        Public bhm As String
-        Public bhn As String
-        Public bho As String
-        Public bhp As String
-        Public bhq As String
-
-        Public bhr As Service
-
-        Friend Function bhs() As cCorrida
-
-            Return Me.bhr.getInfoLastDispatchTask(Me.bhm, Me.bhn, Me.bho, Me.bhp, Me.bhq)
+        Friend Function GetNewAccessCode() As cResponse
+            Return Me.Owner.getNewAcessCodeTask(Me.Email)
         End Function
     End Class
 
+    Friend NotInheritable Class HomologCall
 
-    Friend NotInheritable Class he
+        Public ResourceKey As String
 
-        Public bht As String
-        Public bhu As String
-        Public bhv As String
-        Public bhw As String
-        Public bhx As String
+        Public Owner As Service
 
-        Public bhy As Service
+        Friend Function Homolog() As String
 
-        Friend Function bhz() As cCorrida
-            Return Me.bhy.getInfoDispatchTask(Me.bht, Me.bhu, Me.bhv, Me.bhw, Me.bhx, False, False)
+            Return Me.Owner.HomologTask(Me.ResourceKey)
+        End Function
+    End Class
+    Friend NotInheritable Class TripuladoCall
+
+        Public CorridaID As Integer
+        Public Token As String
+
+        Public Owner As Service
+
+        Friend Function SetTripulado() As cResponse
+
+            Return Me.Owner.setTripuladoTask(Me.CorridaID, Me.Token)
+        End Function
+    End Class
+    Friend NotInheritable Class LastDispatchCall
+
+        Public Token As String
+        Public VersionAndroid As String
+        Public VersionIOS As String
+        Public CodCoopSS As String
+        Public MensagemId As String
+
+        Public Owner As Service
+
+        Friend Function GetInfoLastDispatch() As cCorrida
+
+            Return Me.Owner.getInfoLastDispatchTask(Me.Token, Me.VersionAndroid, Me.VersionIOS, Me.CodCoopSS, Me.MensagemId)
+        End Function
+    End Class
+
+
+    Friend NotInheritable Class DispatchInfoCall
+
+        Public CorridaID As String
+        Public Token As String
+        Public VersionAndroid As String
+        Public VersionIOS As String
+        Public MensagemId As String
+
+        Public Owner As Service
+
+        Friend Function GetInfoDispatch() As cCorrida
+            Return Me.Owner.getInfoDispatchTask(Me.CorridaID, Me.Token, Me.VersionAndroid, Me.VersionIOS, Me.MensagemId, False, False)
 
         End Function
     End Class
