@@ -1,4 +1,4 @@
--- Ride requests: the ride the app asks for (getTaxiPostWithSSCode, Service.4.svc.vb) and the request of a coop
+-- Ride requests: the ride the app asks for (getTaxiPostWithSSCode, Service.svc.TaxiDispatch.vb) and the request of a coop
 -- group that its members share (getTaxiPostGrupo, Service.vbHIDE.vb). Rides are in Corrida (corrida.sql), sessions
 -- in User_Session (usuarios.sql). Parameter names equal the callers' (without @); columns are always
 -- table-qualified, since an unqualified name equal to a parameter means the parameter. Every parameter the callers

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The service contract of class LandaVio (Service.8.vb), the external fleet API. JSON, BodyStyle
+''' The service contract of class LandaVio (ResolveaiLandaVio.vb), the external fleet API. JSON, BodyStyle
 ''' Bare, as in IService_API: GET with the parameters in the query string, except setAddCarList,
 ''' a POST whose body is the car list.
 ''' </summary>
