@@ -1,5 +1,5 @@
--- Pre-registration lookups of the accounts jobs (002_IxdeNexBusiness/src/clsUserTempList.vb, called by
--- GetUserTempInfo / GetUserTempInfoTask in 001 Service.ProfileUpdates.vb and Service.svc.ProfileAndPendencies.vb).
+-- Pre-registration lookups of the accounts jobs (IxdeNex.Business/clsUserTempList.vb, called by
+-- GetUserTempInfo / GetUserTempInfoTask in IxdeNex/Service.ProfileUpdates.vb and Service.svc.ProfileAndPendencies.vb).
 -- Uses User_Temp of usuarios.sql. Parameters carry the callers' names without the @; rows are read by
 -- position. Columns are written with their table alias.
 

@@ -1,4 +1,4 @@
--- Ride request helpers of Modulo (002_IxdeNexBusiness/src/ModuloCorridas.vb): open-ride check,
+-- Ride request helpers of Modulo (IxdeNex.Business/ModuloCorridas.vb): open-ride check,
 -- dispatch ride number, transmit data, e-tickets, coop code/id lookups and coop groups.
 -- Rides are the table Corrida (not created here; its owner defines it). Columns used: CorridaID,
 -- UsuarioID, CodigoSS, FlgStatus, DataSolic, Titulo and Numcham (the dispatch server's ride number).

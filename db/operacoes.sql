@@ -1,5 +1,5 @@
 -- Coop info and log lines sent by the coops' dispatch servers (operations jobs): cCoop.SetCoopInfo and
--- cCoop.SetLogInfo (002_IxdeNexBusiness), called by SetCoopInfoTask / SetLogInfoTask (001 Service.WebDispatch.vb).
+-- cCoop.SetLogInfo (IxdeNex.Business), called by SetCoopInfoTask / SetLogInfoTask (IxdeNex/Service.WebDispatch.vb).
 -- Uses Cooperativa of cooperativa.sql, Cooperativa_Tarifa of pagamentos.sql and Cooperativa_App of
 -- usuarios.sql. Parameters carry the callers' names without the @; a parameter the caller leaves out
 -- is NULL. Columns are written with their table alias, because a bare name inside a procedure means

@@ -1,5 +1,5 @@
 -- Login profile and password change (session and password jobs): JsonUserInfo.LoadInfo and
--- cEstoneCard.GetUserCard (002_IxdeNexBusiness), updatePasswordPostTask (001 Service.svc.AccessCode.vb).
+-- cEstoneCard.GetUserCard (IxdeNex.Business), updatePasswordPostTask (IxdeNex/Service.svc.AccessCode.vb).
 -- Uses `User` and User_Session of usuarios.sql and Corrida of corrida.sql. Parameters carry the
 -- callers' names without the @; rows are read by position. Columns are written with their table
 -- alias, because a bare name inside a procedure means the parameter of that name.

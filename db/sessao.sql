@@ -1,6 +1,6 @@
 -- Sessions, login, developer accounts and the maintenance flag (Modulo in
--- 002_IxdeNexBusiness/src/ModuloSessao.vb; the maintenance procedures are also called by
--- setStatusManutention / getStatusManutention in 001 Service.svc.MaintenanceAndPool.vb).
+-- IxdeNex.Business/ModuloSessao.vb; the maintenance procedures are also called by
+-- setStatusManutention / getStatusManutention in IxdeNex/Service.svc.MaintenanceAndPool.vb).
 -- Uses `User`, User_Session and User_Temp of usuarios.sql. Parameters carry the callers' names
 -- without the @; rows are read by position. Columns are written with their table alias.
 -- Passwords are checked in the service (SHA-256 of Password_Salt + password); the plain password

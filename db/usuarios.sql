@@ -1,5 +1,5 @@
 -- Tables and procedures of cUser, cCoopSimple, cCarInfo, cCorridaIdInfo, cCorridaMensagemList,
--- cCorridaSimple and cStatisticApp (002_IxdeNexBusiness).
+-- cCorridaSimple and cStatisticApp (IxdeNex.Business).
 -- Procedure parameters carry the callers' names without the @; rows are read by position, so
 -- every SELECT keeps the column order its caller reads. Columns are always written with their
 -- table alias, because a bare name inside a procedure means the parameter of that name.

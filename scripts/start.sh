@@ -6,7 +6,7 @@ root=$(pwd)
 port=${IXDENEX_PORT:-8080}
 fcgiport=${IXDENEX_FCGI_PORT:-9000}
 run="$root/.run"
-webroot="$root/001_IxdeNex/src"
+webroot="$root/IxdeNex"
 mkdir -p "$run"
 bash scripts/stop.sh
 [ -f "$webroot/bin/IxdeNex.dll" ] || dotnet build IxdeNex.slnx -nologo -v q

@@ -22,7 +22,7 @@ azurite_version=3.35.0
 containers="profile"
 
 if curl -sf -m 2 http://127.0.0.1:8706/_test/ping >/dev/null 2>&1; then echo "stand-ins already up"; exit 0; fi
-if [ ! -f "$exe" ] || [ -n "$(find $servers 002_IxdeNexBusiness/src -name '*.vb' -newer "$exe" -not -path '*/obj/*' | head -1)" ]; then
+if [ ! -f "$exe" ] || [ -n "$(find $servers IxdeNex.Business -name '*.vb' -newer "$exe" -not -path '*/obj/*' | head -1)" ]; then
   dotnet build $servers/StandInServers.vbproj -nologo -v q
 fi
 if [ ! -x $servers/node_modules/.bin/azurite-blob ]; then
