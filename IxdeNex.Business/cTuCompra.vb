@@ -189,19 +189,19 @@ Public Class cTuCompra
                 Select Case .CodigoRespuesta
                     Case 0
 
-                        RetornoEstone.status = 6
+                        RetornoEstone.status = CreditCardTransactionStatusEnum.Captured
 
                     Case 1
 
-                        RetornoEstone.status = 2
+                        RetornoEstone.status = CreditCardTransactionStatusEnum.NotAuthorized
 
                     Case 2
 
-                        RetornoEstone.status = 1
+                        RetornoEstone.status = CreditCardTransactionStatusEnum.AuthorizedPendingCapture
 
                     Case Else
 
-                        RetornoEstone.status = 14
+                        RetornoEstone.status = CreditCardTransactionStatusEnum.Invalid
 
                 End Select
 

@@ -48,7 +48,7 @@ Partial Public Class Service
                                     If String.IsNullOrEmpty(sUserCardIDentifier) Then
                                         sUserCardIDentifier = Corrida.userCardIDentifier
                                     End If
-                                    If Corrida.paidStatus <> 1 AndAlso Corrida.eStoneCreditCardTransactionStatus <> 6 Then
+                                    If Corrida.paidStatus <> 1 AndAlso Corrida.eStoneCreditCardTransactionStatus <> EnumTypes.CreditCardTransactionStatusEnum.Captured Then
                                         Dim eStoneCard As New cEstoneCard
                                         Dim vEstoneA As New cEStone(Corrida.eStoneMerchantKey, EStone_Address, Corrida.eStoneMessage)
                                         eStoneCard.GetUserCard(sToken, New Guid(sUserCardIDentifier), Corrida.appCompany, IIf(sForcePayment = 1, sCorridaID, 0), sLatitude, sLongitude)
@@ -111,8 +111,8 @@ Partial Public Class Service
                                                 eStoneCreditCardTransactionStatus = vResponseParcial.status
                                                 eStoneUniqueSequentialNumber = vResponseParcial.uniqueSequentialNumber
                                                 Select Case vResponseParcial.status
-                                                    Case 6
-                                                    Case 2
+                                                    Case EnumTypes.CreditCardTransactionStatusEnum.Captured
+                                                    Case EnumTypes.CreditCardTransactionStatusEnum.NotAuthorized
                                                         vReturn.D = "Pagamento não autorizado."
                                                         vReturn.D1 = "Unauthorized payment."
                                                         vReturn.D2 = "Pago no autorizado."
@@ -186,7 +186,7 @@ Partial Public Class Service
                                             vReturn.V = vResponseParcial.description
                                         End If
                                     End If
-                                    If (sForcePayment <> 1 OrElse (sForcePayment = 1 AndAlso Not String.IsNullOrEmpty(sCPF))) AndAlso eStoneCreditCardTransactionStatus <> 6 Then
+                                    If (sForcePayment <> 1 OrElse (sForcePayment = 1 AndAlso Not String.IsNullOrEmpty(sCPF))) AndAlso eStoneCreditCardTransactionStatus <> EnumTypes.CreditCardTransactionStatusEnum.Captured Then
                                         Dim ES_Client_NO_PAY_PARCIAL = "O Pagamento da corrida " & Corrida.corridaId.ToString() & " não foi autorizado."
                                         Dim EN_Client_NO_PAY_PARCIAL = "Race " & Corrida.corridaId.ToString() & " payment was not authorized."
                                         Dim ENB_Client_NO_PAY_PARCIAL = "No se ha autorizado el pago de la carrera " & Corrida.corridaId.ToString() & "."
