@@ -170,7 +170,7 @@ Partial Public Module Modulo
         End Try
     End Function
 
-    Private Sub CloseClient(client As System.ServiceModel.ICommunicationObject)
+    Public Sub CloseClient(client As System.ServiceModel.ICommunicationObject)
         If client Is Nothing Then Exit Sub
         Try
             If client.State = System.ServiceModel.CommunicationState.Faulted Then

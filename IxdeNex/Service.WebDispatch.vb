@@ -455,17 +455,4 @@ Partial Public Class Service
         Return response
     End Function
 
-    Private Shared Sub CloseClient(client As syroLor.Service.ServiceClient)
-        If client Is Nothing Then Return
-        Try
-            If client.State = CommunicationState.Faulted Then
-                client.Abort()
-            Else
-                client.Close()
-            End If
-        Catch ex As Exception
-            client.Abort()
-        End Try
-    End Sub
-
 End Class
