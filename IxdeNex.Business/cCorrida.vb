@@ -769,8 +769,8 @@ Public Class cCorrida
     End Sub
 
     Private Shared Function FormatPrice(ByVal value As String) As String
-        Dim parsed As Double
-        If Double.TryParse(value, parsed) Then Return String.Format("{0:N2}", parsed)
+        Dim parsed As New cStringToDouble(value)
+        If parsed.IsValid Then Return String.Format("{0:N2}", parsed.Value)
         Return value
     End Function
 
