@@ -72,8 +72,8 @@ Public Interface IService_API
 
     ' Service.svc.CardsAndPush.vb
     <OperationContract()>
-    <WebGet(UriTemplate:="deleteUser?nID={nID}", RequestFormat:=WebMessageFormat.Json, ResponseFormat:=WebMessageFormat.Json, BodyStyle:=WebMessageBodyStyle.Bare)>
-    Function deleteUser(nID As Integer) As Task(Of Integer)
+    <WebGet(UriTemplate:="deleteUser?nID={nID}&sToken={sToken}", RequestFormat:=WebMessageFormat.Json, ResponseFormat:=WebMessageFormat.Json, BodyStyle:=WebMessageBodyStyle.Bare)>
+    Function deleteUser(nID As Integer, sToken As String) As Task(Of Integer)
 
     ' Service.SessionAndRideEnd.vb
     <OperationContract()>
@@ -87,8 +87,8 @@ Public Interface IService_API
 
     ' Service.vb
     <OperationContract()>
-    <WebGet(UriTemplate:="deleteUserTask?nID={nID}", RequestFormat:=WebMessageFormat.Json, ResponseFormat:=WebMessageFormat.Json, BodyStyle:=WebMessageBodyStyle.Bare)>
-    Function deleteUserTask(nID As Integer) As Integer
+    <WebGet(UriTemplate:="deleteUserTask?nID={nID}&sToken={sToken}", RequestFormat:=WebMessageFormat.Json, ResponseFormat:=WebMessageFormat.Json, BodyStyle:=WebMessageBodyStyle.Bare)>
+    Function deleteUserTask(nID As Integer, sToken As String) As Integer
 
     ' Service.svc.ActivationAndRecovery.vb
     <OperationContract()>

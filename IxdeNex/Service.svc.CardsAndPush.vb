@@ -89,7 +89,7 @@ Implements IService_API
         Return result
     End Function
 
-    Public Async Function deleteUser(nID As Integer) As Task(Of Integer) Implements IService_API.deleteUser
+    Public Async Function deleteUser(nID As Integer, sToken As String) As Task(Of Integer) Implements IService_API.deleteUser
 
         IxdeNex.Business.Modulo.ACTION_MONITOR_SEND(OperationContext.Current, "deleteUser", CStr(nID), "", "", "", "", "", "", "", "", "")
 
@@ -102,7 +102,7 @@ Implements IService_API
                  Dim ipAddress As String = HttpContext.Current.Request.UserHostAddress
              End If
 
-             Return Me.deleteUserTask(nID)
+             Return Me.deleteUserTask(nID, sToken)
          End Function
      )
         Return result

@@ -90,10 +90,12 @@ Partial Public Class Service
         Return Response
     End Function
 
-    Public Function deleteUserTask(nID As Integer) As Integer Implements IService_API.deleteUserTask
+    Public Function deleteUserTask(nID As Integer, sToken As String) As Integer Implements IService_API.deleteUserTask
         Dim Response As Integer
         Dim User As New cUser
         Try
+            ' Only the account's own session may delete it.
+            If New cUser(sToken, False).id <> nID Then Return -1
             Response = User.Delete(nID)
         Catch ex As Exception
             FixErrors.TrataErroAsync("Service", "deleteUser", ex, True, "ID: " & nID, False, "XX")

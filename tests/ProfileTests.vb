@@ -241,8 +241,11 @@ Public Class ProfileTests
     Public Sub DeleteUser_ClosesTheAccountAndItsSessionsOnce()
         Dim acc = NewAccount("Kim")
         Try
-            Assert.Equal("1", GetText("/Service.svc/deleteUser?nID=" & acc.Id))
-            Assert.Equal("0", GetText("/Service.svc/deleteUserTask?nID=" & acc.Id))
+            ' Only the account's own session deletes it.
+            Assert.Equal("-1", GetText("/Service.svc/deleteUserTask?nID=" & acc.Id & "&sToken="))
+            Assert.Equal(acc.Id, CInt(Complete(acc.Token)("id")))
+            Assert.Equal("1", GetText("/Service.svc/deleteUser?nID=" & acc.Id & "&sToken=" & acc.Token))
+            Assert.Equal("-1", GetText("/Service.svc/deleteUserTask?nID=" & acc.Id & "&sToken=" & acc.Token))
             Assert.Equal(0, CInt(Complete(acc.Token)("id")))
         Finally
             RemoveAccount(acc.Id)
