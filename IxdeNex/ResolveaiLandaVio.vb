@@ -148,6 +148,7 @@ Public Class LandaVio
         'Setando valores nescessários
         ListParam.Clear()
         ListParam.Add(oDA.CreateInParam("@COOP", SqlDbType.VarChar, sCooperativa))
+        ListParam.Add(oDA.CreateInParam("@Token", SqlDbType.VarChar, sToken))
         'Executando a Procedure
         If oDA.ExecReaderProcedure("usp_IxdeNex_GetMotoristasExternoShort_Select", ListParam, ListOut, False, Nothing) Then
 
@@ -200,6 +201,7 @@ Public Class LandaVio
         ListParam.Add(oDA.CreateInParam("@Car_marca", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sMarcaCarro)))
         ListParam.Add(oDA.CreateInParam("@Car_modelo", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sModeloCarro)))
         ListParam.Add(oDA.CreateInParam("@car_placa", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sPlacaCarro)))
+        ListParam.Add(oDA.CreateInParam("@Name", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sNome)))
         ListParam.Add(oDA.CreateInParam("@Viatura", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sViatura)))
         ListParam.Add(oDA.CreateInParam("@Address", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sEndereco)))
         ListParam.Add(oDA.CreateInParam("@Address_Number", SqlDbType.VarChar, RSModule.IfNullReturnEmptyString(sEndereco_numero)))

@@ -27,6 +27,9 @@ Public Class ServiceHostTests
             Assert.Equal({"11", "12"}, cars.Select(Function(c) CStr(c("viatura"))).ToArray())
             Assert.Equal(0D, CDec(cars(0)("latitude")))
             Assert.Empty(JArray.Parse(GetText($"/LandaVio.svc/getListCarShort?sToken=t&sCooperativa={coop}X")))
+            ' Another token sees none of them; the driver's name is kept with the car.
+            Assert.Empty(JArray.Parse(GetText($"/LandaVio.svc/getListCarShort?sToken=&sCooperativa={coop}")))
+            Assert.Equal("Ana", CStr(TestDb.Scalar("SELECT Name FROM MotoristaExterno WHERE CodigoSS = @p0 AND Viatura = '12'", coop)))
         Finally
             TestDb.Exec("DELETE FROM MotoristaExterno WHERE CodigoSS = @p0", coop)
         End Try
