@@ -29,7 +29,7 @@ Partial Public Class Service
             Dim _Locked As Boolean = False
             Try
                 If Corrida.corridaId > 0 Then
-                    If ValidToken(sToken) = 1 OrElse (sForcePayment = 1 AndAlso String.IsNullOrEmpty(sCPF)) OrElse (sForcePayment = 1 AndAlso Not String.IsNullOrEmpty(sCPF) AndAlso sCPF = Corrida.usuarioCPF4) Then
+                    If ValidToken(sToken) = 1 OrElse (sForcePayment = 1 AndAlso String.IsNullOrEmpty(sCPF) AndAlso sToken = Modulo.MasterTokenDispatch) OrElse (sForcePayment = 1 AndAlso Not String.IsNullOrEmpty(sCPF) AndAlso sCPF = Corrida.usuarioCPF4) Then
                         If Not Corrida.locked Then
                             Dim ResultStatus As Integer = Corrida.SetLock()
                             Dim CardType As cEstoneCard.PaymentAPIIdEnum = 0

@@ -362,6 +362,9 @@ Public Class PaymentTests
             r = PostOperation("setCredicardPayment", PayRequest("unknown-token", ride, force:=1, cpf:="9999"))
             Assert.Equal(-1, CInt(r("C")))
             Assert.Equal("Ocorreu um erro de autenticação ao confirmar o pagamento", CStr(r("D")))
+            ' Forced with no CPF: refused as a bad token unless it is the dispatch's.
+            r = PostOperation("setCredicardPayment", PayRequest("unknown-token", ride, force:=1))
+            Assert.Equal({"-1", ""}, {CStr(r("C")), CStr(r("D"))})
             r = PostOperation("setCredicardPayment", PayRequest("unknown-token", ride, force:=1, cpf:="1234"))
             Assert.Equal("Pagamento não autorizado.", CStr(r("D")))
 
