@@ -337,7 +337,7 @@ Public Class RSKeyBalance
             da.SetConnection(connectionString, applicationName)
             parameters.Add(da.CreateInParam("@KeyTypeTag", SqlDbType.VarChar, keyTypeTag))
 
-            If Await da.ExecReaderProcedureAsync("Sys_GetRSKeyBalance", resultList).ConfigureAwait(False) Then
+            If Await da.ExecReaderProcedureAsync("Sys_GetRSKeyBalance", parameters, resultList).ConfigureAwait(False) Then
                 Dim allKeys = New List(Of String)
                 For Each row In resultList
                     ' Builds the name in the default "RSKB_{Tag}_{Num}" form from column 0

@@ -116,10 +116,6 @@ Namespace DVO.Core.DataAccess
             Return ExecAsync(procedureName, params, True, rows)
         End Function
 
-        Public Function ExecReaderProcedureAsync(procedureName As String, rows As List(Of Object)) As Task(Of Boolean)
-            Return ExecAsync(procedureName, Nothing, True, rows)
-        End Function
-
         Public Function ExecReaderProcedureScalar(procedureName As String, params As List(Of IDbDataParameter), ByRef value As Object) As Boolean
             Dim v As Object = Nothing
             Dim ok = Exec(procedureName, Sub() Run(procedureName, params, True, Sub(cmd) v = cmd.ExecuteScalar()))
