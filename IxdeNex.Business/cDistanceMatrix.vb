@@ -224,7 +224,7 @@ Public Class cDistanceMatrixService
 
     Public Function GetDirections() As Double
         Try
-            Dim ReqResp As WebResponse = CType(WebRequest.Create(Convert.ToString(URLServiceDirections) & Origin & "&destinations=" & Destination & "&mode=" & GetModeSTR() & "&language=pt-BR&units=" & GetUnitSystemSTR() & "&key=" & Modulo.Get_GMatrix_Key()), HttpWebRequest).GetResponse()
+            Dim ReqResp As WebResponse = CType(WebRequest.Create(Convert.ToString(URLService) & Origin & "&destinations=" & Destination & "&mode=" & GetModeSTR() & "&language=pt-BR&units=" & GetUnitSystemSTR() & "&key=" & Modulo.Get_GMatrix_Key()), HttpWebRequest).GetResponse()
             Dim ReqStream As Stream = ReqResp.GetResponseStream()
             Dim reqSR As String = New StreamReader(ReqStream).ReadToEnd()
             ReqResp.Close()
