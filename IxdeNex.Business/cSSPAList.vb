@@ -437,29 +437,31 @@ Public Class cSSPAList
             If Await da.ExecReaderProcedureAsync("usp_IxdeNex_GetAreasList", Params, PADataReader).ConfigureAwait(False) Then
 
                 Dim PA As cSSPA
+                Dim LastUpdateDateRead As Date = LastUpdateDatePA
                 For Each iPA In PADataReader
                     PA = GetPAFromID(iPA(0))
-                    ' A new area, or one whose stored date (column 7) is newer than the copy in
-                    ' memory, is queued so its vertices are read again below.
+                    ' A new area, or one whose stored date (column 7) is not older than the copy in
+                    ' memory, is queued so its vertices are read again below. An area read again
+                    ' after a load whose vertices were not read has the same date.
                     If PA Is Nothing Then
                         'Funçao para inserção e update da tabela na memória
                         Me.Add(New cSSPA(iPA(0), iPA(1), iPA(2), iPA(3), iPA(4), iPA(5), iPA(6), iPA(7), iPA(8), iPA(9), iPA(10), iPA(11), iPA(12), iPA(13)))
                         PAIdSListRemove.Add(iPA(0))
-                    ElseIf PA.LastUpdateDate < iPA(7) Then
+                    ElseIf PA.LastUpdateDate <= iPA(7) Then
                         PA.SetMe(iPA(0), iPA(1), iPA(2), iPA(3), iPA(4), iPA(5), iPA(6), iPA(7), iPA(8), iPA(9), iPA(10), iPA(11), iPA(12), iPA(13))
                         PA.Poligono.PontosTemp.Clear()
                         PAIdSListRemove.Add(iPA(0))
                     End If
-                    ' LastUpdateDatePA moves up to the newest date seen, which becomes the
-                    ' starting point of the next load and the header of GetAreas.
-                    If LastUpdateDatePA < iPA(7) Then
-                        LastUpdateDatePA = iPA(7)
+                    ' LastUpdateDatePA moves up to the newest date seen once the vertices are read
+                    ' below; it becomes the starting point of the next load and the header of GetAreas.
+                    If LastUpdateDateRead < iPA(7) Then
+                        LastUpdateDateRead = iPA(7)
                     End If
                 Next
 
                 ' The output parameter holds the comma-separated IDs of every active area. Any
                 ' area not in it is removed. If it comes back empty, nothing is removed.
-                If vPAIDActiveList IsNot Nothing AndAlso vPAIDActiveList.Value IsNot Nothing Then
+                If vPAIDActiveList IsNot Nothing AndAlso Not String.IsNullOrEmpty(Convert.ToString(vPAIDActiveList.Value)) Then
                     SyncLock lockPAList
                         'Remove as PA desativada
                         Dim RemoveL = Me.ToArray().Select(Function(i) i).Where(Function(i) Not vPAIDActiveList.Value.ToString().Split(",").Contains(CStr(i.ID)))
@@ -502,8 +504,12 @@ Public Class cSSPAList
                                 PAAtualizar.Poligono.PontosTemp.Clear()
                             End If
                         Next
+                    Else
+                        ' The vertices were not read: the same areas are read again next time.
+                        LastUpdateDateRead = LastUpdateDatePA
                     End If
                 End If
+                LastUpdateDatePA = LastUpdateDateRead
 
                 ' Loaded is set only when the area query succeeded. A failed run leaves it as it
                 ' was.
