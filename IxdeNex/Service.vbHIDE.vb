@@ -63,6 +63,7 @@ Partial Public Class Service
         Dim _retPwsValido As String = ""
 
         Dim erstoneResponse As cEStoneResponse = Nothing
+        Dim inclusaoOK As Boolean
 
         Dim oEstoneCard As New cEstoneCard
 
@@ -297,11 +298,10 @@ Partial Public Class Service
                 Response.V = "Empresa não encontrada!"
                 GravaLog("getTaxiPost", Response.V)
 
-                Return Response
+                Exit Try
             End If
 
             '18/04/2018
-            Dim inclusaoOK As Boolean
 
             Dim Params As List(Of System.Data.IDbDataParameter) = Nothing
 
@@ -505,13 +505,36 @@ Partial Public Class Service
                 GravaLog("getTaxiPost", Response.V)
             End If
 
+
+
+        Catch ex As Exception
+
+
+            ' The exception is logged with the passenger and sCodCoop. Unless the request was
+            ' already saved, the caller gets the same error as a failed insert.
+            FixErrors.TrataErroAsync("Service", "getTaxiPostGrupo", ex, True, "Passenger: " & sPassenger & " / CodCoop: " & sCodCoop, False, "XX")
+            If Not inclusaoOK Then
+                Response.C = -2
+                Response.D = ""
+                Response.D1 = ""
+                Response.D2 = ""
+                Response.V = "Erro na inclusão do despacho"
+            End If
+
+            If sPayment = "E" Then
+                ' Sets the voucher's status to "A" when an E-ticket booking throws.
+                mudaStatusEticket(sCodCoopSS, sVoucher, "A")
+            End If
+            Monta_Descricao.Append("Erro=" + ex.Message + "|")
+        End Try
+        Try
             'CANCELAR transação caso nao tenha gravado
             If Not inclusaoOK AndAlso sPayment = "CS" AndAlso erstoneResponse IsNot Nothing AndAlso SSCard_Pre_Autorizacao AndAlso oEstoneCard.PreAuthorization Then
-                ' Runs only when the insert did not succeed, payment is "CS", a gateway response
-                ' exists, pre-authorization is on and the card itself has PreAuthorization set. It
-                ' releases the hold so the card is not left authorized for a ride that was never
-                ' recorded. Mundipagg cards have no branch here because no charge was made for
-                ' them above.
+                ' Runs only when the insert did not succeed (refused, company not found or an
+                ' exception), payment is "CS", a gateway response exists, pre-authorization is on
+                ' and the card itself has PreAuthorization set. It releases the hold so the card
+                ' is not left authorized for a ride that was never recorded. Mundipagg cards have
+                ' no branch here because no charge was made for them above.
                 Select Case oEstoneCard.PaymentAPIId
                     Case cEstoneCard.PaymentAPIIdEnum.eStone
                         If estone IsNot Nothing Then
@@ -523,25 +546,11 @@ Partial Public Class Service
                 End Select
 
             End If
-
-
         Catch ex As Exception
-
-
-            ' The exception is logged with the passenger and sCodCoop. The caller then gets
-            ' whatever Response held when the exception occurred.
-            FixErrors.TrataErroAsync("Service", "getTaxiPostGrupo", ex, True, "Passenger: " & sPassenger & " / CodCoop: " & sCodCoop, False, "XX")
-
-            If sPayment = "E" Then
-                ' Sets the voucher's status to "A" when an E-ticket booking throws. The card
-                ' cancellation block above is not part of this path.
-                mudaStatusEticket(sCodCoopSS, sVoucher, "A")
-            End If
-            Monta_Descricao.Append("Erro=" + ex.Message + "|")
+            FixErrors.TrataErroAsync("Service", "getTaxiPostGrupo - CancelTransaction", ex, True, "Passenger: " & sPassenger & " / CodCoop: " & sCodCoop, False, "XX")
         End Try
 
         ' On success, refusal or handled exception alike, the Response built so far is returned.
-        ' If the failure came before any field was set, it is a fresh cResponse.
         Return Response
     End Function
 

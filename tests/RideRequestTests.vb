@@ -161,6 +161,9 @@ Public Class RideRequestTests
             Dim ride = CInt(r("V"))
             Assert.Equal(group, CStr(Scalar("SELECT CodigoSS FROM Corrida WHERE CorridaID = @p0 AND Origem = 4 AND IFNULL(Numcham, 0) = 0", ride)))
             Assert.Equal(CInt(company), CInt(Scalar("SELECT EmpresaID FROM Corrida WHERE CorridaID = @p0", ride)))
+            ' A company id that is not a number fails the request, and says so.
+            r = TaxiPost("sPassenger=Bia", "sLat=-22.95", "sLng=-47.01", "sCodCoopSS=" & group, "sToken=" & token, "sCompanyID=X" & company, "sForceRequest=1")
+            Assert.Equal({"-2", "Erro na inclusão do despacho"}, {CStr(r("C")), CStr(r("V"))})
         Finally
             TestDb.Exec("DELETE FROM Empresa WHERE EmpresaID = @p0", company)
             Drop(userId, group)
