@@ -768,7 +768,7 @@ Public Class cCorrida
         End Try
     End Sub
 
-    Private Shared Function FormatPrice(ByVal value As String) As String
+    Public Shared Function FormatPrice(ByVal value As String) As String
         Dim parsed As New cStringToDouble(value)
         If parsed.IsValid Then Return String.Format("{0:N2}", parsed.Value)
         Return value
@@ -792,9 +792,9 @@ Public Class cCorrida
         Return result
     End Function
 
-    Public Sub SetCancelCorridaInternal(ByVal flgStatusTarget As String, ByVal status As String)
+    Public Function SetCancelCorridaInternal(ByVal flgStatusTarget As String, ByVal status As String) As cResponse
         ' Skipped when both the current and the target status already equal the requested one,
-        ' so repeated calls do not cancel twice.
+        ' so repeated calls do not cancel twice; then the answer is Nothing.
         If (Me.flgStatus <> status OrElse flgStatusTarget <> status) Then
             Dim dbc As New DVO.Core.DataAccess.DataAccess(Modulo.TXONSQLConnection)
             Dim lRetorno = New cResponse With {.C = -3, .D = "", .D1 = "", .D2 = "", .V = "Ocorreu um erro ao cancelar a corrida."}
@@ -831,8 +831,10 @@ Public Class cCorrida
             Catch ex As Exception
                 FixErrors.TrataErroAsync("Service", "setCancelCorrida", ex, True, "CorridaID: " & Me.corridaId, False, "XX")
             End Try
+            Return lRetorno
         End If
-    End Sub
+        Return Nothing
+    End Function
 #End Region
 
 #Region "Update"

@@ -292,13 +292,13 @@ Partial Public Class Service
                                         sCallBackArray = sCallBack.Split("+")
                                         stts = sCallBackArray(3)
                                         Dim boolVi As Boolean = False
-                                        If sCallBackArray.Length > 4 Then boolVi = Not (cView.price = String.Format("{0:N2}", sCallBackArray(4)) AndAlso (sCallBackArray.Length <= 11 OrElse (cView.priceFull = String.Format("{0:N2}", sCallBackArray(10)) AndAlso cView.discount = String.Format("{0:N2}", (sCallBackArray(11).Replace("|", ""))))))
+                                        If sCallBackArray.Length > 4 Then boolVi = Not (cView.price = cCorrida.FormatPrice(sCallBackArray(4)) AndAlso (sCallBackArray.Length <= 11 OrElse (cView.priceFull = cCorrida.FormatPrice(sCallBackArray(10)) AndAlso cView.discount = cCorrida.FormatPrice(sCallBackArray(11).Replace("|", "")))))
                                         If boolVi Then
 
-                                            cView.price = String.Format("{0:N2}", sCallBackArray(4))
+                                            cView.price = cCorrida.FormatPrice(sCallBackArray(4))
                                             If sCallBackArray.Length > 11 Then
-                                                cView.priceFull = String.Format("{0:N2}", sCallBackArray(10))
-                                                cView.discount = String.Format("{0:N2}", sCallBackArray(11).Replace("|", ""))
+                                                cView.priceFull = cCorrida.FormatPrice(sCallBackArray(10))
+                                                cView.discount = cCorrida.FormatPrice(sCallBackArray(11).Replace("|", ""))
                                             End If
 
                                         End If
@@ -361,13 +361,13 @@ Partial Public Class Service
                                         sCallBackArray = sCallBack.Split("+")
                                         stts = sCallBackArray(3)
                                         Dim boolVi As Boolean = False
-                                        If sCallBackArray.Length > 4 Then boolVi = Not (cView.price = String.Format("{0:N2}", sCallBackArray(4)) AndAlso (sCallBackArray.Length <= 11 OrElse (cView.priceFull = String.Format("{0:N2}", sCallBackArray(10)) AndAlso cView.discount = String.Format("{0:N2}", (sCallBackArray(11).Replace("|", ""))))))
+                                        If sCallBackArray.Length > 4 Then boolVi = Not (cView.price = cCorrida.FormatPrice(sCallBackArray(4)) AndAlso (sCallBackArray.Length <= 11 OrElse (cView.priceFull = cCorrida.FormatPrice(sCallBackArray(10)) AndAlso cView.discount = cCorrida.FormatPrice(sCallBackArray(11).Replace("|", "")))))
 
                                         If boolVi Then
-                                            cView.price = String.Format("{0:N2}", sCallBackArray(4))
+                                            cView.price = cCorrida.FormatPrice(sCallBackArray(4))
                                             If sCallBackArray.Length > 11 Then
-                                                cView.priceFull = String.Format("{0:N2}", sCallBackArray(10))
-                                                cView.discount = String.Format("{0:N2}", (sCallBackArray(11).Replace("|", "")))
+                                                cView.priceFull = cCorrida.FormatPrice(sCallBackArray(10))
+                                                cView.discount = cCorrida.FormatPrice(sCallBackArray(11).Replace("|", ""))
                                             End If
                                         End If
 

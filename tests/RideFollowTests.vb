@@ -134,6 +134,11 @@ Public Class RideFollowTests
             Assert.Equal(-46.632, Number(callback(2)), 6)
             Assert.Equal("", CStr(Json(GetText("/Service.svc/GetCallback?CodGarnevio=" & UniqueCode("Z") & "&CorridaID=" & ride & "&Origin=2"))))
 
+            ' The coop's price written its own way ("1234,50") is the ride's stored price.
+            TestDb.Exec("UPDATE Corrida SET Valor = 1234.5 WHERE CorridaID = @p0", ride)
+            TellStandIn("/_test/dispatch/ride", "{""CorridaID"":" & ride & ",""Status"":""TA"",""Price"":1234.5}")
+            Assert.Equal("1.234,50", CStr(InfoDispatch(ride, s.Token)("price")))
+
             ' The coop ends the ride at 31.40: reading the ride finishes it at that price.
             TellStandIn("/_test/dispatch/ride", "{""CorridaID"":" & ride & ",""Status"":""Z"",""Price"":31.4}")
             InfoDispatch(ride, s.Token)
